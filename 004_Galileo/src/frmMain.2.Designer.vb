@@ -1,0 +1,51 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents chkKorrLuftdruck As System.Windows.Forms.CheckBox
+    Friend WithEvents chkKorrHoehe As System.Windows.Forms.CheckBox
+    Friend WithEvents chkKorrFeedback As System.Windows.Forms.CheckBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents NeuToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ÖffnenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SpeichernToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SpeichernUnterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LöschenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BeendenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MessdatendateiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PunktdatendateiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GerätedatendateiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents PunktlisteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BerechnungsprotokollToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MessfahrtdriftToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ÜbernahmedateiNachweisToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ZeichendateiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PunktlisteErstellenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AuswertungToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mExtrasOptionen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TagesgezeitenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents InfoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents diaOpen As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mVerfahren0 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mVerfahren1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mVerfahren2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mVerfahren3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mVerfahren4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mVerfahren5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mVerfahren6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mVerfahren7 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mVerfahren8 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mVerfahren9 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents diaSave As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents staLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents chkGrafikdatei As System.Windows.Forms.CheckBox
+    Friend WithEvents txtGrafikdatei1 As System.Windows.Forms.TextBox
+End Class
