@@ -1,0 +1,2 @@
+STUBS += $(OUT)/libkoordtrans.so
+$(OUT)/libkoordtrans.so: koordtrans.c ; $(CC) -shared -fPIC -O2 -o $@ $< -lproj -lm

@@ -1,0 +1,2 @@
+STUBS += $(OUT)/libprofile.so
+$(OUT)/libprofile.so: profile.c ; $(CC) -shared -fPIC -O2 -o $@ $<
