@@ -2,6 +2,7 @@
 # Builds every part into out/, the one program folder; "./build.sh test" then runs all tests.
 set -e
 cd "$(dirname "$0")"
+mkdir -p out
 make -s -C stubs
 for p in 002_CG5/src/CG5.vbproj; do
   dotnet build -nologo -v q "$p"
