@@ -4,7 +4,8 @@ set -e
 cd "$(dirname "$0")"
 mkdir -p out
 make -s -C stubs
-for p in 002_CG5/src/CG5.vbproj; do
+# 003 (WPF and Esri's map SDK) builds on Windows only.
+for p in 002_CG5/src/CG5.vbproj 004_Galileo/src/Galileo.vbproj; do
   dotnet build -nologo -v q "$p"
 done
 # 001 starts the converter as cg5.exe; Linux file names are case-sensitive.

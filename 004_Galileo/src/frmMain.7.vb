@@ -3,8 +3,6 @@ Imports System.IO
 Partial Public Class frmMain
 	Inherits System.Windows.Forms.Form
 
-	Public Declare Ansi Sub SWEINI Lib "schwaus.dll" Alias "_SWEINI@44" (ByRef inikennung As Integer, ByRef anzS As Integer, ByRef anzN As Integer, ByRef anzM As Integer, ByRef anzD As Integer, ByRef maxX As Integer, ByRef ksu As Integer, ByRef usn As Double, ByRef usa As Double, ByRef xmn As Double, ByRef fehlerkennung As Integer)
-
 	Private Sub CmdBrowseNachweisdatei_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdBrowseNachweisdatei.Click
 		' diaOpen is shared by all browse buttons, so each handler sets its own file name pattern
 		' first. The text box changes only when the user confirms with OK.

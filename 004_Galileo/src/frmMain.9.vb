@@ -269,14 +269,14 @@ Partial Public Class frmMain
                             ' independent of the culture's decimal separator. Each coefficient
                             ' takes 20 columns, so 0.5 becomes "0.5000000000" with 8 leading
                             ' spaces.
-                            d = fah.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(1).ToString("0.0000000000").PadLeft(ERG_TXTFEHLER).Replace(",", ".")
+                            d = CDbl(fah.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(1)).ToString("0.0000000000").PadLeft(ERG_TXTFEHLER).Replace(",", ".")
                             strZeile += d & ","
 
-                            d = fah.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(2).ToString("0.0000000000").PadLeft(ERG_TXTFEHLER).Replace(",", ".")
+                            d = CDbl(fah.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(2)).ToString("0.0000000000").PadLeft(ERG_TXTFEHLER).Replace(",", ".")
                             strZeile += d & ","
-                            d = fah.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(3).ToString("0.0000000000").PadLeft(ERG_TXTFEHLER).Replace(",", ".")
+                            d = CDbl(fah.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(3)).ToString("0.0000000000").PadLeft(ERG_TXTFEHLER).Replace(",", ".")
                             strZeile += d & ","
-                            d = fah.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(4).ToString("0.0000000000").PadLeft(ERG_TXTFEHLER).Replace(",", ".")
+                            d = CDbl(fah.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(4)).ToString("0.0000000000").PadLeft(ERG_TXTFEHLER).Replace(",", ".")
                             strZeile += d & ","
 
                             'Messungen der Fahrt abspeichern
@@ -289,11 +289,11 @@ Partial Public Class frmMain
                                         ' PadLeft only widens and never cuts, so 9.5 becomes "
                                         ' 9.50" but a time of 100 or more takes more than 5
                                         ' columns.
-                                        d = fah.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(ApNr).zeit.ToString("0.00").PadLeft(5).Replace(",", ".")
+                                        d = CDbl(fah.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(ApNr).zeit).ToString("0.00").PadLeft(5).Replace(",", ".")
                                         strZeile += d & ","
-                                        d = fah.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(ApNr).drift.ToString("0.0000").PadLeft(7).Replace(",", ".")
+                                        d = CDbl(fah.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(ApNr).drift).ToString("0.0000").PadLeft(7).Replace(",", ".")
                                         strZeile += d & ","
-                                        d = fah.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(ApNr).verb.ToString("0.0000").PadLeft(7).Replace(",", ".")
+                                        d = CDbl(fah.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(ApNr).verb).ToString("0.0000").PadLeft(7).Replace(",", ".")
                                         strZeile += d & ","
 
                                     End If
