@@ -5,7 +5,7 @@ cd "$(dirname "$0")"
 mkdir -p out
 make -s -C stubs
 # 003 (WPF and Esri's map SDK) builds on Windows only.
-for p in 002_CG5/src/CG5.vbproj 004_Galileo/src/Galileo.vbproj; do
+for p in 00[1245]_*/src/*.*proj; do
   dotnet build -nologo -v q "$p"
 done
 # 001 starts the converter as cg5.exe; Linux file names are case-sensitive.

@@ -115,6 +115,7 @@ Public Class ClsGravAblesung
     Public indexG As String
     Public indexM As String         ' siehe COMMENT oben
     Public differenz As Double
+    Public Aktiv As String          ' Schalter aktiv (1/0) der Ablesung, wie gelesen; leer, wenn die Zeile keinen hat
 
     Public korrWert As Double
     Public korrFeedb As Double
@@ -771,8 +772,8 @@ Public Class ClsGravAblesung
             End Using
 
 
-            If Not IO.Directory.Exists(pfadEXE & "\projects\Auswertung\PRED\600\etm") Then
-                IO.Directory.CreateDirectory(pfadEXE & "\projects\Auswertung\PRED\600\etm")
+            If Not IO.Directory.Exists(pfadEXE & "\et34-ana-v80-gnusim\projects\Auswertung\PRED\600\etm") Then
+                IO.Directory.CreateDirectory(pfadEXE & "\et34-ana-v80-gnusim\projects\Auswertung\PRED\600\etm")
             End If
 
 
@@ -781,7 +782,7 @@ Public Class ClsGravAblesung
 
             End Using
 
-            pathcommands = pfadEXE & "\projects\Auswertung\PRED\600\etm\Auswertung-PRED-600-etm.INI"
+            pathcommands = pfadEXE & "\et34-ana-v80-gnusim\projects\Auswertung\PRED\600\etm\Auswertung-PRED-600-etm.INI"
 
         End If
 

@@ -5,7 +5,7 @@ Partial Public Class FrmMain
     ''' This copies the stored options into the options form before that form is first shown, so the
     ''' dialog opens with saved values.
     ''' </summary>
-    Private Sub FrmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FrmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         'Tooltips einrichten
         Dim ttpWeiter As New ToolTip
         ttpWeiter.SetToolTip(cmdCheckIn, "Letzten Zustand laden")
@@ -83,7 +83,7 @@ Partial Public Class FrmMain
 
         Const defaultETERNAEXE64 As String = "x64_et34-ana-v80-gnusim.exe"
 
-        FrmOptionen.txtExeETERNADateien.Text = Ini.Read("Optionen", "ETERNA-Dateien Ablageort", "\projects\Auswertung\PRED\600\etm\Auswertung-PRED-600-etm.INI", "")
+        FrmOptionen.txtExeETERNADateien.Text = Ini.Read("Optionen", "ETERNA-Dateien Ablageort", "", "")
 
         Dim strTideCalc As String = Ini.Read("Optionen", "Gezeitenberechnung", "ETERNA", "")
         ' The comparison ignores case. If the value matches none of the three choices, the radio
@@ -105,7 +105,7 @@ Partial Public Class FrmMain
 
     End Sub
 
-    Private Sub FrmMain_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FrmMain_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
         ' Shown fires only the first time the form is displayed, so the version is appended to the
         ' caption once.
         Me.Text = Me.Text & "  " & Versionen.Versionsinfo
@@ -203,7 +203,7 @@ Partial Public Class FrmMain
         End If
     End Sub
 
-    Private Sub FrmMain_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FrmMain_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
         grdFah.Columns(0).Width = 200
         grdFah.Columns(1).Width = Me.Width - 200 - 12
         grdGms.Columns(0).Width = 200
@@ -287,7 +287,7 @@ Partial Public Class FrmMain
 
     End Sub
 
-    Private Sub SpeichernToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SpeichernToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click, SpeichernToolStripMenuItem.Click
         Dim colF As New Collection
 
         colF.Clear()
@@ -312,7 +312,7 @@ Partial Public Class FrmMain
         StatusStrip1.Items.Item(1).Text = GravMessung.dateiname
     End Sub
 
-    Private Sub SpeichernAlsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SpeichernAlsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SpeichernAlsToolStripMenuItem.Click
         Dim colF As New Collection
 
         colF.Clear()
@@ -338,7 +338,7 @@ Partial Public Class FrmMain
         StatusStrip1.Items.Item(1).Text = GravMessung.dateiname
     End Sub
 
-    Private Sub NeuToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NeuToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNeu.Click, NeuToolStripMenuItem.Click
         StatusStrip1.Items.Item(0).Text = "" 'Punktkennzeichen
         StatusStrip1.Items.Item(1).Text = ""
         diaSave.ShowDialog()
@@ -354,7 +354,7 @@ Partial Public Class FrmMain
     End Sub
 
 
-    Private Sub ÖffnenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ÖffnenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRead.Click, ÖffnenToolStripMenuItem.Click
         Dim colF As New Collection
 
         ' The pattern is preset as the file name, so the dialog opens showing .ms files.
@@ -402,7 +402,7 @@ Partial Public Class FrmMain
         StandSave()
     End Sub
 
-    Private Sub BeendenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BeendenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BeendenToolStripMenuItem.Click
         If GravMessung.veraendert = True Then
             Dim iAnswer As Integer
             iAnswer = MessageBox.Show("Die Daten sind noch nicht gespeichert." & vbNewLine & "Soll sie jetzt gespeichert werden?", "Messdatendatei speichern", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation)
@@ -426,14 +426,14 @@ Partial Public Class FrmMain
         Me.Close()
     End Sub
 
-    Private Sub MessfahrtBearbeitenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MessfahrtBearbeitenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFahEdit.Click, MessfahrtBearbeitenToolStripMenuItem.Click
         ' Each edit handler changes the layout and then calls StandSave, so the restored state
         ' follows the section last opened for editing.
         DisplayForm("-----", "1-1-1111", "--0--101", "--0--000", "--0--00-")
         StandSave()
     End Sub
 
-    Private Sub GravimeterBearbeitenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GravimeterBearbeitenToolStripMenuItem.Click
+    Private Sub GravimeterBearbeitenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGmsEdit.Click, GravimeterBearbeitenToolStripMenuItem.Click
         DisplayForm("-----", "--0-1001", "1-1-1111", "--0--100", "--0--00-")
         StandSave()
     End Sub
@@ -450,7 +450,7 @@ Partial Public Class FrmMain
         FrmOptionen.ShowDialog()
     End Sub
 
-    Private Sub InfoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub InfoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InfoToolStripMenuItem.Click
         frmInfo.ShowDialog()
     End Sub
 

@@ -5,7 +5,7 @@ Imports System.IO.Ports
 Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
 
-    Private Sub CmbFah_SelectedIndexChanged_1(sender As Object, e As EventArgs)
+    Private Sub CmbFah_SelectedIndexChanged_1(sender As Object, e As EventArgs) Handles cmbFah.SelectedIndexChanged
 
         DisplayForm("-----", "1-1-1111", "1-0-1101", "00000000", "--0--00-")
 
@@ -36,7 +36,7 @@ Partial Public Class FrmMain
         StandSave()
     End Sub
 
-    Private Sub CmbGms_SelectedIndexChanged_1(sender As Object, e As EventArgs)
+    Private Sub CmbGms_SelectedIndexChanged_1(sender As Object, e As EventArgs) Handles cmbGms.SelectedIndexChanged
 
         DisplayForm("-----", "1-0-1001", "1-1-1111", "1-0-0100", "--0--00-")
         StandSave()
@@ -60,11 +60,11 @@ Partial Public Class FrmMain
 
     End Sub
 
-    Private Sub CmbMes_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub CmbMes_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbMes.SelectedIndexChanged
         ShowMes()
     End Sub
 
-    Private Sub GrdFah_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub GrdFah_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles grdFah.CellEndEdit
         GravMessung.veraendert = True
         SpeichernToolStripMenuItem.Enabled = GravMessung.veraendert
         SpeichernAlsToolStripMenuItem.Enabled = GravMessung.veraendert
@@ -73,7 +73,7 @@ Partial Public Class FrmMain
         StatusStrip1.Items(0).Text = GravMessung.veraendert
     End Sub
 
-    Private Sub GrdFah_Leave(sender As Object, e As EventArgs)
+    Private Sub GrdFah_Leave(sender As Object, e As EventArgs) Handles grdFah.Leave
         ' The flag covers the whole file. Once anything has been edited, every Leave copies the
         ' grid back into the item selected in the combo boxes. Edits reach the model only here,
         ' not in CellEndEdit.
@@ -92,6 +92,9 @@ Partial Public Class FrmMain
                     fah.zeitoffset = grdFah.Rows(3).Cells(1).Value
                     fah.beobachter = grdFah.Rows(4).Cells(1).Value
                     fah.gAnzahl = grdFah.Rows(5).Cells(1).Value
+                    ' Mono drops the selection when the selected entry is removed above; selecting
+                    ' the entry again shows the values taken over.
+                    cmbFah.SelectedItem = fah.bezeichnung
                 End If
             Next fah
         End If
@@ -116,6 +119,7 @@ Partial Public Class FrmMain
                             gms.bezeichnung = grdGms.Rows(0).Cells(1).Value
                             gms.typ = grdGms.Rows(1).Cells(1).Value
                             gms.polynom = grdGms.Rows(2).Cells(1).Value
+                            cmbGms.SelectedItem = gms.bezeichnung
                         End If
                     Next gms
                 End If
@@ -154,6 +158,11 @@ Partial Public Class FrmMain
                                     mes.hoehe = KommaToPunkt(grdMes.Rows(8).Cells(1).Value)
                                     mes.zaehlwerk = grdMes.Rows(9).Cells(1).Value
                                     mes.bemerkung = grdMes.Rows(10).Cells(1).Value
+                                    ' Save writes the readings that carry the measurement's name.
+                                    For Each abl In mes.colAblesungen
+                                        abl.indexM = mes.bezeichnung
+                                    Next
+                                    cmbMes.SelectedItem = mes.bezeichnung
                                 End If
                             Next mes
                         End If
@@ -177,7 +186,7 @@ Partial Public Class FrmMain
         glbMes.SaveAbl(grdAbl)
     End Sub
 
-    Private Sub AblesungHinzufügenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles cmdAblAdd.Click
+    Private Sub AblesungHinzufügenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles cmdAblAdd.Click, AblesungHinzufügenToolStripMenuItem.Click
         glbMes.AddAbl()
         glbMes.ShowAbl(grdAbl)
         ' Model positions start at 1, so index Count is the reading just added.
@@ -185,7 +194,7 @@ Partial Public Class FrmMain
         Statusanzeige(True)
     End Sub
 
-    Private Sub AblesungLöschenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles cmdAblDel.Click
+    Private Sub AblesungLöschenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles cmdAblDel.Click, AblesungLöschenToolStripMenuItem.Click
         Dim i As Integer
         i = grdAbl.CurrentCellAddress.Y
         ' Grid rows count from 0 and model positions from 1, hence the +1.
@@ -194,7 +203,7 @@ Partial Public Class FrmMain
         Statusanzeige(True)
     End Sub
 
-    Private Sub MessungHinzufügenToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub MessungHinzufügenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles cmdMesAdd.Click, MessungHinzufügenToolStripMenuItem.Click
         glbGms.AddMes()
         glbMes = glbGms.colMessungen(glbGms.colMessungen.Count)
         cmbMes.Items.Add(glbMes.bezeichnung)
@@ -204,7 +213,7 @@ Partial Public Class FrmMain
         Statusanzeige(True)
     End Sub
 
-    Private Sub MessungLöschenToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub MessungLöschenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles cmdMesDel.Click, MessungLöschenToolStripMenuItem.Click
         glbGms.DelMes(cmbMes.SelectedIndex + 1)
         ' The combo is trimmed only when an entry was selected.
         If cmbMes.SelectedIndex >= 0 Then
@@ -220,7 +229,7 @@ Partial Public Class FrmMain
         End If
     End Sub
 
-    Private Sub GravimeterHinzufügenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GravimeterHinzufügenToolStripMenuItem.Click
+    Private Sub GravimeterHinzufügenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles cmdGmsAdd.Click, GravimeterHinzufügenToolStripMenuItem.Click
         Dim strEvent As String
         strEvent = InputBox("Gerätebezeichnung", "Neues Gerät zur Messfahrt hinzufügen")
         ' InputBox returns an empty string on Cancel as well, so cancelling and entering nothing
@@ -233,7 +242,7 @@ Partial Public Class FrmMain
         Statusanzeige(True)
     End Sub
 
-    Private Sub GravimeterLöschenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GravimeterLöschenToolStripMenuItem.Click
+    Private Sub GravimeterLöschenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles cmdGmsDel.Click, GravimeterLöschenToolStripMenuItem.Click
         glbFah.DelGms(cmbGms.SelectedIndex + 1)
         If cmbGms.SelectedIndex >= 0 Then
             cmbGms.Items.RemoveAt(cmbGms.SelectedIndex)
@@ -249,7 +258,7 @@ Partial Public Class FrmMain
         End If
     End Sub
 
-    Private Sub MessfahrtHinzufügenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles cmdFahAdd.Click
+    Private Sub MessfahrtHinzufügenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles cmdFahAdd.Click, MessfahrtHinzufügenToolStripMenuItem.Click
         Dim strDatum As String
         Dim strEvent As String
         strDatum = Now
@@ -266,7 +275,7 @@ Partial Public Class FrmMain
         Statusanzeige(True)
     End Sub
 
-    Private Sub MessfahrtLöschenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles cmdFahDel.Click
+    Private Sub MessfahrtLöschenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles cmdFahDel.Click, MessfahrtLöschenToolStripMenuItem.Click
         ' The +1 turns the combo index into a model position.
         GravMessung.DelFah(cmbFah.SelectedIndex + 1)
         If cmbFah.SelectedIndex >= 0 Then

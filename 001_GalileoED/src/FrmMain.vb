@@ -120,7 +120,7 @@ Partial Public Class FrmMain
     Public glbMes As New clsGravMessung
     Public glbAbl As New ClsGravAblesung
     ' in dieser Collection werden die Warnungen abgelegt
-    Public colFehler As Collection
+    Public colFehler As New Collection
 
     ''' <summary>
     ''' InitializeComponent creates the controls, so any code that touches the controls must come

@@ -155,7 +155,8 @@ Public Class FrmOptionen
         ' unreadable INI, and is reported as an editor start error.
         Try
             proc.StartInfo.FileName = txtExeTextdateien.Text
-            proc.StartInfo.Arguments = eternaPfad
+            ' The editor is another program: it gets the path with this system's separators.
+            proc.StartInfo.Arguments = eternaPfad.Replace("\"c, IO.Path.DirectorySeparatorChar)
             proc.Start()
             ' Blocks until the editor exits, so the rewrite below reads the file as the user saved
             ' it.
@@ -288,11 +289,11 @@ Public Class FrmOptionen
 
             pfadEternaDateien = dateienPfad & "\" & teil(1) & "-" & pfad
         Else
-            If IO.Directory.Exists(Eternapfad & "\projects\Auswertung\PRED\600\etm") = False Then
-                IO.Directory.CreateDirectory(Eternapfad & "\projects\Auswertung\PRED\600\etm")
+            If IO.Directory.Exists(Eternapfad & "\et34-ana-v80-gnusim\projects\Auswertung\PRED\600\etm") = False Then
+                IO.Directory.CreateDirectory(Eternapfad & "\et34-ana-v80-gnusim\projects\Auswertung\PRED\600\etm")
             End If
 
-            pfadEternaDateien = Eternapfad & "\projects\Auswertung\PRED\600\etm\Auswertung-PRED-600-etm.INI"
+            pfadEternaDateien = Eternapfad & "\et34-ana-v80-gnusim\projects\Auswertung\PRED\600\etm\Auswertung-PRED-600-etm.INI"
         End If
         Return pfadEternaDateien
     End Function

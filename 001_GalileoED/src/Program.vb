@@ -15,7 +15,7 @@ Imports System.Security.Cryptography
 Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
 
-    Private Sub CmdMesTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdMesTest.Click
+    Private Sub CmdMesTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdMesTest.Click, MessungTestenToolStripMenuItem.Click
 
         Dim gravPkt As New clsGravPunkt
         Dim HT As New clsGravHT
@@ -105,7 +105,7 @@ Partial Public Class FrmMain
 
     End Sub
 
-    Private Sub MessfahrtdriftToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFahDrift.Click
+    Private Sub MessfahrtdriftToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFahDrift.Click, MessfahrtdriftToolStripMenuItem.Click
 
         ' The Graphics object is created from frmDrift before the form is shown and before its
         ' size is read for the plot.
@@ -196,7 +196,7 @@ Partial Public Class FrmMain
 
     End Sub
 
-    Private Sub GravimeterdriftToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGmsDrift.Click
+    Private Sub GravimeterdriftToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGmsDrift.Click, GravimeterdriftToolStripMenuItem.Click
 
         Dim g As Graphics = frmDrift.CreateGraphics
         Dim maxv As Double = frmDrift.maxv
@@ -286,9 +286,10 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub ImportCG5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImportCG5.Click
-        ' cg5.exe must sit in the same folder as the running executable.
-        Dim application As String = Path.GetDirectoryName(
-                                    System.Windows.Forms.Application.ExecutablePath) + "\cg5.exe"
+        ' cg5.exe must sit in the same folder as the running executable. Path.Combine, because Mono
+        ' takes the program folder of the started converter from this path.
+        Dim application As String = Path.Combine(Path.GetDirectoryName(
+                                    System.Windows.Forms.Application.ExecutablePath), "cg5.exe")
 
         If Not File.Exists(application) Then
             ' The error is only added to colFehler; no dialog appears at this point.

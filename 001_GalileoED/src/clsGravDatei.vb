@@ -113,6 +113,7 @@ Public Class clsGravdatei
                         If IsNumeric(felder(3)) = False Then
                             fehler.Add("Zeile: " & CStr(count) & ", Feld: 3. Inhalt ist nicht nummerisch")
                         End If
+                        If felder(8) = "" Then felder(8) = "0" 'Luftdruck kann fehlen (Import ohne Druckangabe), Read nimmt dann 0 an
                         If IsNumeric(felder(8)) = False Then
                             fehler.Add("Zeile: " & CStr(count) & ", Feld: 8. Inhalt ist nicht nummerisch")
                         End If
@@ -207,7 +208,7 @@ Public Class clsGravdatei
                     writer.WriteLine(sMsg)
                     'Messung
                     For Each oMsg In oGrt.colMessungen
-                        sMsg = "[M]," & oMsg.nIndex
+                        sMsg = "[M]," & oMsg.indexN
                         ' The name alone is quoted so Kommatext can keep commas inside it.
                         sMsg &= ",""" & oMsg.bezeichnung & """"
                         sMsg &= "," & oMsg.status
@@ -229,10 +230,12 @@ Public Class clsGravdatei
                             If oAbl.indexM = oMsg.bezeichnung Then
                                 sMsg = "[A]," & oAbl.UhrzeitHMS
                                 ' Every reading is written with the measurement's zaehlwerk, not
-                                ' its own, always in the undotted five-element form.
+                                ' its own, always in the undotted form; the aktiv switch follows
+                                ' as sixth element when the line read had one.
                                 sMsg &= "," & oMsg.zaehlwerk
                                 sMsg &= "," & oAbl.Zaehlscheibe
                                 sMsg &= "," & oAbl.Feedback
+                                If oAbl.Aktiv <> "" Then sMsg &= "," & oAbl.Aktiv
                                 writer.WriteLine(sMsg)
                             End If
                         Next
@@ -373,11 +376,13 @@ Public Class clsGravdatei
                             oAbl.Zaehlwerk = felder(2).ToString.Split("."c)(0)
                             oAbl.Zaehlscheibe = felder(2).ToString.Split("."c)(1)
                             oAbl.Feedback = felder(3)
+                            If felder.Length = 5 Then oAbl.Aktiv = felder(4)
                             oMsg.colAblesungen.Add(oAbl)
                         Else
                             oAbl.Zaehlwerk = felder(2)
                             oAbl.Zaehlscheibe = felder(3)
                             oAbl.Feedback = felder(4)
+                            If felder.Length = 6 Then oAbl.Aktiv = felder(5)
                             oMsg.colAblesungen.Add(oAbl)
                         End If
                     End If

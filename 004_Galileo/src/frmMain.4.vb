@@ -249,11 +249,12 @@ Partial Public Class frmMain
         If FrmOptionen.txtExeMessdatendatei.Text = "GalileoED.exe" Then
             diaExeDatei = System.IO.Path.GetDirectoryName _
                           (Application.ExecutablePath)
-            diaExeDatei = diaExeDatei & "\GalileoED.exe"
+            diaExeDatei = System.IO.Path.Combine(diaExeDatei, "GalileoED.exe")
             If System.IO.File.Exists(diaExeDatei) Then
-                ' Both paths are quoted so that spaces in them reach the process intact.
-                Process.Start("""" & diaExeDatei & """", """" & txtMessdatendatei.Text _
+                ' The file argument is quoted so that spaces in it reach the process intact.
+                Process.Start(diaExeDatei, """" & txtMessdatendatei.Text _
                               & """")
+
             Else
                 ' If the chosen editor is missing, the file opens in the default editor path
                 ' instead.

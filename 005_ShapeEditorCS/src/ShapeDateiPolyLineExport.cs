@@ -67,7 +67,7 @@ namespace ShapeEditor_CS
                     //Die Extents (min/max) werden geandert
                     UpdateHeader(shpWriter, shpReader, inhalt.Linien[i]);
 
-                    WritePolyLineRecord(shpWriter, i, inhalt.Linien[i]);
+                    WritePolyLineRecord(shpWriter, i + 1, inhalt.Linien[i]);
                 }
             }
 
@@ -124,6 +124,7 @@ namespace ShapeEditor_CS
                 // Writing starts one byte before the end so the template's 0x1A end marker is
                 // overwritten.
                 fs3.Seek(-1, SeekOrigin.End);
+                attrLen[attrLen.Length - 1] = attrLen[attrLen.Length - 1] + 1; // 1 Byte for recordTyp (deletion)
                 ShapeExportTools.WriteDbfRecord(dbfWriter, inhalt.Attribute, attrName, attrLen, isNum);
 
                 dbfWriter.Write((byte)26); // EOF-Marker
@@ -132,7 +133,7 @@ namespace ShapeEditor_CS
         }
 
         /// <summary>
-        /// Record numbers are written as given, starting at 0.
+        /// Record numbers are written as given; the caller counts from 1.
         /// </summary>
         private static void WritePolyLineRecord(BinaryWriter writer, int recordNumber, ShapePolyLinie linie)
         {

@@ -51,7 +51,7 @@ namespace ShapeEditor_CS
                     // record is appended.
                     ShapeExportTools.UpdateExtents(shpReader, shpWriter, inhalt.Punkte[i].Rechtswert, inhalt.Punkte[i].Hochwert);
                     shpWriter.Seek(0, SeekOrigin.End);
-                    WritePointRecord(shpWriter, i, inhalt.Punkte[i].Rechtswert, inhalt.Punkte[i].Hochwert);
+                    WritePointRecord(shpWriter, i + 1, inhalt.Punkte[i].Rechtswert, inhalt.Punkte[i].Hochwert);
                 }
             }
 
@@ -80,14 +80,15 @@ namespace ShapeEditor_CS
             using (BinaryWriter dbfWriter = new BinaryWriter(fs3))
             using (BinaryReader dbfReader = new BinaryReader(fs3))
             {
-                // The field reads leave the reader at some position, and the count below is read
-                // without a seek to byte 4.
+                // The field reads leave the reader at 0, so the count below is read after a seek
+                // to byte 4.
                 bool[] isNum = ShapeExportTools.ReadDBFAttributIsNumeric(dbfReader);
                 int[] attrLen = ShapeExportTools.ReadDBFAttributLength(dbfReader);
                 string[] attrName = ShapeExportTools.ReadDBFAttributName(dbfReader);
                 //Anzahl Records zu insgesammt
                 int goingToAdd = inhalt.Punkte.Count;
 
+                fs3.Seek(4, SeekOrigin.Begin);
                 int anzahlRecords = dbfReader.ReadInt32();
                 fs3.Seek(4, SeekOrigin.Begin); //seek back to the amount of Records
                 dbfWriter.Write(anzahlRecords + goingToAdd);

@@ -54,7 +54,7 @@ namespace ShapeEditor_CS
                     // The seek back to the end is needed because both extent updates leave the
                     // stream inside the header.
                     shpWriter.Seek(0, SeekOrigin.End);
-                    WritePointZRecord(shpWriter, i, inhalt.Punkte[i].Rechtswert, inhalt.Punkte[i].Hochwert, inhalt.Punkte[i].Hoehe, inhalt.Punkte[i].Measure);
+                    WritePointZRecord(shpWriter, i + 1, inhalt.Punkte[i].Rechtswert, inhalt.Punkte[i].Hochwert, inhalt.Punkte[i].Hoehe, inhalt.Punkte[i].Measure);
                 }
             }
 
@@ -84,14 +84,15 @@ namespace ShapeEditor_CS
             using (BinaryWriter dbfWriter = new BinaryWriter(fs3))
             using (BinaryReader dbfReader = new BinaryReader(fs3))
             {
-                // Field metadata is read before the record count, and the count is read without a
-                // seek to byte 4.
+                // Field metadata is read before the record count; the reads leave the stream at 0,
+                // so the count at byte 4 is read after a seek there.
                 bool[] isNum = ShapeExportTools.ReadDBFAttributIsNumeric(dbfReader);
                 int[] attrLen = ShapeExportTools.ReadDBFAttributLength(dbfReader);
                 string[] attrName = ShapeExportTools.ReadDBFAttributName(dbfReader);
                 //Anzahl Records zu insgesammt
                 int goingToAdd = inhalt.Punkte.Count;
 
+                fs3.Seek(4, SeekOrigin.Begin);
                 int anzahlRecords = dbfReader.ReadInt32();
                 fs3.Seek(4, SeekOrigin.Begin); //seek back to the amount of Records
                 dbfWriter.Write(anzahlRecords + goingToAdd);

@@ -108,7 +108,7 @@ namespace ShapeEditor_CS
 
                     UpdateExtents(shpReader, shpWriter, rechtswerte[i], hochwerte[i]);
                     shpWriter.Seek(0, SeekOrigin.End);
-                    WritePointRecord(shpWriter, i, rechtswerte[i], hochwerte[i]);
+                    WritePointRecord(shpWriter, i + 1, rechtswerte[i], hochwerte[i]);
                 }
             }
             //Ende
@@ -370,10 +370,10 @@ namespace ShapeEditor_CS
         private static void WriteDbfRecord(BinaryWriter writer, List<List<string>> attributWerte, List<int> attributLaenge, List<bool> isnumeric)
         {
 
-            // Assuming the first field in dbf is a space to begin with
-            writer.Write((byte)32);
             for (int p = 0; p < attributWerte.Count; p++)
             {
+                // Every row begins with the deletion flag, a space
+                writer.Write((byte)32);
                 for (int i = 0; i < attributWerte[p].Count; i++)
                 {
                     // The column index i selects the flag and the width, so every row must have

@@ -1,0 +1,513 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>Jobs E1-E9 through the editor's own forms, as started from the program folder.</summary>
+Public Class FrmMainTests
+    Implements IDisposable
+
+    Private ReadOnly ordner As String = Path.Combine(Path.GetTempPath(), "galileoedtest_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly ms As String = Path.Combine(ordner, "beispiel.ms")
+    Private ReadOnly ps As String = Path.Combine(ordner, "beispiel.ps")
+    Private ReadOnly gs As String = Path.Combine(ordner, "beispiel.gs")
+    Private ReadOnly ini As String = Path.Combine(ordner, "config", "DalsaNix Köln", "GalileoED.ini")
+
+    Public Sub New()
+        Directory.CreateDirectory(ordner)
+        For Each datei In {"beispiel.ms", "beispiel.ps", "beispiel.gs", "cg6_beispiel.txt"}
+            File.Copy(Path.Combine(Testordner, datei), Path.Combine(ordner, datei))
+        Next
+        Einstellungen(Path.Combine(ordner, "config"))
+        Starten(Programmordner)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ' The options and the drift window are the program's default instances: a fresh one per test.
+        Optionen.Dispose()
+        Drift.Dispose()
+        ' Mono's file dialog opens in the last folder used; with pictures in it, closing the dialog
+        ' can hang (its thumbnail thread), so the drift pictures go.
+        Directory.SetCurrentDirectory(Testordner)
+        For Each bild In Directory.GetFiles(ordner, "*.bmp")
+            File.Delete(bild)
+        Next
+    End Sub
+
+    Private Shared ReadOnly Property Optionen As GalileoED.FrmOptionen
+        Get
+            Return GalileoED.My.MyProject.Forms.FrmOptionen
+        End Get
+    End Property
+
+    Private Shared ReadOnly Property Drift As GalileoED.frmDrift
+        Get
+            Return GalileoED.My.MyProject.Forms.frmDrift
+        End Get
+    End Property
+
+    Private Function Starte(antworten As Antworten) As FrmMain
+        Dim f As New FrmMain
+        ' Mono's file dialog hangs when the last folder it used is gone; a folder given avoids that.
+        f.diaOpen.InitialDirectory = ordner
+        f.diaSave.InitialDirectory = ordner
+        f.Show()
+        Dialoge.Abarbeiten()
+        Return f
+    End Function
+
+    Private Sub Oeffnen(f As FrmMain, antworten As Antworten, datei As String)
+        antworten.Dateien.Enqueue(datei)
+        f.cmdRead.PerformClick()
+    End Sub
+
+    ''' <summary>Chooses run, gravimeter and measurement in the three combos, as the user does.</summary>
+    Private Sub Waehle(f As FrmMain, fahrt As String, Optional geraet As String = Nothing, Optional messung As String = Nothing)
+        f.cmbFah.SelectedItem = fahrt
+        If geraet IsNot Nothing Then f.cmbGms.SelectedItem = geraet
+        If messung IsNot Nothing Then f.cmbMes.SelectedItem = messung
+    End Sub
+
+    ''' <summary>Types a value into a grid cell and leaves the grid, as the user does.</summary>
+    Private Sub Eintragen(f As FrmMain, grid As DataGridView, zeile As Integer, spalte As Integer, wert As String)
+        f.ActiveControl = grid
+        grid.CurrentCell = grid.Rows(zeile).Cells(spalte)
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = wert
+        grid.EndEdit()
+        f.ActiveControl = f.cmbFah
+    End Sub
+
+    Private Function Inhalt(datei As String) As String()
+        Return File.ReadAllLines(datei)
+    End Function
+
+    <Fact>
+    Public Sub E1_StartOeffnetDieDateiDerKommandozeile()
+        Starten(Programmordner, ms)
+        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+            Assert.Empty(dialoge.Texte)
+            Assert.StartsWith("GalileoED  (", f.Text)
+            Assert.Equal(New Size(855, 385), f.ClientSize)
+            Assert.Equal({"Fahrt1", "Fahrt2"}, f.cmbFah.Items.Cast(Of String))
+            Assert.Equal(ms, f.StatusStrip1.Items(1).Text)
+            Assert.Contains("Aktuell Datei=" & ms, File.ReadAllText(ini))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub E2_OeffnenUndSpeichernAlsBehaltenDenInhalt()
+        Dim kopie = Path.Combine(ordner, "kopie.ms")
+        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+            Oeffnen(f, antworten, ms)
+            Assert.Equal({"Fahrt1", "Fahrt2"}, f.cmbFah.Items.Cast(Of String))
+            antworten.Dateien.Enqueue(kopie)
+            f.SpeichernAlsToolStripMenuItem.PerformClick()
+            Assert.Empty(dialoge.Texte)
+        End Using
+        Assert.Equal(File.ReadAllText(ms), File.ReadAllText(kopie))
+    End Sub
+
+    <Fact>
+    Public Sub E2_WeiterStelltLetzteDateiUndAuswahlWiederHer()
+        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+            Oeffnen(f, antworten, ms)
+            Waehle(f, "Fahrt2", "G-123", "Messung Nr.4")
+        End Using
+        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+            f.WeiterToolStripMenuItem.PerformClick()
+            Assert.Equal("Fahrt2", f.cmbFah.Text)
+            Assert.Equal("Messung Nr.4", f.cmbMes.Text)
+            Assert.Equal("1234500002", f.grdMes.Rows(1).Cells(1).Value)
+            Assert.Equal("09:30:00", f.grdAbl.Rows(0).Cells(1).Value)
+            Assert.Equal(ms, f.StatusStrip1.Items(1).Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub E2_BeendenFragtUndSpeichert()
+        Dim vorher = Inhalt(ms)
+        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+            Oeffnen(f, antworten, ms)
+            Waehle(f, "Fahrt1", "G-123", "Messung Nr.2")
+            f.cmdAblAdd.PerformClick()
+            dialoge.Antworten.Enqueue(DialogResult.Yes)
+            f.BeendenToolStripMenuItem.PerformClick()
+            Assert.Equal({"Die Daten sind noch nicht gespeichert." & vbNewLine & "Soll sie jetzt gespeichert werden?"}, dialoge.Texte)
+            Assert.False(f.Visible)
+        End Using
+        ' The new reading follows the two of measurement 2, with its counter.
+        Dim zeilen = Inhalt(ms)
+        Assert.Equal(vorher.Take(9), zeilen.Take(9))
+        Assert.Matches("^\[A\],\d\d:\d\d:\d\d," & vorher(6).Split(","c)(13) & ",0,0$", zeilen(9))
+        Assert.Equal(vorher.Skip(9), zeilen.Skip(10))
+    End Sub
+
+    <Fact>
+    Public Sub E2_E3_NeuMitFahrtGeraetMessungUndAblesung()
+        Dim neu = Path.Combine(ordner, "neu.ms")
+        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+            antworten.Dateien.Enqueue(neu)
+            f.cmdNeu.PerformClick()
+            antworten.Eingaben.Enqueue("Fahrt3")
+            f.MessfahrtHinzufügenToolStripMenuItem.PerformClick()
+            antworten.Eingaben.Enqueue("G-200")
+            f.cmdGmsAdd.PerformClick()
+            f.MessungHinzufügenToolStripMenuItem.PerformClick()
+            Assert.Equal("Messung Nr.1", f.cmbMes.Text)
+            Eintragen(f, f.grdMes, 1, 1, "1234500001")
+            Eintragen(f, f.grdMes, 7, 1, "1008,4")
+            Eintragen(f, f.grdMes, 8, 1, "0,21")
+            f.AblesungHinzufügenToolStripMenuItem.PerformClick()
+            Eintragen(f, f.grdAbl, 0, 1, "09:15:00")
+            Eintragen(f, f.grdAbl, 0, 2, "512")
+            f.cmdSave.PerformClick()
+            Assert.Empty(dialoge.Texte)
+        End Using
+        Dim zeilen = Inhalt(neu)
+        Assert.Equal(5, zeilen.Length)
+        Assert.Equal("[5]", zeilen(0))
+        Assert.Matches("^\[F\],Fahrt3,\d\d\.\d\d\.\d{4},0,0,,0$", zeilen(1))
+        Assert.Equal("[G],LCR,G-200,1", zeilen(2))
+        Assert.Equal("[M],,""Messung Nr.1"",1,1234500001,,,,1008.4,0.21,,,1,0", zeilen(3))
+        Assert.Equal("[A],09:15:00,0,512,0", zeilen(4))
+
+        ' The new file opens again.
+        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+            Oeffnen(f, antworten, neu)
+            Assert.Empty(dialoge.Texte)
+            Assert.Equal({"Fahrt3"}, f.cmbFah.Items.Cast(Of String))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub E3_WerteBearbeitenUndSpeichern()
+        Dim vorher = Inhalt(ms)
+        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+            Oeffnen(f, antworten, ms)
+            Waehle(f, "Fahrt1", "G-123", "Messung Nr.2")
+            Assert.Equal("1234500002", f.grdMes.Rows(1).Cells(1).Value)
+            Assert.Equal(vorher(6).Split(","c)(8), f.grdMes.Rows(7).Cells(1).Value)
+            Assert.Equal(2, f.grdAbl.RowCount)
+            Eintragen(f, f.grdMes, 0, 1, "Messung B")
+            Eintragen(f, f.grdMes, 7, 1, "1001,5")
+            Assert.Equal("Messung B", f.cmbMes.Text)
+            Eintragen(f, f.grdAbl, 1, 3, "0,020")
+            f.cmdFahEdit.PerformClick()
+            Eintragen(f, f.grdFah, 4, 1, "Musterfrau")
+            f.SpeichernToolStripMenuItem.PerformClick()
+            Assert.Empty(dialoge.Texte)
+        End Using
+        Dim erwartet = vorher.Select(Function(z) z.Split(","c)).ToArray()
+        erwartet(1)(5) = "Musterfrau"
+        erwartet(6)(2) = """Messung B"""
+        erwartet(6)(8) = "1001.5"
+        erwartet(8)(4) = "0.020"
+        Assert.Equal(erwartet.Select(Function(z) String.Join(",", z)), Inhalt(ms))
+    End Sub
+
+    <Fact>
+    Public Sub E3_FahrtMessungUndAblesungLoeschen()
+        Dim vorher = Inhalt(ms).ToList()
+        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+            Oeffnen(f, antworten, ms)
+            Waehle(f, "Fahrt2")
+            f.MessfahrtLöschenToolStripMenuItem.PerformClick()
+            Assert.Equal({"Fahrt1"}, f.cmbFah.Items.Cast(Of String))
+            Waehle(f, "Fahrt1", "G-123", "Messung Nr.7")
+            f.cmdMesDel.PerformClick()
+            Waehle(f, "Fahrt1", "G-123", "Messung Nr.2")
+            Waehle(f, "Fahrt1", "G-123", "Messung Nr.1")
+            f.grdAbl.CurrentCell = f.grdAbl.Rows(1).Cells(0)
+            f.AblesungLöschenToolStripMenuItem.PerformClick()
+            f.cmdSave.PerformClick()
+        End Using
+        ' Run 2 from its [F] on, measurement 7 with its readings and reading 2 of measurement 1 are gone.
+        Dim nr7 = vorher.FindIndex(Function(z) z.Contains("""Messung Nr.7"""))
+        Dim erwartet = vorher.Take(vorher.FindIndex(Function(z) z.StartsWith("[F],Fahrt2"))).ToList()
+        Do
+            erwartet.RemoveAt(nr7)
+        Loop While nr7 < erwartet.Count AndAlso erwartet(nr7).StartsWith("[A]")
+        erwartet.RemoveAt(5)
+        Assert.Equal(erwartet, Inhalt(ms))
+    End Sub
+
+    <Fact>
+    Public Sub E3_OeffnenMeldetFehlerhafteZeilen()
+        Dim kaputt = Path.Combine(ordner, "kaputt.ms")
+        File.WriteAllLines(kaputt, Inhalt(ms).Select(Function(z) If(z.StartsWith("[G]"), "[G],LCR,G-123", z)))
+        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+            Oeffnen(f, antworten, kaputt)
+            Dim meldungen = Inhalt(kaputt).Select(Function(z, i) If(z.StartsWith("[G]"), vbNewLine & "Zeile: " & (i + 1) & ". Formatfehler. Es werden 4 Elemente erwartet", ""))
+            Assert.Equal({"Fehlerliste:" & vbNewLine & String.Concat(meldungen)}, dialoge.Texte)
+            Assert.Empty(f.cmbFah.Items)
+        End Using
+    End Sub
+
+    ''' <summary>A copy of the program folder's tide stand-ins, so each test writes its own files.</summary>
+    Private Function Programmkopie() As String
+        Dim ziel = Path.Combine(ordner, "programm")
+        For Each datei In Directory.GetFiles(Programmordner, "*", SearchOption.AllDirectories)
+            Dim name = datei.Substring(Programmordner.Length + 1)
+            If name.StartsWith("et34-x-v80-gnusim") OrElse {"etgtab.exe", "etcpot.uft"}.Contains(name) Then
+                Directory.CreateDirectory(Path.GetDirectoryName(Path.Combine(ziel, name)))
+                File.Copy(datei, Path.Combine(ziel, name))
+            End If
+        Next
+        Return ziel
+    End Function
+
+    Private Function Reduziert(f As FrmMain) As Double()
+        Return Enumerable.Range(0, f.grdAbl.RowCount).Select(Function(i) Double.Parse(CStr(f.grdAbl.Rows(i).Cells(4).Value), Globalization.CultureInfo.InvariantCulture)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub E4_MessungTestenMitGezeitenNachEtgtabUndEterna()
+        Starten(Programmkopie())
+        File.WriteAllText(ini, "[Optionen]" & vbLf & "Gezeitenreduktion=1" & vbLf & "Gezeitenberechnung=ETGTAB" & vbLf)
+        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+            Oeffnen(f, antworten, ms)
+            Waehle(f, "Fahrt1", "G-123", "Messung Nr.3")
+            antworten.Dateien.Enqueue(ps)
+            antworten.Dateien.Enqueue(gs)
+            f.MessungTestenToolStripMenuItem.PerformClick()
+            Dim etgtab = Reduziert(f)
+            Assert.Equal({"Punktdatendatei lesen...", "Herstellereichdatei lesen..."}, antworten.Titel.Skip(1))
+
+            ' Point and calibration files are read once; the tide method comes from the options.
+            Optionen.optGezeitenETERNA.Checked = True
+            f.cmdMesTest.PerformClick()
+            Dim eterna = Reduziert(f)
+            Optionen.chkGezeitenreduktion.Checked = False
+            f.cmdMesTest.PerformClick()
+            Dim ohne = Reduziert(f)
+            Assert.Equal(3, antworten.Titel.Count)
+            Assert.Empty(dialoge.Texte)
+
+            ' 3445.340 + 0.010 on the table 3400 -> 3400.000 with factor 1.0001, air pressure and
+            ' height corrections; the earth tide adds a few tenths of a mGal at most.
+            Assert.Equal(2, ohne.Length)
+            Assert.InRange(ohne(0), 3445.0, 3446.0)
+            For i = 0 To 1
+                Assert.InRange(Math.Abs(etgtab(i) - ohne(i)), 0.002, 0.3)
+                Assert.InRange(eterna(i) - etgtab(i), -0.002, 0.002)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub E5_MessfahrtdriftZeichnenUndInDateiSpeichern()
+        Dim bild = Path.Combine(ordner, "drift.bmp")
+        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+            Oeffnen(f, antworten, ms)
+            Waehle(f, "Fahrt1", "G-123")
+            antworten.Dateien.Enqueue(gs)
+            antworten.Eingaben.Enqueue("G-123")
+            f.cmdFahDrift.PerformClick()
+            Dialoge.Abarbeiten()
+            Assert.True(Drift.Visible)
+            Assert.Equal("GalileoED - Messfahrtdrift", Drift.Text)
+            antworten.Dateien.Enqueue(bild)
+            Drift.mKontextDatei.PerformClick()
+            Assert.Empty(dialoge.Texte)
+        End Using
+        Assert.True(BlauePunkte(bild) > 100)
+    End Sub
+
+    <Fact>
+    Public Sub E5_GravimeterdriftZweierGeraete()
+        ' Run 1 measured with two gravimeters in the same order of stations.
+        Dim zeilen = Inhalt(ms).TakeWhile(Function(z) Not z.StartsWith("[F],Fahrt2")).ToList()
+        zeilen(1) = "[F],Fahrt1,15.03.2021,-1,0,Mustermann,2"
+        zeilen.AddRange(zeilen.Skip(2).Select(Function(z) If(z.StartsWith("[G]"), "[G],LCR,G-124,1", z.Replace(",462,", ",472,"))).ToList())
+        File.WriteAllLines(ms, zeilen)
+        File.AppendAllLines(gs, File.ReadAllLines(gs).Skip(1).Select(Function(z) z.Replace("G-123", "G-124")))
+        Dim bild = Path.Combine(ordner, "drift.bmp")
+        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+            Oeffnen(f, antworten, ms)
+            Waehle(f, "Fahrt1", "G-123")
+            antworten.Dateien.Enqueue(ps)
+            antworten.Dateien.Enqueue(gs)
+            antworten.Eingaben.Enqueue("G-123")
+            antworten.Eingaben.Enqueue("G-124")
+            f.GravimeterdriftToolStripMenuItem.PerformClick()
+            Dialoge.Abarbeiten()
+            Assert.Equal("GalileoED - Gravimeterdrift", Drift.Text)
+            antworten.Dateien.Enqueue(bild)
+            Drift.mKontextDatei.PerformClick()
+            Assert.Empty(dialoge.Texte)
+        End Using
+        Assert.True(BlauePunkte(bild) > 100)
+    End Sub
+
+    <Fact>
+    Public Sub E5_GravimeterdriftBrauchtZweiGeraete()
+        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+            Oeffnen(f, antworten, ms)
+            Waehle(f, "Fahrt1", "G-123")
+            f.cmdGmsDrift.PerformClick()
+            Assert.Equal({"In der aktuelle Messfahrt wurde nur mit einem Gravimeter gemessen. Eine Auswertung ist nicht möglich. Abbruch."}, dialoge.Texte)
+            Assert.False(Drift.Visible)
+        End Using
+    End Sub
+
+    Private Function BlauePunkte(datei As String) As Integer
+        Using b As New Bitmap(datei)
+            Return (From x In Enumerable.Range(0, b.Width) From y In Enumerable.Range(0, b.Height)
+                    Where b.GetPixel(x, y).ToArgb() = Color.Blue.ToArgb()).Count()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub E6_OptionenWerdenGespeichertUndBeimStartGelesen()
+        Dim programm = Programmkopie()
+        Dim steuerdatei = Path.Combine(programm, "et34-x-v80-gnusim", "et34-ana-v80-gnusim", "projects", "Auswertung", "PRED", "600", "etm", "Auswertung-PRED-600-etm.INI")
+        File.Delete(steuerdatei)
+        ' A text editor that sets the station height in the file it gets.
+        Dim editor = Path.Combine(ordner, "editor.sh")
+        File.WriteAllText(editor, "#!/bin/sh" & vbLf & "sed -i 's/^STATELEVAT=.*/STATELEVAT= 12.5/' ""$1""" & vbLf)
+        Process.Start("chmod", "+x " & editor).WaitForExit()
+        Starten(programm)
+        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+            antworten.Formulare.Enqueue(Sub(o)
+                                             Dim optionen = CType(o, GalileoED.FrmOptionen)
+                                             optionen.txtFreiluftgradiente.Text = "-0,3000"
+                                             optionen.txtLuftdruckfaktor.Text = "0,4"
+                                             optionen.chkGezeitenreduktion.Checked = True
+                                             optionen.optGezeitenETERNA.Checked = True
+                                             optionen.cmdEternaEinstellungWiederherstellen.PerformClick()
+                                             optionen.txtExeTextdateien.Text = editor
+                                             optionen.cmdEternaEinstelungen.PerformClick()
+                                             optionen.cmdSave.PerformClick()
+                                             optionen.cmdClose.PerformClick()
+                                         End Sub)
+            f.OptionenToolStripMenuItem1.PerformClick()
+            Assert.Equal({"Standardeinstellungen hergestellt"}, dialoge.Texte)
+        End Using
+        ' Written by the dialog, edited in the editor, its prediction keys set again by the dialog.
+        Dim steuerung = File.ReadAllLines(steuerdatei)
+        Assert.Contains("STATELEVAT= 12.5", steuerung)
+        Assert.Contains("SAMPLERATE= 600", steuerung)
+        Optionen.Dispose()
+
+        ' At the next start the options come back, and the evaluation finds the control file.
+        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+            Assert.Equal("-0,3000", Optionen.txtFreiluftgradiente.Text)
+            Assert.Equal("0,4", Optionen.txtLuftdruckfaktor.Text)
+            Assert.True(Optionen.chkGezeitenreduktion.Checked)
+            Assert.True(Optionen.optGezeitenETERNA.Checked)
+            Oeffnen(f, antworten, ms)
+            Waehle(f, "Fahrt1", "G-123", "Messung Nr.1")
+            antworten.Dateien.Enqueue(ps)
+            antworten.Dateien.Enqueue(gs)
+            f.cmdMesTest.PerformClick()
+            Assert.Empty(dialoge.Texte)
+            Assert.InRange(Reduziert(f)(0), 3456.0, 3457.0)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub E7_Cg5ImportStartetDenUmsetzerUndWartet()
+        ' The converter of the program folder opens its window and the program waits; the test
+        ' closes the converter after a while. One that cannot start ends at once by itself.
+        Dim offenGeschlossen As Boolean = False
+        Dim ich = CStr(Process.GetCurrentProcess().Id)
+        Dim schliessen As New Threading.Thread(
+            Sub()
+                For versuch = 1 To 100
+                    For Each p In Process.GetProcesses()
+                        Try
+                            If File.ReadAllText("/proc/" & p.Id & "/stat").Split(" "c)(3) = ich AndAlso
+                               File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains("cg5.exe") Then
+                                Threading.Thread.Sleep(3000)
+                                offenGeschlossen = Not p.HasExited
+                                If offenGeschlossen Then p.Kill()
+                                Return
+                            End If
+                        Catch ex As IOException
+                        End Try
+                    Next
+                    Threading.Thread.Sleep(200)
+                Next
+            End Sub)
+        schliessen.Start()
+        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+            f.ImportCG5.PerformClick()
+            Assert.False(schliessen.IsAlive)
+        End Using
+        Assert.True(offenGeschlossen)
+    End Sub
+
+    <Fact>
+    Public Sub E8_Cg6ImportErzeugtMessdateiDieSichOeffnenLaesst()
+        Dim ziel = Path.Combine(ordner, "cg6_beispiel.ms")
+        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+            f.ImportCG6.PerformClick()
+            Dim import = GalileoED.My.MyProject.Forms.frmImport
+            Assert.True(import.Visible)
+            import.diaOpen.InitialDirectory = ordner
+            antworten.Dateien.Enqueue(Path.Combine(ordner, "cg6_beispiel.txt"))
+            import.cmdQuelle.PerformClick()
+            Assert.Equal(ziel, import.txtZiel.Text)
+            import.cmdStart.PerformClick()
+            import.cmdSchliessen.PerformClick()
+            Assert.Equal({"Datenumsetzung beendet. Zieldatei erstellt."}, dialoge.Texte)
+
+            Oeffnen(f, antworten, ziel)
+            Assert.Equal({"Datenumsetzung beendet. Zieldatei erstellt."}, dialoge.Texte)
+            Waehle(f, "21.05.2021_234", "234", "Messung Nr.2")
+            Assert.Equal({"Messung Nr.1", "Messung Nr.2", "Messung Nr.3"}, f.cmbMes.Items.Cast(Of String))
+            Assert.Equal("0000100002", f.grdMes.Rows(1).Cells(1).Value)
+            Assert.Equal(3, f.grdAbl.RowCount)
+        End Using
+        Assert.Equal({"[5]",
+                      "[F],21.05.2021_234,21.05.2021,0,0,MUELLER,1",
+                      "[G],SCT,234,1",
+                      "[M],0,""Messung Nr.1"",1,0000100001,,,,,0.215,,1,0.012,3876",
+                      "[A],07:15:10,3876,185,0",
+                      "[A],07:16:20,3876,186,0",
+                      "[A],07:17:30,3876,186,0",
+                      "[M],0,""Messung Nr.2"",1,0000100002,,,,,0.198,,1,0.014,3912",
+                      "[A],07:45:00,3912,402,0",
+                      "[A],07:46:10,3912,403,0",
+                      "[A],07:47:20,3912,403,0",
+                      "[M],0,""Messung Nr.3"",1,0000100001,,,,,0.220,,1,0.012,3876",
+                      "[A],08:20:05,3876,192,0",
+                      "[A],08:21:15,3876,193,0",
+                      "[A],08:22:25,3876,192,0"}, Inhalt(ziel))
+    End Sub
+
+    <Fact>
+    Public Sub E8_Cg6ImportErgaenztVorhandeneDatei()
+        Dim vorher = Inhalt(ms)
+        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+            f.ImportCG6.PerformClick()
+            Dim import = GalileoED.My.MyProject.Forms.frmImport
+            import.txtQuelle.Text = Path.Combine(ordner, "cg6_beispiel.txt")
+            import.txtZiel.Text = ms
+            import.cmdStart.PerformClick()
+            import.Close()
+            Assert.Equal({"Datenumsetzung beendet. Zieldatei ergänzt."}, dialoge.Texte)
+        End Using
+        Dim zeilen = Inhalt(ms)
+        Assert.Equal(vorher, zeilen.Take(vorher.Length))
+        Assert.Equal(14, zeilen.Length - vorher.Length)
+        Assert.Equal("[F],21.05.2021_234,21.05.2021,0,0,MUELLER,1", zeilen(vorher.Length))
+    End Sub
+
+    <Fact>
+    Public Sub E9_InfoUndTestknopf()
+        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+            Dim info As String = Nothing
+            antworten.Formulare.Enqueue(Sub(o)
+                                             info = o.GetType().Name
+                                             o.Close()
+                                         End Sub)
+            f.InfoToolStripMenuItem.PerformClick()
+            Assert.Equal("FrmInfo", info)
+
+            Oeffnen(f, antworten, ms)
+            Waehle(f, "Fahrt2", "G-123", "Messung Nr.3")
+            f.cmdTest.Visible = True
+            f.cmdTest.PerformClick()
+            Assert.StartsWith("=> Fahrt2 -> G-123 -> Messung Nr.3", f.Text)
+        End Using
+    End Sub
+End Class
