@@ -31,7 +31,6 @@ Public Class Dialoge
         For Each f As Form In Application.OpenForms.Cast(Of Form).Union(Weitere).ToList()
             If Not f.Visible OrElse Not f.Modal OrElse erledigt.Contains(f) Then Continue For
             Dim name = f.GetType().Name
-
             If name = "MessageBoxForm" Then
                 Texte.Add(CStr(f.GetType().GetField("msgbox_text", Privat).GetValue(f)))
                 If Antworten.Count > 0 Then
@@ -54,7 +53,6 @@ Public Class Dialoge
             ElseIf Bei.ContainsKey(name) Then
                 erledigt.Add(f)
                 AddHandler f.FormClosed, Sub() erledigt.Remove(f)
-
                 Try
                     Bei(name)(f)
                 Catch ex As Exception

@@ -1728,7 +1728,7 @@ Partial Public Class frmMain
                             ' Diff. is printed only in a constrained adjustment and only for
                             ' points whose h_schwere is 1. Otherwise nine blanks hold the column.
                             If objPkt.h_schwere = 1 Then
-                                If (Math.Abs(objPkt.ergebnis) - objPkt.schwere) < 1000 Then
+                                If Math.Abs(objPkt.ergebnis - objPkt.schwere) < 1000 Then
                                     tStr = tStr & Format(objPkt.ergebnis - objPkt.schwere, "0.0000").PadLeft(9)
                                 Else
                                     tStr = tStr & "   ******"

@@ -174,7 +174,7 @@ Partial Public Class frmMain
                 Dim x0 As Integer = 0, x1 As String
                 Dim Felder(20) As String
                 ' kf is the unknown at which SWELOE failed. The ranges are 1..n for a point,
-                ' n+1..n+m1 for a level, n+m1+m2 for the scale factor, and above that for drift.
+                ' n+1..n+m1 for a level, n+m1+m2 for the scale factor (if any), and above that for drift.
                 ' Each range is mapped back to a logged observation.
                 If kf <= n Then
                     x0 = kf
@@ -192,7 +192,7 @@ Partial Public Class frmMain
                         If Felder(2) = CStr(x0) Then Fehler = "Niveauberechnung fehlgeschlagen bei Messung " & Felder(ERG_UNBDRIFT) & "  " & Felder(ERG_UNBSCHWERE)
                     Next
                 End If
-                If kf = (n + m1 + m2) Then Fehler = "Maßstansberechnung fehlgeschlagen."
+                If m2 > 0 And kf = (n + m1 + m2) Then Fehler = "Maßstansberechnung fehlgeschlagen."
                 If kf > (n + m1 + m2) Then
                     x0 = kf - n - m1 - m2
                     ' The search runs backwards and stops at the first hit, so the latest trip
@@ -317,8 +317,8 @@ Partial Public Class frmMain
                     Else
                         If NP.mf <> 0 Then
                             ' Example: summepvv 0.0004 and summered 1 give 0.02. With mf 0.01 and
-                            ' M0 0.02, the ratio mf / M0 is 0.5, so mfl is 0.04.
-                            NP.mfl = Math.Sqrt(NP.summepvv / NP.summered) / (NP.mf / M0) 'Mittlerer Lagefehler
+                            ' M0 0.02, the ratio mf / M0 is 0.5, so mfl is 0.01.
+                            NP.mfl = Math.Sqrt(NP.summepvv / NP.summered) * (NP.mf / M0) 'Mittlerer Lagefehler
                         End If
                     End If
                 End If
@@ -446,13 +446,13 @@ Partial Public Class frmMain
                 MsgBox("Punktliste """ & FrmOptionen.txtAfisdatei.Text & """ wurde erstellt.", MsgBoxStyle.Information, "Punktliste erstellen")
             Else
                 For i = 1 To colFehler.Count
-                    x = colFehler.Item(i).ToString
+                    x &= colFehler.Item(i).ToString & vbNewLine
                 Next i
                 MsgBox(x, MsgBoxStyle.Information, "Punktliste erstellen")
             End If
         Else
             For i = 1 To colFehler.Count
-                x = colFehler.Item(i).ToString
+                x &= colFehler.Item(i).ToString & vbNewLine
             Next i
             MsgBox(x, MsgBoxStyle.Information, "Punktliste erstellen")
         End If

@@ -117,7 +117,7 @@ Partial Public Class frmMain
                                             ' A reading time of 0 counts as missing.
                                             If GravMessung.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(FahrtApNr).colAblesungen(j).UhrzeitDez = 0 Then
                                                 hDatentest = 1518
-                                                Fehlerpunkt = "Punkt: " & GravMessung.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(FahrtApNr).indexP & ", Datum: " & GravMessung.colFah(FahrtNr).datum & ", Gravimeter: " & GravMessung.colFah(FahrtNr).colGeräte(GeräteNr).bezeichnung & ", Ablesung: " & j + 1 & " Keine Zeit angegeben"
+                                                Fehlerpunkt = "Punkt: " & GravMessung.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(FahrtApNr).indexP & ", Datum: " & GravMessung.colFah(FahrtNr).datum & ", Gravimeter: " & GravMessung.colFah(FahrtNr).colGeräte(GeräteNr).bezeichnung & ", Ablesung: " & j & " Keine Zeit angegeben"
                                                 DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
                                             End If
                                         End With
