@@ -43,14 +43,14 @@ Public Class frmAnschlusspunkt
         dgvPunktdaten.Columns.Add("Gradient", "Freiluftgradiente")
         dgvPunktdaten.Columns.Add("hoehendifferenz", "Hoehendifferenz")
         dgvPunktdaten.Columns.Add("Name", "Name")
-        ' Thirteen values, one per column.
-        Dim rowData(12) As String
+        ' Thirteen values, one per column; the AP cell gets a Boolean, which Mono's check box shows.
+        Dim rowData(12) As Object
         For Each grpunkt As clsGravPunkt In clsGravPunte.colGravPunkte
             rowData(0) = grpunkt.pkz
             If grpunkt.ap = "1" Then
-                rowData(1) = "True"
+                rowData(1) = True
             Else
-                rowData(1) = "False"
+                rowData(1) = False
             End If
             rowData(2) = grpunkt.pst
             rowData(3) = grpunkt.lst
@@ -87,6 +87,8 @@ Public Class frmAnschlusspunkt
             rowData(12) = grpunkt.name
             dgvPunktdaten.Rows.Add(rowData)
         Next
+        ' Joined only now: Mono's grid raises CellValueChanged while the rows above are added.
+        AddHandler dgvPunktdaten.CellValueChanged, AddressOf dgvPunktdaten_CellValueChanged
     End Sub
 
     Private Sub btAbbrechen_Click(sender As Object, e As EventArgs) Handles btAbbrechen.Click
@@ -122,7 +124,7 @@ Public Class frmAnschlusspunkt
     ''' <summary>
     ''' Rewrites every point from every row, not just the edited cell.
     ''' </summary>
-    Private Sub dgvPunktdaten_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgvPunktdaten.CellValueChanged
+    Private Sub dgvPunktdaten_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs)
         Dim i As Integer = 0
         For Each grpunkt As clsGravPunkt In gravPunkt.colGravPunkte
             grpunkt.pkz = dgvPunktdaten.Rows(i).Cells(0).Value

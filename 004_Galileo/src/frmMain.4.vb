@@ -262,7 +262,7 @@ Partial Public Class frmMain
             End If
         Else
             If System.IO.File.Exists(FrmOptionen.txtExeMessdatendatei.Text) Then
-                Process.Start("""" & FrmOptionen.txtExeMessdatendatei.Text & """", _
+                Process.Start(FrmOptionen.txtExeMessdatendatei.Text, _
                 "" & """" & txtMessdatendatei.Text & """" & "")
             Else
                 Call DateiImEditorÖffnen(txtMessdatendatei.Text)

@@ -138,7 +138,7 @@ Public Class frmUebersichtskarte
             For Each fahrt As clsGravFahrt In _gravDatei.colFah
                 Dim fahrtBis As clsGravFahrtUebergabe = New clsGravFahrtUebergabe
                 fahrtBis.bezeichnung = fahrt.bezeichnung
-                fahrtBis.datum = fahrt.bezeichnung
+                fahrtBis.datum = fahrt.datum
 
                 gravDateiÜ.fahrten.Add(fahrtBis)
 
@@ -202,7 +202,7 @@ Public Class frmUebersichtskarte
             ChDir(IO.Path.GetDirectoryName(Application.ExecutablePath))
             Dim p As String = IO.Path.GetDirectoryName(Application.ExecutablePath)
 
-            p = p & "\GalileoUeb\GalileoUeb.exe"
+            p = IO.Path.Combine(p, "GalileoUeb", "GalileoUeb.exe")
             If File.Exists(p) Then
                 ' Does not wait for the viewer, which keeps running after this form closes.
                 Call Process.Start(p, filename)

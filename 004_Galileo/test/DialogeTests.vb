@@ -1,0 +1,62 @@
+''' <summary>Jobs G8 and G10 through Galileo's own forms.</summary>
+Public Class DialogeTests
+
+    <Fact>
+    Public Sub G8_AnschlusspunkteSpeichernSchreibtPunktdateiAbbrechenNicht()
+        Using u As New Umgebung
+            u.Einlesen()
+            u.Dialoge.Bei("frmAnschlusspunkt") =
+                Sub(f)
+                    Dim dlg = CType(f, Global.Galileo.frmAnschlusspunkt)
+                    Assert.Equal(4, dlg.dgvPunktdaten.Rows.Count)
+                    Assert.Equal({True, True, False, False}, dlg.dgvPunktdaten.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("ApColumn").FormattedValue))
+                    dlg.dgvPunktdaten.Rows(1).Cells("ApColumn").Value = False
+                    dlg.dgvPunktdaten.Rows(2).Cells("ApColumn").Value = True
+                    dlg.dgvPunktdaten.Rows(3).Cells("Name").Value = "Kirchturm"
+                    dlg.btSpeichern.PerformClick()
+                End Sub
+            u.Haupt.Anschlusspunkte.PerformClick()
+            Assert.Empty(u.Dialoge.Texte)
+            Dim zeilen = File.ReadAllLines(u.Datei("beispiel.ps"))
+            Assert.Equal("1234500002,0,100,000,50.94000,6.98000,100,61.5,100,981118.024,-0.3086,,Punkt 2", zeilen(1))
+            Assert.StartsWith("1234500003,1,", zeilen(2))
+            Assert.EndsWith(",Kirchturm", zeilen(3))
+            Assert.Equal("Dateien einlesen!", u.Haupt.cmdDateienEinlesen.Text)
+
+            u.Einlesen()
+            Dim vorher = File.ReadAllText(u.Datei("beispiel.ps"))
+            u.Dialoge.Bei("frmAnschlusspunkt") =
+                Sub(f)
+                    Dim dlg = CType(f, Global.Galileo.frmAnschlusspunkt)
+                    dlg.dgvPunktdaten.Rows(0).Cells("ApColumn").Value = False
+                    dlg.btAbbrechen.PerformClick()
+                End Sub
+            u.Haupt.Anschlusspunkte.PerformClick()
+            Assert.Empty(u.Dialoge.Texte)
+            Assert.Equal(vorher, File.ReadAllText(u.Datei("beispiel.ps")))
+            Assert.Equal("Dateien sind eingeladen!", u.Haupt.cmdDateienEinlesen.Text)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Under the test runner Galileo's exe folder is the runner's, which holds no GalileoED.exe, so
+    ''' the measurement file takes the text viewer branch as well.
+    ''' </summary>
+    <Fact>
+    Public Sub G10_DateienOhneGalileoEDImTextbetrachter()
+        Using u As New Umgebung
+            u.Einlesen()
+            u.Haupt.ToolStripButton4.PerformClick()
+            u.Haupt.ToolStripButton5.PerformClick()
+            u.Haupt.ToolStripButton6.PerformClick()
+            u.Haupt.ToolStripButton11.PerformClick()
+            Dim geoeffnet As String() = {}
+            For i = 1 To 20
+                geoeffnet = u.Geoeffnet.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+                If geoeffnet.Length >= 4 Then Exit For
+            Next
+            Assert.Empty(u.Dialoge.Texte)
+            Assert.Equal({"beispiel.gs", "beispiel.ms", "beispiel.ps", "ergebnis.txt"}.Select(Function(d) u.Datei(d)), geoeffnet.OrderBy(Function(d) d))
+        End Using
+    End Sub
+End Class
