@@ -531,6 +531,9 @@ Korr_Feedb_Ende:
                 If Not System.IO.File.Exists(pfadAblage & "\etgtab.exe") Then
                     System.IO.File.Copy(pfad & "\etgtab.exe", pfadAblage & "\etgtab.exe")
                 End If
+                If Not System.IO.File.Exists(pfadAblage & "\etgtab.inp") Then
+                    System.IO.File.Copy(pfad & "\etgtab.inp", pfadAblage & "\etgtab.inp")
+                End If
                 If Not System.IO.File.Exists(pfadAblage & "\libgcc_s_dw2-1.dll") Then
                     System.IO.File.Copy(pfad & "\libgcc_s_dw2-1.dll", pfadAblage & "\libgcc_s_dw2-1.dll")
                 End If
@@ -612,8 +615,6 @@ Korr_Feedb_Ende:
                                 ByVal gFaktor As Double) _
         As Integer
 
-        ' ChDir is what lets the bare "ETGTAB.exe" below be found: with UseShellExecute False,
-        ' WorkingDirectory is not searched for the executable.
         ChDir(pfad)
 
         'input-file etgtab.inp
@@ -725,7 +726,7 @@ Korr_Feedb_Ende:
         ' Only a Win32Exception is caught. WaitForExit has no timeout, so the calling thread
         ' blocks until ETGTAB ends.
         Try
-            Dim fenstername As String = "ETGTAB.exe"
+            Dim fenstername As String = pfad & "\etgtab.exe"
             objProzess.StartInfo.FileName = fenstername
             objProzess.StartInfo.UseShellExecute = False
             'Startverzeichnis + (wird bei ETGTAB benötigt)

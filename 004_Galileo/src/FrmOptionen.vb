@@ -71,7 +71,7 @@ Public Class FrmOptionen
         txtWMSDienst.Text = Ini.Read("Optionen", "WMS-Dienst", "https://www.wms.nrw.de/geobasis/wms_nw_dtk", "")
         txtExeEtgtab.Text = Ini.Read("Optionen", "ETGTAB Ablageort", "ETGTAB.exe", "")
         txtExeETERNA.Text = Ini.Read("Optionen", "ETERNA Ablageort", "x64_et34-ana-v80-gnusim.exe", "")
-        txtExeETERNADateien.Text = Ini.Read("Optionen", "ETERNA-Dateien Ablageort", "\projects\Auswertung\PRED\600\etm\Auswertung-PRED-600-etm.INI", "")
+        txtExeETERNADateien.Text = Ini.Read("Optionen", "ETERNA-Dateien Ablageort", "", "")
 
         ' ToUpper makes the stored value case-insensitive. Any value other than ETERNA, ETGTAB or
         ' DLL leaves the current radio selection unchanged.
@@ -222,7 +222,7 @@ Public Class FrmOptionen
         txtGrafikRand.Text = "20"
         txtExeEtgtab.Text = "ETGTAB.exe"
         txtExeETERNA.Text = "x64_et34-ana-v80-gnusim.exe"
-        txtExeETERNADateien.Text = "\projects\Auswertung\PRED\600\etm\Auswertung-PRED-600-etm.INI"
+        txtExeETERNADateien.Text = ""
         ChkUpdateprüfung.Checked = True
         optMitGeraetedatei.Checked = True
         ChkETGTABkompatibilitaet.Checked = False
@@ -438,7 +438,7 @@ Public Class FrmOptionen
     ''' <summary>
     ''' Returns the full path of the ETERNA control file and creates folders on the way. If the free
     ''' file location is off or its text box is empty, it uses the fixed
-    ''' "projects\Auswertung\PRED\600\etm" tree under the ETERNA folder.
+    ''' "et34-ana-v80-gnusim\projects\Auswertung\PRED\600\etm" tree under the ETERNA folder.
     ''' </summary>
     Private Function EternaDateiVerzeichnisWaehlen() As String
         Dim pfad As String = txtExeETERNA.Text
@@ -477,10 +477,10 @@ Public Class FrmOptionen
         Else
             ' StreamWriter cannot create a file in a missing folder, so the default tree is
             ' created first.
-            If Not IO.Directory.Exists(pfad & "\projects\Auswertung\PRED\600\etm") Then
-                Directory.CreateDirectory(pfad & "\projects\Auswertung\PRED\600\etm")
+            If Not IO.Directory.Exists(pfad & "\et34-ana-v80-gnusim\projects\Auswertung\PRED\600\etm") Then
+                Directory.CreateDirectory(pfad & "\et34-ana-v80-gnusim\projects\Auswertung\PRED\600\etm")
             End If
-            completePfad = pfad & "\projects\Auswertung\PRED\600\etm\Auswertung-PRED-600-etm.INI"
+            completePfad = pfad & "\et34-ana-v80-gnusim\projects\Auswertung\PRED\600\etm\Auswertung-PRED-600-etm.INI"
         End If
         Return completePfad
     End Function

@@ -1,0 +1,98 @@
+Imports System.Runtime.InteropServices
+Imports System.Text.RegularExpressions
+
+''' <summary>
+''' Job G5: the evaluation's tide correction by each of the three methods of the options. Galileo
+''' runs as if started from a copy of the program folder (the tide programs are looked for beside
+''' Galileo.exe, i.e. in Application.ExecutablePath's folder): Mono's mono_runtime_set_main_args
+''' sets the argument 0 that ExecutablePath returns. The copy lacks the ETERNA control file, and
+''' every test writes its own tide files.
+''' </summary>
+Public Class GezeitenTests
+    Implements IDisposable
+
+    <DllImport("__Internal")>
+    Private Shared Function mono_runtime_set_main_args(argc As Integer, argv As String()) As Integer
+    End Function
+
+    Private ReadOnly argumente As String() = Environment.GetCommandLineArgs()
+    Private ReadOnly arbeitsordner As String = Environment.CurrentDirectory
+
+    Private Function Starte(einstellungen As String) As Umgebung
+        Dim u As New Umgebung(einstellungen)
+        Dim quelle = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(GezeitenTests).Assembly.Location), "..", "..", "..", "..", "out"))
+        For Each name In Directory.GetFiles(quelle, "*", SearchOption.AllDirectories).Select(Function(d) d.Substring(quelle.Length)).Where(Function(d) Not d.Contains("projects"))
+            Dim ziel = u.Datei("programm" & name)
+            Directory.CreateDirectory(Path.GetDirectoryName(ziel))
+            File.Copy(quelle & name, ziel)
+        Next
+        mono_runtime_set_main_args(1, {u.Datei("programm/Galileo.exe")})
+        u.Einlesen()
+        Return u
+    End Function
+
+    ''' <summary>Evaluates with tide correction on: the report's "Gez." column, one value per reading.</summary>
+    Private Shared Function Gezeiten(u As Umgebung) As Double()
+        File.Delete(u.Datei("ergebnis.txt"))
+        u.Haupt.chkKorrGezeiten.Checked = True
+        u.Haupt.AuswertungToolStripMenuItem.PerformClick()
+        Return Regex.Matches(File.ReadAllText(u.Datei("ergebnis.txt")), "^\d\d\.\d\d\.\d{4} +\d\d:\d\d:\d\d +\d+ +\d+ +-?\d+,\d{4} +(-?\d+,\d{4}) ", RegexOptions.Multiline).
+            Cast(Of Match)().Select(Function(m) CDbl(m.Groups(1).Value)).ToArray()
+    End Function
+
+    ''' <summary>The same evaluation by Gezeiten.dll agrees within a few µGal.</summary>
+    Private Shared Sub WieDll(u As Umgebung, gez As Double())
+        u.Optionen.optGezeitenDll.Checked = True
+        Dim dll = Gezeiten(u)
+        Assert.Equal(dll.Length, gez.Length)
+        For i = 0 To gez.Length - 1
+            Assert.InRange(gez(i) - dll(i), -0.003, 0.003)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub G5_GezeitenDllJeAblesezeit()
+        Using u = Starte("Gezeitenberechnung=DLL")
+            Dim gez = Gezeiten(u)
+            Assert.Empty(u.Dialoge.Texte)
+            Assert.Equal(26, gez.Length)
+            Assert.All(gez, Sub(g) Assert.InRange(g, -0.3, 0.3))
+            Assert.InRange(gez.Max() - gez.Min(), 0.02, 0.3)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub G5_GezeitenEtgtabMitKopieInsTemp()
+        ' The program's own copy folder, removed so that this run copies the files anew.
+        Dim ablage = Path.Combine(Path.GetTempPath(), "ETGTAB")
+        If Directory.Exists(ablage) Then Directory.Delete(ablage, True)
+        Using u = Starte("Gezeitenberechnung=ETGTAB" & vbLf & "ETGTAB Kopieren=True")
+            Dim gez = Gezeiten(u)
+            Assert.Empty(u.Dialoge.Texte)
+            WieDll(u, gez)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub G5_GezeitenEternaNachStandardeinstellungen()
+        Using u = Starte("")
+            ' Clicked after the helper's timer tick, so that it answers the message box.
+            u.Dialoge.Bei("FrmOptionen") = Sub(f) f.BeginInvoke(Sub()
+                                                                     Dim o = CType(f, Global.Galileo.FrmOptionen)
+                                                                     Assert.True(o.optGezeitenETERNA.Checked)
+                                                                     o.cmdEternaEinstellungWiederherstellen.PerformClick()
+                                                                     o.cmdOK.PerformClick()
+                                                                 End Sub)
+            u.Haupt.mExtrasOptionen.PerformClick()
+            Dim gez = Gezeiten(u)
+            Assert.Equal({"Standardeinstellungen hergestellt"}, u.Dialoge.Texte)
+            Assert.True(File.Exists(u.Datei("programm/et34-x-v80-gnusim/et34-ana-v80-gnusim/projects/Auswertung/PRED/600/etm/Auswertung-PRED-600-etm.prd")))
+            WieDll(u, gez)
+        End Using
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        mono_runtime_set_main_args(argumente.Length, argumente)
+        Environment.CurrentDirectory = arbeitsordner
+    End Sub
+End Class
