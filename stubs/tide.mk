@@ -1,5 +1,5 @@
-# Earth-tide stand-ins (tide.c): Gezeiten.dll as libgezeiten.so, the ETGTAB program (checked as
-# etgtab.exe, started as ETGTAB.exe) and the ETERNA program with the files its caller checks for.
+# Earth-tide stand-ins (tide.c): Gezeiten.dll as libgezeiten.so, the ETGTAB program (as etgtab.exe
+# and as ETGTAB.exe, the option's default name) and the ETERNA program with the files its caller checks for.
 # Data files are only created when missing, so what the programs' callers wrote there stays.
 TIDE_ET = $(OUT)/et34-x-v80-gnusim
 TIDE_ANA = $(TIDE_ET)/et34-ana-v80-gnusim
