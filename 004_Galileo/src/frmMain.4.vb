@@ -27,6 +27,8 @@ Partial Public Class frmMain
         End If
         ' Fills the recent-files menu items once the form is visible.
         Call RecentRead()
+        ' Lays the fields out again for the size the form has after font scaling.
+        FrmGalileo_Resize(Me, e)
     End Sub
 
 #Region "Fenstergrösse anpassen"
