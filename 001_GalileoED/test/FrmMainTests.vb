@@ -43,7 +43,7 @@ Public Class FrmMainTests
         End Get
     End Property
 
-    Private Function Starte(antworten As Antworten) As FrmMain
+    Private Function Starte() As FrmMain
         Dim f As New FrmMain
         ' Mono's file dialog hangs when the last folder it used is gone; a folder given avoids that.
         f.diaOpen.InitialDirectory = ordner
@@ -53,8 +53,8 @@ Public Class FrmMainTests
         Return f
     End Function
 
-    Private Sub Oeffnen(f As FrmMain, antworten As Antworten, datei As String)
-        antworten.Dateien.Enqueue(datei)
+    Private Sub Oeffnen(f As FrmMain, dialoge As Dialoge, datei As String)
+        dialoge.Dateinamen.Enqueue(datei)
         f.cmdRead.PerformClick()
     End Sub
 
@@ -82,7 +82,7 @@ Public Class FrmMainTests
     <Fact>
     Public Sub E1_StartOeffnetDieDateiDerKommandozeile()
         Starten(Programmordner, ms)
-        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+        Using dialoge As New Dialoge, f = Starte()
             Assert.Empty(dialoge.Texte)
             Assert.StartsWith("GalileoED  (", f.Text)
             Assert.Equal(New Size(855, 385), f.ClientSize)
@@ -95,10 +95,10 @@ Public Class FrmMainTests
     <Fact>
     Public Sub E2_OeffnenUndSpeichernAlsBehaltenDenInhalt()
         Dim kopie = Path.Combine(ordner, "kopie.ms")
-        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
-            Oeffnen(f, antworten, ms)
+        Using dialoge As New Dialoge, f = Starte()
+            Oeffnen(f, dialoge, ms)
             Assert.Equal({"Fahrt1", "Fahrt2"}, f.cmbFah.Items.Cast(Of String))
-            antworten.Dateien.Enqueue(kopie)
+            dialoge.Dateinamen.Enqueue(kopie)
             f.SpeichernAlsToolStripMenuItem.PerformClick()
             Assert.Empty(dialoge.Texte)
         End Using
@@ -107,11 +107,11 @@ Public Class FrmMainTests
 
     <Fact>
     Public Sub E2_WeiterStelltLetzteDateiUndAuswahlWiederHer()
-        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
-            Oeffnen(f, antworten, ms)
+        Using dialoge As New Dialoge, f = Starte()
+            Oeffnen(f, dialoge, ms)
             Waehle(f, "Fahrt2", "G-123", "Messung Nr.4")
         End Using
-        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+        Using dialoge As New Dialoge, f = Starte()
             f.WeiterToolStripMenuItem.PerformClick()
             Assert.Equal("Fahrt2", f.cmbFah.Text)
             Assert.Equal("Messung Nr.4", f.cmbMes.Text)
@@ -124,8 +124,8 @@ Public Class FrmMainTests
     <Fact>
     Public Sub E2_BeendenFragtUndSpeichert()
         Dim vorher = Inhalt(ms)
-        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
-            Oeffnen(f, antworten, ms)
+        Using dialoge As New Dialoge, f = Starte()
+            Oeffnen(f, dialoge, ms)
             Waehle(f, "Fahrt1", "G-123", "Messung Nr.2")
             f.cmdAblAdd.PerformClick()
             dialoge.Antworten.Enqueue(DialogResult.Yes)
@@ -143,12 +143,12 @@ Public Class FrmMainTests
     <Fact>
     Public Sub E2_E3_NeuMitFahrtGeraetMessungUndAblesung()
         Dim neu = Path.Combine(ordner, "neu.ms")
-        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
-            antworten.Dateien.Enqueue(neu)
+        Using dialoge As New Dialoge, f = Starte()
+            dialoge.Dateinamen.Enqueue(neu)
             f.cmdNeu.PerformClick()
-            antworten.Eingaben.Enqueue("Fahrt3")
+            dialoge.Eingaben.Enqueue("Fahrt3")
             f.MessfahrtHinzufügenToolStripMenuItem.PerformClick()
-            antworten.Eingaben.Enqueue("G-200")
+            dialoge.Eingaben.Enqueue("G-200")
             f.cmdGmsAdd.PerformClick()
             f.MessungHinzufügenToolStripMenuItem.PerformClick()
             Assert.Equal("Messung Nr.1", f.cmbMes.Text)
@@ -170,8 +170,8 @@ Public Class FrmMainTests
         Assert.Equal("[A],09:15:00,0,512,0", zeilen(4))
 
         ' The new file opens again.
-        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
-            Oeffnen(f, antworten, neu)
+        Using dialoge As New Dialoge, f = Starte()
+            Oeffnen(f, dialoge, neu)
             Assert.Empty(dialoge.Texte)
             Assert.Equal({"Fahrt3"}, f.cmbFah.Items.Cast(Of String))
         End Using
@@ -180,8 +180,8 @@ Public Class FrmMainTests
     <Fact>
     Public Sub E3_WerteBearbeitenUndSpeichern()
         Dim vorher = Inhalt(ms)
-        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
-            Oeffnen(f, antworten, ms)
+        Using dialoge As New Dialoge, f = Starte()
+            Oeffnen(f, dialoge, ms)
             Waehle(f, "Fahrt1", "G-123", "Messung Nr.2")
             Assert.Equal("1234500002", f.grdMes.Rows(1).Cells(1).Value)
             Assert.Equal(vorher(6).Split(","c)(8), f.grdMes.Rows(7).Cells(1).Value)
@@ -206,8 +206,8 @@ Public Class FrmMainTests
     <Fact>
     Public Sub E3_FahrtMessungUndAblesungLoeschen()
         Dim vorher = Inhalt(ms).ToList()
-        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
-            Oeffnen(f, antworten, ms)
+        Using dialoge As New Dialoge, f = Starte()
+            Oeffnen(f, dialoge, ms)
             Waehle(f, "Fahrt2")
             f.MessfahrtLöschenToolStripMenuItem.PerformClick()
             Assert.Equal({"Fahrt1"}, f.cmbFah.Items.Cast(Of String))
@@ -233,8 +233,8 @@ Public Class FrmMainTests
     Public Sub E3_OeffnenMeldetFehlerhafteZeilen()
         Dim kaputt = Path.Combine(ordner, "kaputt.ms")
         File.WriteAllLines(kaputt, Inhalt(ms).Select(Function(z) If(z.StartsWith("[G]"), "[G],LCR,G-123", z)))
-        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
-            Oeffnen(f, antworten, kaputt)
+        Using dialoge As New Dialoge, f = Starte()
+            Oeffnen(f, dialoge, kaputt)
             Dim meldungen = Inhalt(kaputt).Select(Function(z, i) If(z.StartsWith("[G]"), vbNewLine & "Zeile: " & (i + 1) & ". Formatfehler. Es werden 4 Elemente erwartet", ""))
             Assert.Equal({"Fehlerliste:" & vbNewLine & String.Concat(meldungen)}, dialoge.Texte)
             Assert.Empty(f.cmbFah.Items)
@@ -262,14 +262,14 @@ Public Class FrmMainTests
     Public Sub E4_MessungTestenMitGezeitenNachEtgtabUndEterna()
         Starten(Programmkopie())
         File.WriteAllText(ini, "[Optionen]" & vbLf & "Gezeitenreduktion=1" & vbLf & "Gezeitenberechnung=ETGTAB" & vbLf)
-        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
-            Oeffnen(f, antworten, ms)
+        Using dialoge As New Dialoge, f = Starte()
+            Oeffnen(f, dialoge, ms)
             Waehle(f, "Fahrt1", "G-123", "Messung Nr.3")
-            antworten.Dateien.Enqueue(ps)
-            antworten.Dateien.Enqueue(gs)
+            dialoge.Dateinamen.Enqueue(ps)
+            dialoge.Dateinamen.Enqueue(gs)
             f.MessungTestenToolStripMenuItem.PerformClick()
             Dim etgtab = Reduziert(f)
-            Assert.Equal({"Punktdatendatei lesen...", "Herstellereichdatei lesen..."}, antworten.Titel.Skip(1))
+            Assert.Equal({"Punktdatendatei lesen...", "Herstellereichdatei lesen..."}, dialoge.Titel.Skip(1))
 
             ' Point and calibration files are read once; the tide method comes from the options.
             Optionen.optGezeitenETERNA.Checked = True
@@ -278,7 +278,7 @@ Public Class FrmMainTests
             Optionen.chkGezeitenreduktion.Checked = False
             f.cmdMesTest.PerformClick()
             Dim ohne = Reduziert(f)
-            Assert.Equal(3, antworten.Titel.Count)
+            Assert.Equal(3, dialoge.Titel.Count)
             Assert.Empty(dialoge.Texte)
 
             ' 3445.340 + 0.010 on the table 3400 -> 3400.000 with factor 1.0001, air pressure and
@@ -295,16 +295,16 @@ Public Class FrmMainTests
     <Fact>
     Public Sub E5_MessfahrtdriftZeichnenUndInDateiSpeichern()
         Dim bild = Path.Combine(ordner, "drift.bmp")
-        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
-            Oeffnen(f, antworten, ms)
+        Using dialoge As New Dialoge, f = Starte()
+            Oeffnen(f, dialoge, ms)
             Waehle(f, "Fahrt1", "G-123")
-            antworten.Dateien.Enqueue(gs)
-            antworten.Eingaben.Enqueue("G-123")
+            dialoge.Dateinamen.Enqueue(gs)
+            dialoge.Eingaben.Enqueue("G-123")
             f.cmdFahDrift.PerformClick()
             Dialoge.Abarbeiten()
             Assert.True(Drift.Visible)
             Assert.Equal("GalileoED - Messfahrtdrift", Drift.Text)
-            antworten.Dateien.Enqueue(bild)
+            dialoge.Dateinamen.Enqueue(bild)
             Drift.mKontextDatei.PerformClick()
             Assert.Empty(dialoge.Texte)
         End Using
@@ -320,17 +320,17 @@ Public Class FrmMainTests
         File.WriteAllLines(ms, zeilen)
         File.AppendAllLines(gs, File.ReadAllLines(gs).Skip(1).Select(Function(z) z.Replace("G-123", "G-124")))
         Dim bild = Path.Combine(ordner, "drift.bmp")
-        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
-            Oeffnen(f, antworten, ms)
+        Using dialoge As New Dialoge, f = Starte()
+            Oeffnen(f, dialoge, ms)
             Waehle(f, "Fahrt1", "G-123")
-            antworten.Dateien.Enqueue(ps)
-            antworten.Dateien.Enqueue(gs)
-            antworten.Eingaben.Enqueue("G-123")
-            antworten.Eingaben.Enqueue("G-124")
+            dialoge.Dateinamen.Enqueue(ps)
+            dialoge.Dateinamen.Enqueue(gs)
+            dialoge.Eingaben.Enqueue("G-123")
+            dialoge.Eingaben.Enqueue("G-124")
             f.GravimeterdriftToolStripMenuItem.PerformClick()
             Dialoge.Abarbeiten()
             Assert.Equal("GalileoED - Gravimeterdrift", Drift.Text)
-            antworten.Dateien.Enqueue(bild)
+            dialoge.Dateinamen.Enqueue(bild)
             Drift.mKontextDatei.PerformClick()
             Assert.Empty(dialoge.Texte)
         End Using
@@ -339,8 +339,8 @@ Public Class FrmMainTests
 
     <Fact>
     Public Sub E5_GravimeterdriftBrauchtZweiGeraete()
-        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
-            Oeffnen(f, antworten, ms)
+        Using dialoge As New Dialoge, f = Starte()
+            Oeffnen(f, dialoge, ms)
             Waehle(f, "Fahrt1", "G-123")
             f.cmdGmsDrift.PerformClick()
             Assert.Equal({"In der aktuelle Messfahrt wurde nur mit einem Gravimeter gemessen. Eine Auswertung ist nicht möglich. Abbruch."}, dialoge.Texte)
@@ -365,8 +365,8 @@ Public Class FrmMainTests
         File.WriteAllText(editor, "#!/bin/sh" & vbLf & "sed -i 's/^STATELEVAT=.*/STATELEVAT= 12.5/' ""$1""" & vbLf)
         Process.Start("chmod", "+x " & editor).WaitForExit()
         Starten(programm)
-        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
-            antworten.Formulare.Enqueue(Sub(o)
+        Using dialoge As New Dialoge, f = Starte()
+            dialoge.Bei("FrmOptionen") = Sub(o)
                                              Dim optionen = CType(o, GalileoED.FrmOptionen)
                                              optionen.txtFreiluftgradiente.Text = "-0,3000"
                                              optionen.txtLuftdruckfaktor.Text = "0,4"
@@ -377,7 +377,7 @@ Public Class FrmMainTests
                                              optionen.cmdEternaEinstelungen.PerformClick()
                                              optionen.cmdSave.PerformClick()
                                              optionen.cmdClose.PerformClick()
-                                         End Sub)
+                                         End Sub
             f.OptionenToolStripMenuItem1.PerformClick()
             Assert.Equal({"Standardeinstellungen hergestellt"}, dialoge.Texte)
         End Using
@@ -388,15 +388,15 @@ Public Class FrmMainTests
         Optionen.Dispose()
 
         ' At the next start the options come back, and the evaluation finds the control file.
-        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+        Using dialoge As New Dialoge, f = Starte()
             Assert.Equal("-0,3000", Optionen.txtFreiluftgradiente.Text)
             Assert.Equal("0,4", Optionen.txtLuftdruckfaktor.Text)
             Assert.True(Optionen.chkGezeitenreduktion.Checked)
             Assert.True(Optionen.optGezeitenETERNA.Checked)
-            Oeffnen(f, antworten, ms)
+            Oeffnen(f, dialoge, ms)
             Waehle(f, "Fahrt1", "G-123", "Messung Nr.1")
-            antworten.Dateien.Enqueue(ps)
-            antworten.Dateien.Enqueue(gs)
+            dialoge.Dateinamen.Enqueue(ps)
+            dialoge.Dateinamen.Enqueue(gs)
             f.cmdMesTest.PerformClick()
             Assert.Empty(dialoge.Texte)
             Assert.InRange(Reduziert(f)(0), 3456.0, 3457.0)
@@ -428,7 +428,7 @@ Public Class FrmMainTests
                 Next
             End Sub)
         schliessen.Start()
-        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+        Using dialoge As New Dialoge, f = Starte()
             f.ImportCG5.PerformClick()
             Assert.False(schliessen.IsAlive)
         End Using
@@ -438,19 +438,19 @@ Public Class FrmMainTests
     <Fact>
     Public Sub E8_Cg6ImportErzeugtMessdateiDieSichOeffnenLaesst()
         Dim ziel = Path.Combine(ordner, "cg6_beispiel.ms")
-        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+        Using dialoge As New Dialoge, f = Starte()
             f.ImportCG6.PerformClick()
             Dim import = GalileoED.My.MyProject.Forms.frmImport
             Assert.True(import.Visible)
             import.diaOpen.InitialDirectory = ordner
-            antworten.Dateien.Enqueue(Path.Combine(ordner, "cg6_beispiel.txt"))
+            dialoge.Dateinamen.Enqueue(Path.Combine(ordner, "cg6_beispiel.txt"))
             import.cmdQuelle.PerformClick()
             Assert.Equal(ziel, import.txtZiel.Text)
             import.cmdStart.PerformClick()
             import.cmdSchliessen.PerformClick()
             Assert.Equal({"Datenumsetzung beendet. Zieldatei erstellt."}, dialoge.Texte)
 
-            Oeffnen(f, antworten, ziel)
+            Oeffnen(f, dialoge, ziel)
             Assert.Equal({"Datenumsetzung beendet. Zieldatei erstellt."}, dialoge.Texte)
             Waehle(f, "21.05.2021_234", "234", "Messung Nr.2")
             Assert.Equal({"Messung Nr.1", "Messung Nr.2", "Messung Nr.3"}, f.cmbMes.Items.Cast(Of String))
@@ -477,7 +477,7 @@ Public Class FrmMainTests
     <Fact>
     Public Sub E8_Cg6ImportErgaenztVorhandeneDatei()
         Dim vorher = Inhalt(ms)
-        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+        Using dialoge As New Dialoge, f = Starte()
             f.ImportCG6.PerformClick()
             Dim import = GalileoED.My.MyProject.Forms.frmImport
             import.txtQuelle.Text = Path.Combine(ordner, "cg6_beispiel.txt")
@@ -494,16 +494,16 @@ Public Class FrmMainTests
 
     <Fact>
     Public Sub E9_InfoUndTestknopf()
-        Using dialoge As New Dialoge, antworten As New Antworten, f = Starte(antworten)
+        Using dialoge As New Dialoge, f = Starte()
             Dim info As String = Nothing
-            antworten.Formulare.Enqueue(Sub(o)
+            dialoge.Bei("FrmInfo") = Sub(o)
                                              info = o.GetType().Name
                                              o.Close()
-                                         End Sub)
+                                         End Sub
             f.InfoToolStripMenuItem.PerformClick()
             Assert.Equal("FrmInfo", info)
 
-            Oeffnen(f, antworten, ms)
+            Oeffnen(f, dialoge, ms)
             Waehle(f, "Fahrt2", "G-123", "Messung Nr.3")
             f.cmdTest.Visible = True
             f.cmdTest.PerformClick()

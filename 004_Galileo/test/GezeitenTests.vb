@@ -76,13 +76,12 @@ Public Class GezeitenTests
     <Fact>
     Public Sub G5_GezeitenEternaNachStandardeinstellungen()
         Using u = Starte("")
-            ' Clicked after the helper's timer tick, so that it answers the message box.
-            u.Dialoge.Bei("FrmOptionen") = Sub(f) f.BeginInvoke(Sub()
-                                                                     Dim o = CType(f, Global.Galileo.FrmOptionen)
-                                                                     Assert.True(o.optGezeitenETERNA.Checked)
-                                                                     o.cmdEternaEinstellungWiederherstellen.PerformClick()
-                                                                     o.cmdOK.PerformClick()
-                                                                 End Sub)
+            u.Dialoge.Bei("FrmOptionen") = Sub(f)
+                                               Dim o = CType(f, Global.Galileo.FrmOptionen)
+                                               Assert.True(o.optGezeitenETERNA.Checked)
+                                               o.cmdEternaEinstellungWiederherstellen.PerformClick()
+                                               o.cmdOK.PerformClick()
+                                           End Sub
             u.Haupt.mExtrasOptionen.PerformClick()
             Dim gez = Gezeiten(u)
             Assert.Equal({"Standardeinstellungen hergestellt"}, u.Dialoge.Texte)
