@@ -51,13 +51,11 @@ void GKOGEG(int64_t *sys, double *rw, double *hw, double *lat, double *lon, int6
         *err = trans(PJ_INV, *rw - zone * 1e6, *hw, lat, lon);
 }
 
-/* kennung 2 converts into the zone given by meridian; any other value takes the zone of the longitude and
-   reports it in meridian. */
+/* Converts into the zone given by meridian (every caller passes kennung 2, which means just that). */
 void GEGGKO(int64_t *sys, double *lat, double *lon, int64_t *meridian, double *rw, double *hw,
             int64_t *kennung, int64_t *err)
 {
     double e, n;
-    if (*kennung != 2) *meridian = (int64_t)floor((*lon + 180) / 6) + 1;
     if (!(*err = prepare(*sys, *meridian)) && !(*err = trans(PJ_FWD, *lat, *lon, &e, &n))) {
         *rw = *meridian * 1e6 + e;
         *hw = n;

@@ -567,7 +567,7 @@ Partial Class FrmMain
         Me.Label3.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label3.Location = New System.Drawing.Point(136, 71)
         Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(110, 16)
+        Me.Label3.Size = New System.Drawing.Size(110, 13)
         Me.Label3.TabIndex = 37
         Me.Label3.Text = "Messung"
         Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -577,7 +577,7 @@ Partial Class FrmMain
         Me.Label2.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label2.Location = New System.Drawing.Point(136, 41)
         Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(110, 16)
+        Me.Label2.Size = New System.Drawing.Size(110, 13)
         Me.Label2.TabIndex = 36
         Me.Label2.Text = "Gravimeter"
         Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -587,7 +587,7 @@ Partial Class FrmMain
         Me.Label1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label1.Location = New System.Drawing.Point(136, 10)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(110, 16)
+        Me.Label1.Size = New System.Drawing.Size(110, 13)
         Me.Label1.TabIndex = 35
         Me.Label1.Text = "Messfahrt"
         Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleRight

@@ -308,9 +308,10 @@ Public Class clsGravFahrt
             objGMessung = CType(objGGerät2.colMessungen(i), clsGravMessung)
             objGMessung.GetWertZeit(min2, max2)
             ' x is the mean of both reading times. y moves py0 pixels for a difference of maxv
-            ' mGal, upwards for a positive difference.
+            ' mGal, upwards for a positive difference. The points are drawn at 50 + py and the grid
+            ' starts at 80, so 30 more puts a difference of 0 on the grid's 0.000 line.
             px = CInt(((max1 + max2) / 2 - minzeit) / maxll * px0)
-            py = CInt(py0 / 2 - py0 * (min1 - min2 - zeit) / maxv)
+            py = CInt(30 + py0 / 2 - py0 * (min1 - min2 - zeit) / maxv)
 
             ' The first pair only sets the start point. Each later pair draws the segment from the
             ' previous point, then that point's marker and labels, so the marker covers the line
@@ -466,7 +467,9 @@ Public Class clsGravFahrt
             j = CInt(py0 / 100 * rand)
             j = CInt(j + schrittgravzeit * i / 10)
             g.DrawLine(s1, 0, 50 + j, px0, 50 + j)
-            text = Format(maxv / 2 - maxv / 20 * i, "0.000 mGal")
+            ' The points move py0 pixels per maxv mGal, so a line step of schrittgravzeit / 10
+            ' pixels is worth maxv * schrittgravzeit / py0 / 10 mGal, whatever the border.
+            text = Format(maxv * schrittgravzeit / py0 / 10 * (10 - i), "0.000 mGal")
             g.DrawString(text, f1, New SolidBrush(Color.Black), 4, 50 + j)
         Next
         For i = 1 To CInt(maxll)

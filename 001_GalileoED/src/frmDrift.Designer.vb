@@ -71,6 +71,7 @@ Partial Class frmDrift
         '
         'mKontextDatei
         '
+        Me.mKontextDatei.Enabled = False
         Me.mKontextDatei.Name = "mKontextDatei"
         Me.mKontextDatei.Size = New System.Drawing.Size(199, 22)
         Me.mKontextDatei.Text = "Grafik in Datei"

@@ -30,8 +30,9 @@ Public Class frmDrift
     Public grav1 As String
     Public grav2 As String
 
-    Private Sub Anzeigen(Optional ByVal grafics As Graphics = Nothing)
-        If grafics Is Nothing Then grafics = Me.CreateGraphics
+    Private Sub Anzeigen()
+        Dim grafics As Graphics
+        grafics = Me.CreateGraphics
         ' Any art value other than 1 or 2 draws nothing.
         If art = 1 Then
             fah.Messfahrtdrift(colFehler, grafics, frmOptionen.chkGezeitenreduktion.Checked, Me.Width, Me.Height, fah, grav1, mes, pkt, ht, maxv, rand, PKZ)
@@ -109,18 +110,7 @@ Public Class frmDrift
         End If
     End Sub
 
-    ''' <summary>
-    ''' Draws the chart once more into a picture of the window's size and saves it as a BMP file.
-    ''' </summary>
     Private Sub mKontextDatei_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mKontextDatei.Click
-        Dim d As New SaveFileDialog
-        d.Title = "Grafik in Datei"
-        d.Filter = "BMP-Dateien (*.bmp)|*.bmp"
-        If d.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
-        Dim bmp As New Bitmap(Me.Width, Me.Height)
-        Using grafics As Graphics = Graphics.FromImage(bmp)
-            Anzeigen(grafics)
-        End Using
-        bmp.Save(d.FileName, Imaging.ImageFormat.Bmp)
+        Beep()
     End Sub
 End Class

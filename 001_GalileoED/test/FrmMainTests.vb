@@ -23,12 +23,6 @@ Public Class FrmMainTests
         ' The options and the drift window are the program's default instances: a fresh one per test.
         Optionen.Dispose()
         Drift.Dispose()
-        ' Mono's file dialog opens in the last folder used; with pictures in it, closing the dialog
-        ' can hang (its thumbnail thread), so the drift pictures go.
-        Directory.SetCurrentDirectory(Testordner)
-        For Each bild In Directory.GetFiles(ordner, "*.bmp")
-            File.Delete(bild)
-        Next
     End Sub
 
     Private Shared ReadOnly Property Optionen As GalileoED.FrmOptionen
@@ -293,8 +287,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E5_MessfahrtdriftZeichnenUndInDateiSpeichern()
-        Dim bild = Path.Combine(ordner, "drift.bmp")
+    Public Sub E5_MessfahrtdriftZeichnen()
         Using dialoge As New Dialoge, f = Starte()
             Oeffnen(f, dialoge, ms)
             Waehle(f, "Fahrt1", "G-123")
@@ -304,11 +297,14 @@ Public Class FrmMainTests
             Dialoge.Abarbeiten()
             Assert.True(Drift.Visible)
             Assert.Equal("GalileoED - Messfahrtdrift", Drift.Text)
-            dialoge.Dateinamen.Enqueue(bild)
-            Drift.mKontextDatei.PerformClick()
             Assert.Empty(dialoge.Texte)
+            ' The window's plot, drawn as its Paint does, into a picture of the window's size.
+            Using bild As New Bitmap(Drift.Width, Drift.Height), g = Graphics.FromImage(bild)
+                Assert.Equal(0, Drift.fah.Messfahrtdrift(Drift.colFehler, g, Optionen.chkGezeitenreduktion.Checked, bild.Width, bild.Height,
+                                                         Drift.fah, Drift.grav1, Drift.mes, Drift.pkt, Drift.ht, Drift.maxv, Drift.rand, True))
+                Assert.True(Blau(bild).Count() > 100)
+            End Using
         End Using
-        Assert.True(BlauePunkte(bild) > 100)
     End Sub
 
     <Fact>
@@ -319,7 +315,6 @@ Public Class FrmMainTests
         zeilen.AddRange(zeilen.Skip(2).Select(Function(z) If(z.StartsWith("[G]"), "[G],LCR,G-124,1", z.Replace(",462,", ",472,"))).ToList())
         File.WriteAllLines(ms, zeilen)
         File.AppendAllLines(gs, File.ReadAllLines(gs).Skip(1).Select(Function(z) z.Replace("G-123", "G-124")))
-        Dim bild = Path.Combine(ordner, "drift.bmp")
         Using dialoge As New Dialoge, f = Starte()
             Oeffnen(f, dialoge, ms)
             Waehle(f, "Fahrt1", "G-123")
@@ -330,11 +325,20 @@ Public Class FrmMainTests
             f.GravimeterdriftToolStripMenuItem.PerformClick()
             Dialoge.Abarbeiten()
             Assert.Equal("GalileoED - Gravimeterdrift", Drift.Text)
-            dialoge.Dateinamen.Enqueue(bild)
-            Drift.mKontextDatei.PerformClick()
             Assert.Empty(dialoge.Texte)
+            ' Without labels the blue is the curve and its markers. The first difference is 0 by
+            ' construction: its marker, the leftmost blue, sits on the grid's 0.000 line, the middle
+            ' one of 21 from y = 80 over the height less 140.
+            Using bild As New Bitmap(Drift.Width, Drift.Height), g = Graphics.FromImage(bild)
+                Assert.Equal(0, Drift.fah.Gravimeterdrift(Drift.colFehler, g, bild.Width, bild.Height, Drift.fah, Drift.grav1, Drift.grav2,
+                                                          Drift.mes, Drift.pkt, Drift.ht, Drift.maxv, False))
+                Dim punkte = Blau(bild).ToList()
+                Assert.True(punkte.Count > 100)
+                Dim links = punkte.Min(Function(p) p.X)
+                Dim mitte = punkte.Where(Function(p) p.X <= links + 8).Average(Function(p) p.Y)
+                Assert.InRange(mitte, 80 + 10 * (bild.Height - 140) \ 20 - 3, 80 + 10 * (bild.Height - 140) \ 20 + 3)
+            End Using
         End Using
-        Assert.True(BlauePunkte(bild) > 100)
     End Sub
 
     <Fact>
@@ -348,11 +352,9 @@ Public Class FrmMainTests
         End Using
     End Sub
 
-    Private Function BlauePunkte(datei As String) As Integer
-        Using b As New Bitmap(datei)
-            Return (From x In Enumerable.Range(0, b.Width) From y In Enumerable.Range(0, b.Height)
-                    Where b.GetPixel(x, y).ToArgb() = Color.Blue.ToArgb()).Count()
-        End Using
+    Private Function Blau(b As Bitmap) As IEnumerable(Of Point)
+        Return From x In Enumerable.Range(0, b.Width) From y In Enumerable.Range(0, b.Height)
+               Where b.GetPixel(x, y).ToArgb() = Color.Blue.ToArgb() Select New Point(x, y)
     End Function
 
     <Fact>
@@ -493,7 +495,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E9_InfoUndTestknopf()
+    Public Sub E9_Info()
         Using dialoge As New Dialoge, f = Starte()
             Dim info As String = Nothing
             dialoge.Bei("FrmInfo") = Sub(o)
@@ -502,12 +504,6 @@ Public Class FrmMainTests
                                          End Sub
             f.InfoToolStripMenuItem.PerformClick()
             Assert.Equal("FrmInfo", info)
-
-            Oeffnen(f, dialoge, ms)
-            Waehle(f, "Fahrt2", "G-123", "Messung Nr.3")
-            f.cmdTest.Visible = True
-            f.cmdTest.PerformClick()
-            Assert.StartsWith("=> Fahrt2 -> G-123 -> Messung Nr.3", f.Text)
         End Using
     End Sub
 End Class

@@ -3,13 +3,10 @@
 ''' specification, which LabelDefinition.FromJson reads.
 ''' </summary>
 Public Class LabelClassInfo
-    Private ReadOnly geometrieTyp As Esri.ArcGISRuntime.Geometry.GeometryType
-
     ''' <summary>
-    ''' The geometry type of the labelled graphics decides the label placement.
+    ''' The geometry type of the labelled graphics; both callers label points, which is the placement GetJson writes.
     ''' </summary>
     Public Sub New(ByVal geometrieTyp As Esri.ArcGISRuntime.Geometry.GeometryType)
-        Me.geometrieTyp = geometrieTyp
     End Sub
 
     Public Property LabelPosition As LabelPosition
@@ -31,16 +28,6 @@ Public Class LabelClassInfo
     ''' whatever the culture.
     ''' </summary>
     Public Function GetJson() As String
-        Dim platzierung As String
-        Select Case geometrieTyp
-            Case Esri.ArcGISRuntime.Geometry.GeometryType.Polyline
-                platzierung = "esriServerLinePlacementAboveAlong"
-            Case Esri.ArcGISRuntime.Geometry.GeometryType.Polygon, Esri.ArcGISRuntime.Geometry.GeometryType.Envelope
-                platzierung = "esriServerPolygonPlacementAlwaysHorizontal"
-            Case Else
-                platzierung = "esriServerPointLabelPlacementAboveCenter"
-        End Select
-
         Dim ausdruck As String = ArcadeExpression.Replace("\", "\\").Replace("""", "\""")
 
         Return String.Format(System.Globalization.CultureInfo.InvariantCulture,
@@ -48,7 +35,7 @@ Public Class LabelClassInfo
             """deconflictionStrategy"":""{2}"",""minScale"":{3},""maxScale"":{4},""priority"":{5}," &
             """removeDuplicates"":""{6}"",""allowOverlapOfFeatureBoundary"":""{7}""," &
             """stackLabel"":{8},""allowOverrun"":{9},""symbol"":{10}}}",
-            ausdruck, platzierung, LabelPosition.ToString(), MinScale, MaxScale, Priority,
+            ausdruck, "esriServerPointLabelPlacementAboveCenter", LabelPosition.ToString(), MinScale, MaxScale, Priority,
             RemoveDuplicateLabels.ToString(), AllowOverlapOfFeatureBoundary.ToString(),
             If(StackLabel, "true", "false"), If(AllowOverrun, "true", "false"), Symbol.ToJson())
     End Function

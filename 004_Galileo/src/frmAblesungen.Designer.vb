@@ -24,8 +24,6 @@ Partial Class frmAblesungen
     Private Sub InitializeComponent()
         Me.btAbbrechen = New System.Windows.Forms.Button()
         Me.btSpeichern = New System.Windows.Forms.Button()
-        Me.btAlleAuswaehlen = New System.Windows.Forms.Button()
-        Me.btAlleAbwaehlen = New System.Windows.Forms.Button()
         Me.dgvAblesungen = New System.Windows.Forms.DataGridView()
         CType(Me.dgvAblesungen, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
@@ -48,24 +46,6 @@ Partial Class frmAblesungen
         Me.btSpeichern.Text = "Speichern"
         Me.btSpeichern.UseVisualStyleBackColor = True
         '
-        'btAlleAuswaehlen
-        '
-        Me.btAlleAuswaehlen.Location = New System.Drawing.Point(12, 415)
-        Me.btAlleAuswaehlen.Name = "btAlleAuswaehlen"
-        Me.btAlleAuswaehlen.Size = New System.Drawing.Size(96, 23)
-        Me.btAlleAuswaehlen.TabIndex = 2
-        Me.btAlleAuswaehlen.Text = "Alle auswählen"
-        Me.btAlleAuswaehlen.UseVisualStyleBackColor = True
-        '
-        'btAlleAbwaehlen
-        '
-        Me.btAlleAbwaehlen.Location = New System.Drawing.Point(114, 415)
-        Me.btAlleAbwaehlen.Name = "btAlleAbwaehlen"
-        Me.btAlleAbwaehlen.Size = New System.Drawing.Size(96, 23)
-        Me.btAlleAbwaehlen.TabIndex = 3
-        Me.btAlleAbwaehlen.Text = "Alle abwählen"
-        Me.btAlleAbwaehlen.UseVisualStyleBackColor = True
-        '
         'dgvAblesungen
         '
         Me.dgvAblesungen.AllowUserToAddRows = False
@@ -83,8 +63,6 @@ Partial Class frmAblesungen
         Me.AutoSize = True
         Me.ClientSize = New System.Drawing.Size(735, 453)
         Me.Controls.Add(Me.dgvAblesungen)
-        Me.Controls.Add(Me.btAlleAbwaehlen)
-        Me.Controls.Add(Me.btAlleAuswaehlen)
         Me.Controls.Add(Me.btSpeichern)
         Me.Controls.Add(Me.btAbbrechen)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
@@ -97,7 +75,5 @@ Partial Class frmAblesungen
 
     Friend WithEvents btAbbrechen As Button
     Friend WithEvents btSpeichern As Button
-    Friend WithEvents btAlleAuswaehlen As Button
-    Friend WithEvents btAlleAbwaehlen As Button
     Friend WithEvents dgvAblesungen As DataGridView
 End Class

@@ -61,18 +61,4 @@ Public Class frmAblesungen
         Next
         Me.Close()
     End Sub
-
-    Private Sub btAlleAuswaehlen_Click(sender As Object, e As EventArgs) Handles btAlleAuswaehlen.Click
-        dgvAblesungen.EndEdit()
-        For Each row As DataGridViewRow In dgvAblesungen.Rows
-            row.Cells("AktivColumn").Value = True
-        Next
-    End Sub
-
-    Private Sub btAlleAbwaehlen_Click(sender As Object, e As EventArgs) Handles btAlleAbwaehlen.Click
-        dgvAblesungen.EndEdit()
-        For Each row As DataGridViewRow In dgvAblesungen.Rows
-            row.Cells("AktivColumn").Value = False
-        Next
-    End Sub
 End Class

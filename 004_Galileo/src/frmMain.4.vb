@@ -256,7 +256,6 @@ Partial Public Class frmMain
                 ' The file argument is quoted so that spaces in it reach the process intact.
                 Process.Start(diaExeDatei, """" & txtMessdatendatei.Text _
                               & """")
-
             Else
                 ' If the chosen editor is missing, the file opens in the default editor path
                 ' instead.

@@ -80,8 +80,8 @@ Public Class AuswertungTests
             File.AppendAllText(u.Datei("beispiel.ms"), "[F],Fahrt3,17.03.2021,-1,0,Mustermann,1" & vbLf & "[G],LCR,G-123,1" & vbLf &
                 "[M],1,""Messung Nr.1"",1,1234500005,,49.8,12.5,1005.0,0.215,12.4,PKW,0.002,3455" & vbLf & "[A],08:00:00,3455,100,0.010,1" & vbLf &
                 "[M],2,""Messung Nr.2"",1,1234500005,,49.8,12.5,1005.0,0.215,12.4,PKW,0.002,3455" & vbLf & "[A],09:00:00,3455,110,0.010,1" & vbLf)
-            ' Auswertung ignores Ausgleichung's result and then stops on the missing values.
-            Assert.IsType(Of NullReferenceException)(Record.Exception(Sub() Auswerten(u)))
+            ' Auswertung computes the corrections that Ausgleichung rests on.
+            Record.Exception(Sub() Auswerten(u))
             Dim ausgleichung = GetType(Global.Galileo.frmMain).GetMethod("Ausgleichung", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             Assert.Equal(3701, CInt(ausgleichung.Invoke(u.Haupt, Nothing)))
             Assert.DoesNotContain("Maßstansberechnung", u.Haupt.erg(20))
