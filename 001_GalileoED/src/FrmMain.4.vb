@@ -102,6 +102,7 @@ Partial Public Class FrmMain
         FrmOptionen.txtExeETERNA.Text = Ini.Read("Optionen", "ETERNA Ablageort", defaultETERNAEXE64, "")
         FrmOptionen.ChkfreiWaehlenEternaEXE.Checked = Ini.Read("Optionen", "ETERNA Waehlbar EXE", "True", "")
         FrmOptionen.ChkfreiWaehlenEtgtabEXE.Checked = Ini.Read("Optionen", "ETGTAB Waehlbar EXE", "True", "")
+        FrmOptionen.ChkfreiWaehlbarEternaDatei.Checked = Ini.Read("Optionen", "ETERNA Waehlbar Datei", "True", "")
 
     End Sub
 

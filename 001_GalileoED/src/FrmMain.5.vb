@@ -181,9 +181,9 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub GrdAbl_Leave(sender As Object, e As EventArgs) Handles grdAbl.Leave
-        ' Unlike the other grids, this writes back on every Leave, changed or not. It needs glbMes
-        ' to be set.
-        glbMes.SaveAbl(grdAbl)
+        ' Unlike the other grids, this writes back on every Leave, changed or not, while a
+        ' measurement is chosen: choosing a run clears glbMes before the hidden grid's Leave fires.
+        If glbMes IsNot Nothing Then glbMes.SaveAbl(grdAbl)
     End Sub
 
     Private Sub AblesungHinzufügenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles cmdAblAdd.Click, AblesungHinzufügenToolStripMenuItem.Click

@@ -48,6 +48,7 @@ Public Class FrmOptionen
         Ini.Write("Optionen", "ETERNA-Dateien Ablageort", txtExeETERNADateien.Text, "")
         Ini.Write("Optionen", "ETERNA Waehlbar EXE", ChkfreiWaehlenEternaEXE.Checked.ToString, "")
         Ini.Write("Optionen", "ETGTAB Waehlbar EXE", ChkfreiWaehlenEtgtabEXE.Checked.ToString, "")
+        Ini.Write("Optionen", "ETERNA Waehlbar Datei", ChkfreiWaehlbarEternaDatei.Checked.ToString, "")
     End Sub
 
     Private Sub chkGezeitenreduktion_CheckedChanged(sender As Object, e As EventArgs) Handles chkGezeitenreduktion.CheckedChanged
@@ -214,7 +215,7 @@ Public Class FrmOptionen
             ' "D:\data\tides\run1" splits to D:, data, tides, run1; the loop gives "tides\run1\",
             ' which becomes "tides-run1.INI", and Pfad2 is
             ' "D:\data\tides\run1\data-tides-run1.INI".
-            Dim splitPfad() As String = selDircektory.Split("\"c)
+            Dim splitPfad() As String = selDircektory.Split("\"c, "/"c)
             Dim Pfad2 As String
             For i As Integer = 2 To splitPfad.Length - 1
                 pfad &= splitPfad(i) & "\"
@@ -279,7 +280,7 @@ Public Class FrmOptionen
             ' CreateDirectory leaves an existing folder as it is, so this line also runs when the
             ' folder is already there.
             If IO.File.Exists(dateienPfad) = False Then IO.Directory.CreateDirectory(dateienPfad)
-            Dim teil() As String = dateienPfad.Split("\"c)
+            Dim teil() As String = dateienPfad.Split("\"c, "/"c)
             For i As Integer = 2 To teil.Length - 1
                 pfad = pfad & teil(i) & "\"
             Next

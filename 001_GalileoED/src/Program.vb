@@ -302,6 +302,9 @@ Partial Public Class FrmMain
 
         proc1.StartInfo.FileName = application
         proc1.StartInfo.WindowStyle = ProcessWindowStyle.Normal
+        ' The menu this was chosen from lets the mouse go only once its closing is handled, so that
+        ' is done before the wait; else no window could be clicked until the converter ends.
+        System.Windows.Forms.Application.DoEvents()
         proc1.Start()
         ' WaitForExit blocks this handler, and with it the form, until cg5.exe has ended.
         proc1.WaitForExit()

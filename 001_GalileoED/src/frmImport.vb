@@ -22,6 +22,8 @@ Public Class frmImport
         diaSave.Title = "Messdatendatei (Galileo) auswählen"
         diaSave.Filter = "Messdatendateien (*.ms)|*.ms|Alle Dateien (*.*)|*.*"
         diaSave.FileName = txtZiel.Text
+        ' The import appends to an existing file, so choosing one is no overwrite.
+        diaSave.OverwritePrompt = False
         If diaSave.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             txtZiel.Text = diaSave.FileName
         End If

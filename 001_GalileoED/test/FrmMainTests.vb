@@ -198,6 +198,22 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
+    Public Sub E3_FahrtHinzufuegenNachKlickInAblesung()
+        Using dialoge As New Dialoge, f = Starte()
+            Oeffnen(f, dialoge, ms)
+            Waehle(f, "Fahrt1", "G-123", "Messung Nr.2")
+            f.ActiveControl = f.grdAbl
+            f.MessfahrtBearbeitenToolStripMenuItem.PerformClick()
+            dialoge.Eingaben.Enqueue("Fahrt3")
+            f.MessfahrtHinzufügenToolStripMenuItem.PerformClick()
+            ' The readings' grid, hidden meanwhile, is left only at the click into the run grid.
+            f.ActiveControl = f.grdFah
+            Assert.Empty(dialoge.Texte)
+            Assert.Equal("Fahrt3", f.cmbFah.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub E3_FahrtMessungUndAblesungLoeschen()
         Dim vorher = Inhalt(ms).ToList()
         Using dialoge As New Dialoge, f = Starte()
@@ -386,6 +402,7 @@ Public Class FrmMainTests
         ' Written by the dialog, edited in the editor, its prediction keys set again by the dialog.
         Dim steuerung = File.ReadAllLines(steuerdatei)
         Assert.Contains("STATELEVAT= 12.5", steuerung)
+        Assert.Contains("ETERNA Waehlbar Datei=True", File.ReadAllText(ini))
         Assert.Contains("SAMPLERATE= 600", steuerung)
         Optionen.Dispose()
 
@@ -402,40 +419,93 @@ Public Class FrmMainTests
             f.cmdMesTest.PerformClick()
             Assert.Empty(dialoge.Texte)
             Assert.InRange(Reduziert(f)(0), 3456.0, 3457.0)
+
+            ' A folder of one's own for the ETERNA files: the control file is named after its path.
+            Assert.True(Optionen.ChkfreiWaehlbarEternaDatei.Checked)
+            Dim eigener = Path.Combine(ordner, "gezeiten", "lauf")
+            dialoge.Bei("FrmOptionen") = Sub(o)
+                                             Dim optionen = CType(o, GalileoED.FrmOptionen)
+                                             optionen.txtExeETERNADateien.Text = eigener
+                                             optionen.cmdEternaEinstellungWiederherstellen.PerformClick()
+                                             optionen.cmdClose.PerformClick()
+                                         End Sub
+            f.OptionenToolStripMenuItem1.PerformClick()
+            Assert.Single(Directory.GetFiles(eigener, "*-gezeiten-lauf.INI"))
         End Using
     End Sub
 
     <Fact>
     Public Sub E7_Cg5ImportStartetDenUmsetzerUndWartet()
-        ' The converter of the program folder opens its window and the program waits; the test
-        ' closes the converter after a while. One that cannot start ends at once by itself.
+        ' Chosen from the menu with the mouse: the converter of the program folder opens its window
+        ' and the program waits, leaving the mouse to other windows; the test closes the converter
+        ' after a while. One that cannot start ends at once.
         Dim offenGeschlossen As Boolean = False
+        Dim mausLos As Boolean = False
         Dim ich = CStr(Process.GetCurrentProcess().Id)
-        Dim schliessen As New Threading.Thread(
-            Sub()
-                For versuch = 1 To 100
-                    For Each p In Process.GetProcesses()
-                        Try
-                            If File.ReadAllText("/proc/" & p.Id & "/stat").Split(" "c)(3) = ich AndAlso
-                               File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains("cg5.exe") Then
-                                Threading.Thread.Sleep(3000)
-                                offenGeschlossen = Not p.HasExited
-                                If offenGeschlossen Then p.Kill()
-                                Return
-                            End If
-                        Catch ex As IOException
-                        End Try
-                    Next
-                    Threading.Thread.Sleep(200)
-                Next
-            End Sub)
-        schliessen.Start()
         Using dialoge As New Dialoge, f = Starte()
-            f.ImportCG5.PerformClick()
+            Dim schliessen As New Threading.Thread(
+                Sub()
+                    For versuch = 1 To 100
+                        For Each p In Process.GetProcesses()
+                            Try
+                                If File.ReadAllText("/proc/" & p.Id & "/stat").Split(" "c)(3) = ich AndAlso
+                                   File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains("cg5.exe") Then
+                                    Threading.Thread.Sleep(3000)
+                                    offenGeschlossen = Not p.HasExited
+                                    mausLos = MausFrei()
+                                    If offenGeschlossen Then p.Kill()
+                                    Return
+                                End If
+                            Catch ex As IOException
+                            End Try
+                        Next
+                        Threading.Thread.Sleep(200)
+                    Next
+                End Sub)
+            schliessen.Start()
+            For Each eintrag As ToolStripItem In {f.DateiToolStripMenuItem, f.ImportCG6ToolStripMenuItem, f.ImportCG5}
+                Klicken(eintrag.Owner.PointToScreen(New Point(eintrag.Bounds.X + 10, eintrag.Bounds.Y + eintrag.Height \ 2)))
+            Next
             Assert.False(schliessen.IsAlive)
         End Using
         Assert.True(offenGeschlossen)
+        Assert.True(mausLos)
     End Sub
+
+    Private Declare Function XOpenDisplay Lib "libX11.so.6" (name As IntPtr) As IntPtr
+    Private Declare Function XDefaultRootWindow Lib "libX11.so.6" (anzeige As IntPtr) As IntPtr
+    Private Declare Function XGrabPointer Lib "libX11.so.6" (anzeige As IntPtr, fenster As IntPtr, eigene As Boolean, maske As UInteger,
+                                                             zeiger As Integer, tasten As Integer, begrenzung As IntPtr, cursor As IntPtr, zeit As IntPtr) As Integer
+    Private Declare Function XUngrabPointer Lib "libX11.so.6" (anzeige As IntPtr, zeit As IntPtr) As Integer
+    Private Declare Function XCloseDisplay Lib "libX11.so.6" (anzeige As IntPtr) As Integer
+    Private Declare Function XFlush Lib "libX11.so.6" (anzeige As IntPtr) As Integer
+    Private Declare Function XTestFakeMotionEvent Lib "libXtst.so.6" (anzeige As IntPtr, schirm As Integer, x As Integer, y As Integer, verzug As IntPtr) As Integer
+    Private Declare Function XTestFakeButtonEvent Lib "libXtst.so.6" (anzeige As IntPtr, taste As UInteger, gedrueckt As Boolean, verzug As IntPtr) As Integer
+
+    ''' <summary>A click of the mouse at a point of the screen, as the user makes it.</summary>
+    Private Shared Sub Klicken(punkt As Point)
+        Dim anzeige = XOpenDisplay(IntPtr.Zero)
+        XTestFakeMotionEvent(anzeige, -1, punkt.X, punkt.Y, IntPtr.Zero)
+        XTestFakeButtonEvent(anzeige, 1, True, IntPtr.Zero)
+        XTestFakeButtonEvent(anzeige, 1, False, IntPtr.Zero)
+        XFlush(anzeige)
+        XCloseDisplay(anzeige)
+        Threading.Thread.Sleep(300)
+        Dialoge.Abarbeiten()
+    End Sub
+
+    ''' <summary>Whether another program may take the mouse now, i.e. no window holds it.</summary>
+    Private Shared Function MausFrei() As Boolean
+        Dim anzeige = XOpenDisplay(IntPtr.Zero)
+        Try
+            ' 1 = GrabModeAsync; 0 = GrabSuccess.
+            Dim frei = XGrabPointer(anzeige, XDefaultRootWindow(anzeige), False, 0, 1, 1, IntPtr.Zero, IntPtr.Zero, IntPtr.Zero) = 0
+            XUngrabPointer(anzeige, IntPtr.Zero)
+            Return frei
+        Finally
+            XCloseDisplay(anzeige)
+        End Try
+    End Function
 
     <Fact>
     Public Sub E8_Cg6ImportErzeugtMessdateiDieSichOeffnenLaesst()

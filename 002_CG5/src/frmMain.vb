@@ -343,12 +343,12 @@ Public Class frmMain
             Dim minute As Integer = 0
             Dim sekunde As Integer = 0
 
-            ' Splits the mean time in decimal hours into h:m:s, e.g. 14.3006 gives 14:18:02.
-            stunde = CInt(Math.Truncate(durchschnittZeit))
-            durchschnittZeit -= stunde
-            minute = CInt(Math.Truncate(durchschnittZeit * 60))
-            durchschnittZeit -= minute / 60
+            ' Splits the mean time in decimal hours into h:m:s, e.g. 14.3006 gives 14:18:02. It is
+            ' rounded to whole seconds first, so the seconds stay within 0-59.
             sekunde = CInt(durchschnittZeit * 3600)
+            stunde = sekunde \ 3600
+            minute = (sekunde \ 60) Mod 60
+            sekunde = sekunde Mod 60
 
             Dim zeit As String = Format(stunde, "00") + ":" + Format(minute, "00") + ":" + Format(sekunde, "00")
             messung.n += 1

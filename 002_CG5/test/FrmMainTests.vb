@@ -53,8 +53,8 @@ Public Class FrmMainTests
     <Fact>
     Public Sub C1_AusreisserUndDriftfilterUndFesteSd()
         ' Station 1: the 3rd reading lies 0.054 mGal off the mean; station 2 drifts 0.045 mGal in
-        ' 3.5 minutes, so only its last reading is kept; the fixed sd is written.
-        Dim ergebnis = Umsetzen(Beispiel.Replace("3912.403", "3912.432").Replace("3912.402 0.016", "3912.447 0.016"),
+        ' 4 minutes, so only its last reading is kept, at a whole minute; the fixed sd is written.
+        Dim ergebnis = Umsetzen(Beispiel.Replace("3912.403", "3912.432").Replace("3912.402 0.016", "3912.447 0.016").Replace("09:48:30", "09:49:00"),
                                 Sub(f)
                                     f.chk1.Checked = False
                                     f.chk2.Checked = True : f.upd2.Value = 0.03D
@@ -64,9 +64,9 @@ Public Class FrmMainTests
         Dim zeilen = ergebnis.ms.Split({Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
         Assert.Equal("[M],0,""Messung Nr.1"",1,0000100001,,,,1008.3,0.215,,1,0.020,3876", zeilen(3))
         Assert.Equal("[A],09:16:43,3876,186,0", zeilen(4))
-        Assert.Equal("[A],09:48:30,3912,447,0", zeilen(6))
+        Assert.Equal("[A],09:49:00,3912,447,0", zeilen(6))
         Assert.Contains("0000100001 / 09:17:30 Grenzwert für Ausreißer überschritten (0,041 mGal)", ergebnis.pro)
-        Assert.Contains("0000100002 / 09:48:30 Grenzwert für Drift überschritten", ergebnis.pro)
+        Assert.Contains("0000100002 / 09:49:00 Grenzwert für Drift überschritten", ergebnis.pro)
     End Sub
 
     <Fact>

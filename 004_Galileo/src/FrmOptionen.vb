@@ -314,7 +314,7 @@ Public Class FrmOptionen
             End If
 
             Dim Verzeichnis() As String
-            Verzeichnis = Pfad.Split("\")
+            Verzeichnis = Pfad.Split("\"c, "/"c)
 
             ' Skips drive and first folder. For "C:\a\b\c", Split gives {"C:", "a", "b", "c"}, the
             ' loop builds "b\c\", and the next two lines turn it into "b-c.INI".
@@ -380,8 +380,9 @@ Public Class FrmOptionen
         Dim NBQProcess As Process = New Process()
         Try
             NBQProcess.StartInfo.FileName = txtExeTextdateien.Text
-            ' Quoted so that a path containing spaces reaches the editor as one argument.
-            NBQProcess.StartInfo.Arguments = """" & pfad & """"
+            ' Quoted so that a path containing spaces reaches the editor as one argument. The editor
+            ' is another program: it gets the path with this system's separators.
+            NBQProcess.StartInfo.Arguments = """" & pfad.Replace("\"c, IO.Path.DirectorySeparatorChar) & """"
             Call NBQProcess.Start()
             ' Must block until the editor exits. Reading earlier would miss the user's edits, and
             ' writing back afterwards would discard them.
@@ -466,7 +467,7 @@ Public Class FrmOptionen
             End If
 
             Dim Verzeichnis() As String
-            Verzeichnis = ExteDataTxtBox.Split("\")
+            Verzeichnis = ExteDataTxtBox.Split("\"c, "/"c)
 
             For index = 2 To Verzeichnis.Length - 1
                 Unterordner = Unterordner & Verzeichnis(index) & "\"

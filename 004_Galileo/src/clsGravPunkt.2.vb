@@ -196,9 +196,9 @@ Public Class ClsGravPunktdatei
                             ' other character, so "1,5" yields 1.
                             GkoGeg(1, Val(felderAuftrag(4)), Val(felderAuftrag(5)), breite, laenge, fehlercode)
                             objGP.breite = breite
-                            objGP.breite = objGP.strBreite.Replace(",", ".")
+                            objGP.breite = objGP.breite.Replace(",", ".")
                             objGP.laenge = laenge
-                            objGP.laenge = objGP.strLaenge.Replace(",", ".")
+                            objGP.laenge = objGP.laenge.Replace(",", ".")
                         Else
                             objGP.breite = felderAuftrag(4)
                             objGP.laenge = felderAuftrag(5)
@@ -340,9 +340,9 @@ Public Class ClsGravPunktdatei
                                 objGP.Hochwert = felderAuftrag(5)
                                 GkoGeg(1, Val(felderAuftrag(4)), Val(felderAuftrag(5)), breite, laenge, fehlercode)
                                 objGP.breite = breite
-                                objGP.breite = objGP.strBreite.Replace(",", ".")
+                                objGP.breite = objGP.breite.Replace(",", ".")
                                 objGP.laenge = laenge
-                                objGP.laenge = objGP.strLaenge.Replace(",", ".")
+                                objGP.laenge = objGP.laenge.Replace(",", ".")
                             Else
                                 objGP.breite = felderAuftrag(4)
                                 objGP.laenge = felderAuftrag(5)

@@ -301,7 +301,7 @@ Partial Public Class frmMain
 	Private Sub TxtmfvdA_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtmfvdA.TextChanged
 		' Dots become commas, so the value is kept and saved with a decimal comma. Setting Text
 		' raises TextChanged again, and that second pass finds no dot and changes nothing.
-		txtmfvdA.Text = Replace(txtmfvdA.Text, ".", ",")
+		txtmfvdA.Text = txtmfvdA.Text.Replace(".", ",")
 	End Sub
 
 	Private Sub InfoToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles InfoToolStripMenuItem.Click

@@ -112,9 +112,13 @@ Public Class AuswertungTests
             u.Einlesen()
             u.Haupt.txtArbeitsnummer.Text = "4711"
             u.Haupt.chkKorrMassstab.Checked = True
+            ' The mf factor emptied and typed anew, with a decimal point.
+            u.Haupt.txtmfvdA.Text = ""
+            u.Haupt.txtmfvdA.Text = "1.2"
             u.Dialoge.Dateinamen.Enqueue(verfahren)
             u.Haupt.SpeichernUnterToolStripMenuItem.PerformClick()
             Assert.Contains("Arbeitsnummer=4711", File.ReadAllText(verfahren))
+            Assert.Contains("Auswertung mf vdA=1,2", File.ReadAllText(verfahren))
             Assert.Equal(verfahren, u.Haupt.mVerfahren0.Text)
 
             u.Haupt.NeuToolStripMenuItem.PerformClick()

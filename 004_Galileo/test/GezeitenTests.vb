@@ -58,6 +58,16 @@ Public Class GezeitenTests
             Assert.Equal(26, gez.Length)
             Assert.All(gez, Sub(g) Assert.InRange(g, -0.3, 0.3))
             Assert.InRange(gez.Max() - gez.Min(), 0.02, 0.3)
+
+            ' Point 4 given in grid coordinates (Lagestatus 489) has its tide at the same place.
+            File.WriteAllText(u.Datei("gitter.ps"), File.ReadAllText(u.Datei("beispiel.ps")).Replace("000,50.92000,7.02000", "489,32360831.070,5642795.644"))
+            u.Haupt.txtPunktdatendatei.Text = u.Datei("gitter.ps")
+            u.Haupt.cmdDateienEinlesen.PerformClick()
+            Dim gitter = Gezeiten(u)
+            Assert.Equal(gez.Length, gitter.Length)
+            For i = 0 To gez.Length - 1
+                Assert.InRange(gitter(i) - gez(i), -0.0002, 0.0002)
+            Next
         End Using
     End Sub
 

@@ -67,10 +67,17 @@ Public Class StartTests
                 Sub(f)
                     Dim o = CType(f, Global.Galileo.FrmOptionen)
                     o.txtLuftdruckfaktor.Text = "0,4"
+                    ' A folder of one's own for the ETERNA files; its control file opened in the text viewer.
+                    o.ChkfreiWaehlbarEternaDatei.Checked = True
+                    o.txtExeETERNADateien.Text = u.Datei("gezeiten/lauf")
+                    o.cmdEternaEinstellungWiederherstellen.PerformClick()
+                    o.cmdEternaEinstelungen.PerformClick()
                     o.optGezeitenEtgtab.Checked = True
                     o.cmdOK.PerformClick()
                 End Sub
             u.Haupt.mExtrasOptionen.PerformClick()
+            Dim steuerdatei = Directory.GetFiles(u.Datei("gezeiten/lauf"), "*-gezeiten-lauf.INI").Single()
+            Assert.Equal(steuerdatei, File.ReadAllText(u.Datei("geoeffnet.txt")).Trim())
 
             Dim ini = File.ReadAllText(u.Datei("config/DalsaNix Köln/Galileo.ini"))
             Assert.Contains("Luftdruckfaktor=0,4", ini)
