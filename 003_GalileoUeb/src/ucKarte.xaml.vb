@@ -111,9 +111,11 @@ Partial Public Class ucKarte
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(ex.Message)
         End Try
-        ' These run after the try block, whether or not loading succeeded.
-        AddPointLayer()
-        AddLineLayer()
+        ' These run after the try block, when the handover file was loaded.
+        If gravPunkte IsNot Nothing AndAlso gravDAT IsNot Nothing Then
+            AddPointLayer()
+            AddLineLayer()
+        End If
     End Sub
 
     ''' <summary>
@@ -147,9 +149,9 @@ Partial Public Class ucKarte
 
         GetEPSG(_wmsDienst, _wmsLayerID(0))
         AddEpsgToListbox(GetEPSG(_wmsDienst, _wmsLayerID(0)), lblEPSG)
-        ' The first CRS listed for the first layer becomes the target reference, and all points
+        ' The first usable CRS of the first layer becomes the target reference, and all points
         ' and runs are projected into it. Each GetEPSG call loads the capabilities document again.
-        Me.spatialRefZiel = New SpatialReference(Integer.Parse(GetEPSG(_wmsDienst, _wmsLayerID(0))(0)))
+        Me.spatialRefZiel = New SpatialReference(Integer.Parse(lblEPSG.Items.Item(0).ToString))
         startMap = New Esri.ArcGISRuntime.Mapping.Map(spatialRefZiel)
 
         PrepareMap()
@@ -240,13 +242,12 @@ Partial Public Class ucKarte
                                     ' M carries klaffung, but only for points whose ap is not "0"
                                     ' and only when artAusgl is not 0. Otherwise M is 0.0.
                                     If Punkt.ap = "0" Or artAusgl = 0 Then
-                                        ' Double.Parse uses the current culture. The point is
-                                        ' swapped for a comma, so a value like "7.5" reads as 7.5
-                                        ' only where the comma is the decimal separator. The same
+                                        ' A comma is swapped for a point and read invariantly, so
+                                        ' "7.5" and "7,5" both read as 7.5 in any culture. The same
                                         ' swap is used wherever coordinates are parsed below.
-                                        punktentwurf = MapPoint.CreateWithM(Double.Parse(Punkt.laenge.Replace(".", ",")), Double.Parse(Punkt.breite.Replace(".", ",")), Punkt.hoehe, 0.0, spatialRefStart)
+                                        punktentwurf = MapPoint.CreateWithM(Double.Parse(Punkt.laenge.Replace(",", "."), Globalization.CultureInfo.InvariantCulture), Double.Parse(Punkt.breite.Replace(",", "."), Globalization.CultureInfo.InvariantCulture), Punkt.hoehe, 0.0, spatialRefStart)
                                     Else
-                                        punktentwurf = MapPoint.CreateWithM(Double.Parse(Punkt.laenge.Replace(".", ",")), Double.Parse(Punkt.breite.Replace(".", ",")), Punkt.hoehe, Punkt.klaffung, spatialRefStart)
+                                        punktentwurf = MapPoint.CreateWithM(Double.Parse(Punkt.laenge.Replace(",", "."), Globalization.CultureInfo.InvariantCulture), Double.Parse(Punkt.breite.Replace(",", "."), Globalization.CultureInfo.InvariantCulture), Punkt.hoehe, Punkt.klaffung, spatialRefStart)
                                     End If
 
 
@@ -596,8 +597,8 @@ Partial Public Class ucKarte
                         For Each punkt As clsGravPunkt In gravPunkte.punkte
                             If messung.indexP = punkt.pkz Then
                                 punktenTdeckung = True
-                                Dim y As Double = Double.Parse(punkt.breite.Replace(".", ","))
-                                Dim x As Double = Double.Parse(punkt.laenge.Replace(".", ","))
+                                Dim y As Double = Double.Parse(punkt.breite.Replace(",", "."), Globalization.CultureInfo.InvariantCulture)
+                                Dim x As Double = Double.Parse(punkt.laenge.Replace(",", "."), Globalization.CultureInfo.InvariantCulture)
                                 If first = True Then
                                     yVorher = y
                                     xVorher = x
@@ -746,7 +747,7 @@ Partial Public Class ucKarte
 
                 ' Z is the height and M is the gravity value here. The shapefile export instead
                 ' puts klaffung, or 0, into M.
-                Dim lagePunkt As MapPoint = GeometryEngine.Project(MapPoint.CreateWithM(Double.Parse(punkt.laenge.Replace(".", ",")), Double.Parse(punkt.breite.Replace(".", ",")), punkt.hoehe, punkt.schwere, spatialRefStart), spatialRefZiel)
+                Dim lagePunkt As MapPoint = GeometryEngine.Project(MapPoint.CreateWithM(Double.Parse(punkt.laenge.Replace(",", "."), Globalization.CultureInfo.InvariantCulture), Double.Parse(punkt.breite.Replace(",", "."), Globalization.CultureInfo.InvariantCulture), punkt.hoehe, punkt.schwere, spatialRefStart), spatialRefZiel)
                 Dim roadStopGraphic As New Graphic(lagePunkt, attdictionary, simpleMarkerSymbolCross_Trieb)
                 symbolListe.Add(roadStopGraphic)
             End If
@@ -1314,13 +1315,11 @@ Partial Public Class ucKarte
             Dim xStart As Double = 0
             Dim yStart As Double = 0
             For Each punkt As clsGravPunkt In gravPunkte.punkte
-                x.Add(Double.Parse(punkt.laenge.Replace(".", ",")))
-                y.Add(Double.Parse(punkt.breite.Replace(".", ",")))
+                x.Add(Double.Parse(punkt.laenge.Replace(",", "."), Globalization.CultureInfo.InvariantCulture))
+                y.Add(Double.Parse(punkt.breite.Replace(",", "."), Globalization.CultureInfo.InvariantCulture))
 
-                ' Adding a string to a Double converts it by the current culture, like
-                ' Double.Parse above.
-                xStart = xStart + punkt.laenge.Replace(".", ",")
-                yStart = yStart + punkt.breite.Replace(".", ",")
+                xStart = xStart + x(x.Count - 1)
+                yStart = yStart + y(y.Count - 1)
 
             Next
             ' This is a plain mean of longitudes and latitudes in the source reference, with no
@@ -1336,7 +1335,7 @@ Partial Public Class ucKarte
             Dim first As Boolean = True
             ' The view is centred on the real point nearest to that mean, not on the mean itself.
             For Each punkt As clsGravPunkt In gravPunkte.punkte
-                Dim Punkt79 As MapPoint = GeometryEngine.Project(New MapPoint(punkt.laenge.Replace(".", ","), punkt.breite.Replace(".", ","), spatialRefStart), spatialRefZiel)
+                Dim Punkt79 As MapPoint = GeometryEngine.Project(New MapPoint(Double.Parse(punkt.laenge.Replace(",", "."), Globalization.CultureInfo.InvariantCulture), Double.Parse(punkt.breite.Replace(",", "."), Globalization.CultureInfo.InvariantCulture), spatialRefStart), spatialRefZiel)
                 Dim aBetrag As Double = Math.Sqrt(Math.Pow(Punkt79.X - centerPoint.X, 2) + Math.Pow(Punkt79.Y - centerPoint.Y, 2))
 
                 If first = True Then
@@ -1374,6 +1373,7 @@ Partial Public Class ucKarte
 
         Dim resetImage As RuntimeImage = Await Me.nrwMapView.ExportImageAsync()
         Try
+            Await resetImage.LoadAsync()
             If resetImage.LoadStatus = LoadStatus.Loaded Then
                 Dim sfw As New System.Windows.Forms.SaveFileDialog()
                 Dim titelImage As String = titelName.Substring(titelName.LastIndexOf("\") + 1)
@@ -1389,11 +1389,10 @@ Partial Public Class ucKarte
                     End Using
                 End If
             Else
-                ' If the exported image is not loaded, the handler starts again with a new export,
-                ' and it repeats until one loads.
-                Grafik_In_Datei_Click(sender, e)
+                System.Windows.Forms.MessageBox.Show(resetImage.LoadError.Message)
             End If
         Catch ex As Exception
+            System.Windows.Forms.MessageBox.Show(ex.Message)
         End Try
 
 
