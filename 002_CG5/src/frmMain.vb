@@ -86,7 +86,11 @@ Public Class frmMain
             Loop
             hilfsAblesungen.Add("///")
         Catch ex As Exception
-            hilfs1.Add(ex.Message)
+            ' A failed read ends the conversion, so the target file is left as it was.
+            MsgBox(ex.Message)
+            cmdStart.Enabled = True
+            cmdSchliessen.Enabled = True
+            Exit Sub
         Finally
             eingabe.Close()
             If hilfs2 IsNot Nothing Then hilfs2.Close()
@@ -124,12 +128,12 @@ Public Class frmMain
             End If
 
             If hilfsString.IndexOf("Note:") >= 0 Then
-                Dim hilfsNote = hilfsString.Substring(11, hilfsString.Length - 11)
+                Dim hilfsNote = hilfsString.PadRight(11).Substring(11)
                 Dim hilfsarray As String() = hilfsNote.Split(split_Zeichen, StringSplitOptions.RemoveEmptyEntries)
                 ' A note whose first "+" field has exactly 10 characters opens a new station and
                 ' closes the previous one. Any other note supplies pressure and marks and closes
-                ' the current station at once.
-                If hilfsarray(0).Length = 10 Then
+                ' the current station at once, and so does an empty note.
+                If hilfsarray.Count > 0 AndAlso hilfsarray(0).Length = 10 Then
                     If Not erste Then
                         MessungAdd(ablesungen, messung, protokoll, hilfs1)
                     End If

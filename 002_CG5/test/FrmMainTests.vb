@@ -78,6 +78,33 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
+    Public Sub C1_LeereNotezeileUndLesefehler()
+        ' Note lines with nothing after the note column: like any other note they close the
+        ' (here already closed) station.
+        Dim erwartet = Umsetzen(Beispiel).ms
+        File.Delete(Path.Combine(ordner, "dump.ms"))
+        Dim ergebnis = Umsetzen(Beispiel.Replace("/  Note:   1008.3" & vbLf, "/  Note:   1008.3" & vbLf & "/  Note:   " & vbLf & "/  Note:" & vbLf))
+        Assert.Equal(erwartet, ergebnis.ms)
+        Assert.Equal({"Datenumsetzung beendet. Zieldatei erstellt."}, ergebnis.meldungen)
+
+        ' The target file cannot be read (another program holds it): it keeps its content.
+        Dim ziel = Path.Combine(ordner, "dump.ms")
+        Using dialoge As New Dialoge, f As New frmMain
+            f.Show()
+            Dialoge.Abarbeiten()
+            f.txtCG5.Text = Path.Combine(ordner, "dump.txt")
+            f.txtGalileo.Text = ziel
+            Using New FileStream(ziel, FileMode.Open, FileAccess.Read, FileShare.Write)
+                f.cmdStart.PerformClick()
+            End Using
+            Assert.Equal(erwartet, File.ReadAllText(ziel))
+            Assert.Single(dialoge.Texte)
+            Assert.Contains("dump.ms", dialoge.Texte(0))
+            Assert.True(f.cmdStart.Enabled And f.cmdSchliessen.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub C2_EingabenWerdenBeimNaechstenStartWiederhergestellt()
         Umsetzen(Beispiel, Sub(f)
                                f.chk2.Checked = True : f.upd2.Value = 0.025D

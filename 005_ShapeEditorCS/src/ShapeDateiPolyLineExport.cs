@@ -124,7 +124,6 @@ namespace ShapeEditor_CS
                 // Writing starts one byte before the end so the template's 0x1A end marker is
                 // overwritten.
                 fs3.Seek(-1, SeekOrigin.End);
-                attrLen[attrLen.Length - 1] = attrLen[attrLen.Length - 1] + 1; // 1 Byte for recordTyp (deletion)
                 ShapeExportTools.WriteDbfRecord(dbfWriter, inhalt.Attribute, attrName, attrLen, isNum);
 
                 dbfWriter.Write((byte)26); // EOF-Marker

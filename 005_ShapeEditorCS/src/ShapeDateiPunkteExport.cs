@@ -96,9 +96,6 @@ namespace ShapeEditor_CS
                 // marker.
                 fs3.Seek(-1, SeekOrigin.End);
 
-                // The first field is one byte wider so the record's leading deletion flag is
-                // counted.
-                attrLen[0] = attrLen[0] + 1; // 1 Byte for recordTyp (deletion)
                 ShapeExportTools.WriteDbfRecord(dbfWriter, inhalt.Attribute, attrName, attrLen, isNum);
 
                 dbfWriter.Write((byte)26); // EOF-Marker

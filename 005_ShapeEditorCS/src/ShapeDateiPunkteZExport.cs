@@ -98,9 +98,6 @@ namespace ShapeEditor_CS
                 dbfWriter.Write(anzahlRecords + goingToAdd);
                 fs3.Seek(-1, SeekOrigin.End);
 
-                // Field 4 is widened by one byte for the deletion flag, so this template needs at
-                // least five fields.
-                attrLen[4] = attrLen[4] + 1; // 1 Byte for recordTyp (deletion)
                 ShapeExportTools.WriteDbfRecord(dbfWriter, inhalt.Attribute, attrName, attrLen, isNum);
 
                 dbfWriter.Write((byte)26); // EOF-Marker

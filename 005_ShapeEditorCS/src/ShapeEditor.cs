@@ -364,8 +364,8 @@ namespace ShapeEditor_CS
         }
 
         /// <summary>
-        /// Writes every row back to back, with each value padded to its field width: numbers are
-        /// right-aligned and text is left-aligned.
+        /// Writes every row back to back, with each value padded or cut to its field width: numbers
+        /// are right-aligned and text is left-aligned.
         /// </summary>
         private static void WriteDbfRecord(BinaryWriter writer, List<List<string>> attributWerte, List<int> attributLaenge, List<bool> isnumeric)
         {
@@ -380,13 +380,12 @@ namespace ShapeEditor_CS
                     // the same field order as the lists.
                     if (isnumeric[i])
                     {
-                        // Padding never shortens a value, so a value longer than its width pushes
-                        // the following fields out of place.
-                        writer.Write(Encoding.ASCII.GetBytes(attributWerte[p][i].ToString().PadLeft(attributLaenge[i], ' ')));
+                        // A value longer than its width is cut, so the following fields stay in place.
+                        writer.Write(Encoding.ASCII.GetBytes(attributWerte[p][i].ToString().PadLeft(attributLaenge[i], ' ').Substring(0, attributLaenge[i])));
                     }
                     else
                     {
-                        writer.Write(Encoding.ASCII.GetBytes(attributWerte[p][i].ToString().PadRight(attributLaenge[i], ' ')));
+                        writer.Write(Encoding.ASCII.GetBytes(attributWerte[p][i].ToString().PadRight(attributLaenge[i], ' ').Substring(0, attributLaenge[i])));
                     }
                 }
 

@@ -149,45 +149,46 @@ namespace ShapeEditor_CS
 
         public static void WriteDbfRecord(BinaryWriter writer, ShapeAttribute attribute)
         {
-            // 32 is the space character, the not-deleted flag that starts every dBASE record.
-            writer.Write((byte)32);
             for (int i = 0; i < attribute.AttributWerte.Count; i++)
             {
+                // 32 is the space character, the not-deleted flag that starts every dBASE record.
+                writer.Write((byte)32);
                 for (int j = 0; j < attribute.AttributWerte[i].Count; j++)
                 {
                     // Numbers are right-aligned and text is left-aligned to the field width. A
-                    // value longer than the width is written unshortened and shifts every
-                    // following field.
+                    // value longer than the width is cut, so the following fields stay in place.
                     if (attribute.IsNumeric[j])
                     {
-                        writer.Write(Encoding.ASCII.GetBytes(attribute.AttributWerte[i][j].ToString().PadLeft(attribute.AttributLaenge[j], ' ')));
+                        writer.Write(Encoding.ASCII.GetBytes(attribute.AttributWerte[i][j].ToString().PadLeft(attribute.AttributLaenge[j], ' ').Substring(0, attribute.AttributLaenge[j])));
                     }
                     else
                     {
-                        writer.Write(Encoding.ASCII.GetBytes(attribute.AttributWerte[i][j].ToString().PadRight(attribute.AttributLaenge[j], ' ')));
+                        writer.Write(Encoding.ASCII.GetBytes(attribute.AttributWerte[i][j].ToString().PadRight(attribute.AttributLaenge[j], ' ').Substring(0, attribute.AttributLaenge[j])));
                     }
                 }
             }
         }
         /// <summary>
         /// Field layout comes from the arrays rather than from the attribute, so they must have the
-        /// same order and count as the columns in AttributWerte.
+        /// same order and count as the columns in AttributWerte. Each row starts with the
+        /// not-deleted flag, and a value longer than its width is cut.
         /// </summary>
         public static void WriteDbfRecord(BinaryWriter writer, ShapeAttribute attribute, string[] attributNamen, int[] attributLaenge, bool[] attributIsNumeric)
         {
-            writer.Write((byte)32);
             for (int i = 0; i < attribute.AttributWerte.Count; i++)
             {
+                writer.Write((byte)32);
                 for (int j = 0; j < attribute.AttributWerte[i].Count; j++)
                 {
                     if (attributIsNumeric[j])
                     {
                         double tryNum = 0;
 
-                        // Text that does not parse becomes 0. The value is always written with
-                        // four decimals and a dot, for example "3.5" becomes "3.5000".
-                        double.TryParse(attribute.AttributWerte[i][j], out tryNum);
-                        writer.Write(Encoding.ASCII.GetBytes(tryNum.ToString("F4", System.Globalization.CultureInfo.InvariantCulture).PadLeft(attributLaenge[j], ' ')));
+                        // Text that does not parse becomes 0. A decimal comma or dot is read in any
+                        // culture, and the value is always written with four decimals and a dot,
+                        // for example "3.5" or "3,5" becomes "3.5000".
+                        double.TryParse(attribute.AttributWerte[i][j].Replace(",", "."), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, out tryNum);
+                        writer.Write(Encoding.ASCII.GetBytes(tryNum.ToString("F4", System.Globalization.CultureInfo.InvariantCulture).PadLeft(attributLaenge[j], ' ').Substring(0, attributLaenge[j])));
 
                     }
                     else
@@ -205,7 +206,7 @@ namespace ShapeEditor_CS
                         else
                         {
 
-                            writer.Write(Encoding.ASCII.GetBytes(attribute.AttributWerte[i][j].ToString().PadRight(attributLaenge[j], ' ')));
+                            writer.Write(Encoding.ASCII.GetBytes(attribute.AttributWerte[i][j].ToString().PadRight(attributLaenge[j], ' ').Substring(0, attributLaenge[j])));
                         }
                     }
                 }

@@ -137,6 +137,38 @@ namespace ShapeEditor_CS.Tests
         }
 
         [Fact]
+        public void S1_S3_Dbf_lange_Werte_und_Dezimalpunkt()
+        {
+            // A name longer than its field is cut to the field width; the following rows stay in place.
+            string lang = new string('K', 45) + new string('X', 15);
+            var punkte = new List<ShapePunkt> { new ShapePunkt(356789.123, 5643210.456, 101.5, 0.0), new ShapePunkt(357001.5, 5644000.25, 98.25, 0.0) };
+            var zeilen = new List<List<string>> { new List<string> { lang }, new List<string> { "Turm" } };
+            string pfad = Path.Combine(ordner, "lang");
+            new ShapeDateiPunkteExport(new ShapeDateiInhalt(pfad, punkte, new ShapeAttribute(zeilen), 25832)).ErstelleShapeDatei();
+            new ShapeEditor(pfad + "2", new List<string> { "Name" }, new List<int> { 50 }, new List<bool> { false },
+                punkte.Select(p => p.Rechtswert).ToList(), punkte.Select(p => p.Hochwert).ToList(), zeilen);
+            foreach (Feature[] f in new[] { Lies(pfad), Lies(pfad + "2") })
+            {
+                Assert.Equal(lang.Substring(0, 50), f[0].Attributes["Name"]);
+                Assert.Equal("Turm", f[1].Attributes["Name"]);
+            }
+
+            // Gravity as text with a decimal dot (as read back from a dBASE file) keeps its value, and
+            // a name longer than its 40 characters leaves the time and date of the next row in place.
+            var zeilenZ = new List<List<string>>
+            {
+                new List<string> { "1234500001", lang, "981123.457", "08:00:00", "15.03.2021" },
+                new List<string> { "1234500002", "Schule", "981100,125", "08:45:00", "16.03.2021" },
+            };
+            new ShapeDateiPunkteZExport(new ShapeDateiInhalt(pfad + "Z", punkte, new ShapeAttribute(zeilenZ), 25832)).ErstelleShapeDatei();
+            Feature[] z = Lies(pfad + "Z");
+            Assert.Equal(lang.Substring(0, 40), z[0].Attributes["Name"]);
+            Assert.Equal(981123.457, Convert.ToDouble(z[0].Attributes["Schwere"]));
+            Assert.Equal(new object[] { "1234500002", "Schule", 981100.125, "08:45:00", new DateTime(2021, 3, 16) },
+                new[] { "PKZ", "Name", "Schwere", "Uhrzeit", "Datum" }.Select(n => n == "Schwere" ? Convert.ToDouble(z[1].Attributes[n]) : z[1].Attributes[n]));
+        }
+
+        [Fact]
         public void S4_Prj_fuer_EPSG_25832()
         {
             string pfad = Path.Combine(ordner, "lage");
