@@ -519,7 +519,8 @@ Korr_Feedb_Ende:
             ' GezeitenEXE writes etgtab.inp and reads etgtab.out in the folder it gets, so this
             ' option runs ETGTAB from a copy under the user temp folder. Files already present
             ' there are kept, not refreshed from pfad. File.Copy throws when a source file is
-            ' missing, and that is not caught here.
+            ' missing, and that is not caught here; etgtab.inp alone may be missing, as
+            ' GezeitenEXE writes it anew.
             If FrmOptionen.ChkAblageETGTABdaten.Checked Then
                 pfadAblage = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "ETGTAB")
                 If Not System.IO.Directory.Exists(pfadAblage) Then
@@ -531,7 +532,7 @@ Korr_Feedb_Ende:
                 If Not System.IO.File.Exists(pfadAblage & "\etgtab.exe") Then
                     System.IO.File.Copy(pfad & "\etgtab.exe", pfadAblage & "\etgtab.exe")
                 End If
-                If Not System.IO.File.Exists(pfadAblage & "\etgtab.inp") Then
+                If Not System.IO.File.Exists(pfadAblage & "\etgtab.inp") And System.IO.File.Exists(pfad & "\etgtab.inp") Then
                     System.IO.File.Copy(pfad & "\etgtab.inp", pfadAblage & "\etgtab.inp")
                 End If
                 If Not System.IO.File.Exists(pfadAblage & "\libgcc_s_dw2-1.dll") Then
@@ -658,7 +659,8 @@ Korr_Feedb_Ende:
 
         'Kontrolle ob Datei beschreibbar ist, entscheidend für USB-Stick mit Schreibschutz
         ' die Datei muss geschrieben werden, daher beschreibbar machen, ansonsten Fehler  
-        System.IO.File.SetAttributes(pfadIndatNeu, System.IO.FileAttributes.Normal)
+        ' A missing file is simply written anew below.
+        If System.IO.File.Exists(pfadIndatNeu) Then System.IO.File.SetAttributes(pfadIndatNeu, System.IO.FileAttributes.Normal)
         ' Encoding.Default is the ANSI code page. Numbers get leading blanks, and any decimal
         ' comma of the current culture is replaced by a point: 50.12345 becomes "  50.1235".
         Using neueIndat As New System.IO.StreamWriter(pfadIndatNeu, False, System.Text.Encoding.Default)
@@ -938,7 +940,10 @@ Korr_Feedb_Ende:
                 neueIndatProjectdir.WriteLine(pfadDatei1)
             End Using
 
-            If Not System.IO.Directory.Exists(pfadDatei2) Then
+            ' ETERNA reads projectdir from its working folder, so a relative folder is taken from
+            ' there too.
+            pfadDatei = System.IO.Path.Combine(pfadEXE & "\et34-ana-v80-gnusim", pfadDatei)
+            If Not System.IO.Directory.Exists(pfadDatei) Then
                 System.IO.Directory.CreateDirectory(pfadDatei)
             End If
 
@@ -1144,7 +1149,8 @@ Korr_Feedb_Ende:
         Try
             Using fs As New IO.FileStream(path, IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.None)
                 Dim s As String
-                Using sr As New IO.StreamReader(fs)
+                ' leaveOpen, so the stream can still be cut and rewritten below.
+                Using sr As New IO.StreamReader(fs, System.Text.Encoding.UTF8, True, 1024, True)
                     s = sr.ReadToEnd
                 End Using
                 s = s.Replace(vbCr, vbCrLf)

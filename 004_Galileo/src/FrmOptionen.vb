@@ -316,18 +316,17 @@ Public Class FrmOptionen
             Dim Verzeichnis() As String
             Verzeichnis = Pfad.Split("\"c, "/"c)
 
-            ' Skips drive and first folder. For "C:\a\b\c", Split gives {"C:", "a", "b", "c"}, the
-            ' loop builds "b\c\", and the next two lines turn it into "b-c.INI".
-            For index = 2 To Verzeichnis.Length - 1
+            ' Skips the drive. For "C:\a\b\c", Split gives {"C:", "a", "b", "c"}, the loop builds
+            ' "a\b\c\", and the next two lines turn it into "a-b-c.INI".
+            For index = 1 To Verzeichnis.Length - 1
                 Unterordner = Unterordner & Verzeichnis(index) & "\"
             Next
             Unterordner = Unterordner.Replace("\", "-")
-            ' Needs at least two folder levels below the drive. For "C:\" or "C:\a", Unterordner
-            ' stays empty and Substring(0, -1) throws.
-            Unterordner = Unterordner.Substring(0, Unterordner.Length - 1) & ".INI"
+            ' Any depth works: "C:\a" gives "a.INI", and a drive root only ".INI".
+            Unterordner = Unterordner.Substring(0, Math.Max(0, Unterordner.Length - 1)) & ".INI"
             ' For "C:\a\b\c" this gives "C:\a\b\c\a-b-c.INI": the file lives inside the chosen
             ' folder and is named after all folders below the drive.
-            Dim completePfad As String = Pfad & "\" & Verzeichnis(1) & "-" & Unterordner
+            Dim completePfad As String = Pfad & "\" & Unterordner
 
             ' StreamWriter overwrites an existing file of the same name, so choosing a folder
             ' replaces any earlier control file there.
@@ -445,12 +444,12 @@ Public Class FrmOptionen
         Dim pfad As String = txtExeETERNA.Text
         ' The default executable name, an empty entry or a non-free location all mean the ETERNA
         ' folder "et34-x-v80-gnusim" next to this application's executable. Otherwise the folder
-        ' of the configured executable is used.
+        ' above that of the configured executable is used, as the tide correction does.
         If txtExeETERNA.Text.ToLower = "x64_et34-ana-v80-gnusim.exe" Or txtExeETERNA.Text = "" Or ChkfreiWaehlenEternaEXE.Checked = False Then
             pfad = System.IO.Path.GetDirectoryName(Application.ExecutablePath)
             pfad = pfad & "\et34-x-v80-gnusim"
         Else
-            pfad = System.IO.Path.GetDirectoryName(pfad)
+            pfad = System.IO.Path.GetDirectoryName(System.IO.Path.GetDirectoryName(pfad))
         End If
 
 
@@ -459,22 +458,23 @@ Public Class FrmOptionen
         Dim ExteDataTxtBox As String = txtExeETERNADateien.Text
 
         ' Same derivation as the folder browse button: for "D:\x\y" the result is
-        ' "D:\x\y\x-y.INI". At least two folder levels below the drive are required here too.
+        ' "D:\x\y\x-y.INI", for "D:\x" it is "D:\x\x.INI".
         If ExteDataTxtBox <> "" And ChkfreiWaehlbarEternaDatei.Checked = True Then
             Dim Unterordner As String = ""
+            ' A relative folder lies in ETERNA's working folder, where the tide correction looks.
             If Not IO.File.Exists(ExteDataTxtBox) Then
-                Directory.CreateDirectory(ExteDataTxtBox)
+                Directory.CreateDirectory(Path.Combine(pfad & "\et34-ana-v80-gnusim", ExteDataTxtBox))
             End If
 
             Dim Verzeichnis() As String
             Verzeichnis = ExteDataTxtBox.Split("\"c, "/"c)
 
-            For index = 2 To Verzeichnis.Length - 1
+            For index = 1 To Verzeichnis.Length - 1
                 Unterordner = Unterordner & Verzeichnis(index) & "\"
             Next
             Unterordner = Unterordner.Replace("\", "-")
-            Unterordner = Unterordner.Substring(0, Unterordner.Length - 1) & ".INI"
-            completePfad = ExteDataTxtBox & "\" & Verzeichnis(1) & "-" & Unterordner
+            Unterordner = Unterordner.Substring(0, Math.Max(0, Unterordner.Length - 1)) & ".INI"
+            completePfad = Path.Combine(pfad & "\et34-ana-v80-gnusim", ExteDataTxtBox) & "\" & Unterordner
         Else
             ' StreamWriter cannot create a file in a missing folder, so the default tree is
             ' created first.

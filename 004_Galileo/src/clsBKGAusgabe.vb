@@ -11,7 +11,8 @@ Public Class clsBKGAusgabe
             File.Create(path).Dispose()
         End If
 
-        Using writer As New StreamWriter(path)
+        ' Appends, so earlier results stay and the header goes only into an empty file.
+        Using writer As New StreamWriter(path, True)
 
             Dim fiBasisdateien = New FileInfo(path)
             If fiBasisdateien.Length = 0 Then
@@ -20,16 +21,17 @@ Public Class clsBKGAusgabe
             End If
 
             Dim firstline As Boolean = True
-            Dim zaehen As Integer = 1
+            Dim zaehen As Integer = 0
 
             For Each punkt As clsGravPunkt In pkt.colGravPunkte
                 firstline = True
-                zaehen = 1
+                zaehen = 0
                 ausgabe = ""
                 For Each fahrt As clsGravFahrt In messdatei.colFah
                     For Each gerät As clsGravGerät In fahrt.colGeräte
                         For Each messung As clsGravMessung In gerät.colMessungen
                             If punkt.pkz = messung.indexP Then
+                                zaehen += 1
                                 For Each ablesung As ClsGravAblesung In messung.colAblesungen
                                     ' Only the first reading of a matching measurement fills the
                                     ' columns, so the date comes from the first trip that has one.
@@ -54,12 +56,14 @@ Public Class clsBKGAusgabe
                                     firstline = False
                                 Next
                             End If
-                            zaehen += 1
                         Next
                     Next
                 Next
-                If zaehen > 1 Then ausgabe &= zaehen.ToString
-                writer.WriteLine(ausgabe)
+                ' Only points with point data from a matching reading get a row.
+                If ausgabe <> "" Then
+                    ausgabe &= zaehen.ToString
+                    writer.WriteLine(ausgabe)
+                End If
             Next
         End Using
     End Sub

@@ -127,7 +127,9 @@ Public Class clsGravFahrt
                             wert += objABL.korrWert
                             zeit += objABL.UhrzeitDez
                         Next
-                        ' A measurement without readings divides 0 by 0 here and gives NaN.
+                        ' A measurement without readings has no mean value or time and keeps
+                        ' its old ones.
+                        If objMes.colAblesungen.Count = 0 Then Continue For
                         objMes.wert = wert / objMes.colAblesungen.Count
                         ' 0.0001 h (0.36 s) is added so the truncation below cannot show one
                         ' second less. For example, a mean of 10.2499999 h would show 10:14:59,
@@ -431,9 +433,9 @@ Public Class clsGravFahrt
                     If j = 1 Then mWert = mWert_org
                     xa = (mZeit - MinZeit) / randzeit * breit
                     pkrand = hoeh / 100 * rand
-                    ' Point i gets band i-1 of pkcoll.Count-1 bands. With only one distinct point
-                    ' the divisor is zero.
-                    pkrand = pkrand + schrittweite / (pkcoll.Count - 1) * (i - 1)
+                    ' Point i gets band i-1 of pkcoll.Count-1 bands. A single distinct point stays
+                    ' on the top band.
+                    pkrand = pkrand + schrittweite / Math.Max(pkcoll.Count - 1, 1) * (i - 1)
                     ' Offset from the point's first reading, scaled so maxv spans the full height.
                     ' Higher values move up.
                     pkrand = pkrand - hoeh / maxv * (mWert_org - mWert)
@@ -453,7 +455,7 @@ Public Class clsGravFahrt
                     If j = 1 Then mWert = mWert_org
                     xa = (mZeit - MinZeit) / randzeit * breit
                     pkrand = hoeh / 100 * rand
-                    pkrand = pkrand + schrittweite / (pkcoll.Count - 1) * (i - 1)
+                    pkrand = pkrand + schrittweite / Math.Max(pkcoll.Count - 1, 1) * (i - 1)
                     pkrand = pkrand - hoeh / maxv * (mWert_org - mWert)
                     ' diff_alt and mZeit1 hold the previous reading of the same point, because the
                     ' j = 1 reading sets them before any label uses them. For example, 1.200 at

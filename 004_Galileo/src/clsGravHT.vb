@@ -35,10 +35,8 @@ Public Class clsGravHT
         Set(ByVal Value As String)
             _datum = Value
             ' Only a 10-character value with dots at index 2 and 5, as in 18.01.1995, is kept;
-            ' anything else becomes 01.01.0000.
-            If Value.Length <> 10 Then _datum = "01.01.0000"
-            If Value.Substring(2, 1) <> "." Then _datum = "01.01.0000"
-            If Value.Substring(5, 1) <> "." Then _datum = "01.01.0000"
+            ' anything else becomes 01.01.0001, the earliest date CDate reads.
+            If Value.Length <> 10 OrElse Value.Substring(2, 1) <> "." OrElse Value.Substring(5, 1) <> "." Then _datum = "01.01.0001"
         End Set
     End Property
     Public Property von() As String
@@ -48,9 +46,7 @@ Public Class clsGravHT
         Set(ByVal Value As String)
             _von = Value
             ' Same date rule as datum, so a rejected start falls back to the earliest date.
-            If Value.Length <> 10 Then _von = "01.01.0000"
-            If Value.Substring(2, 1) <> "." Then _von = "01.01.0000"
-            If Value.Substring(5, 1) <> "." Then _von = "01.01.0000"
+            If Value.Length <> 10 OrElse Value.Substring(2, 1) <> "." OrElse Value.Substring(5, 1) <> "." Then _von = "01.01.0001"
         End Set
     End Property
     Public Property bis() As String
@@ -60,9 +56,7 @@ Public Class clsGravHT
         Set(ByVal Value As String)
             _bis = Value
             ' A rejected end becomes 31.12.9999, leaving the block valid with no upper limit.
-            If Value.Length <> 10 Then _bis = "31.12.9999"
-            If Value.Substring(2, 1) <> "." Then _bis = "31.12.9999"
-            If Value.Substring(5, 1) <> "." Then _bis = "31.12.9999"
+            If Value.Length <> 10 OrElse Value.Substring(2, 1) <> "." OrElse Value.Substring(5, 1) <> "." Then _bis = "31.12.9999"
         End Set
     End Property
     Public Property mf() As String
@@ -71,10 +65,9 @@ Public Class clsGravHT
         End Get
         Set(ByVal Value As String)
             _mf = Value
+            ' Empty input gives the factor 1.0, other non-numeric input "0.0".
             If Value.Length = 0 Then _mf = "1.0"
-            ' IsNumeric rejects an empty string too, so this check decides: empty or non-numeric
-            ' input ends as "0.0".
-            If Not IsNumeric(Value) Then _mf = "0.0"
+            If Value.Length > 0 AndAlso Not IsNumeric(Value) Then _mf = "0.0"
         End Set
     End Property
     Public Property mg() As String
@@ -84,7 +77,7 @@ Public Class clsGravHT
         Set(ByVal Value As String)
             _mg = Value
             If Value.Length = 0 Then _mg = "1.0"
-            If Not IsNumeric(Value) Then _mg = "0.0"
+            If Value.Length > 0 AndAlso Not IsNumeric(Value) Then _mg = "0.0"
         End Set
     End Property
     Public Property dh() As String

@@ -117,7 +117,7 @@ Public Class clsGravMessung
         grd.RowCount = 11
         grd.ColumnCount = 2
 
-        grd.Rows(0).Cells(1).Value = grd
+        grd.Rows(0).Cells(1).Value = bezeichnung
         grd.Rows(1).Cells(1).Value = indexP
         grd.Rows(2).Cells(1).Value = status
         grd.Rows(3).Cells(1).Value = mf

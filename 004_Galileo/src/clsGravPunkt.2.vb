@@ -57,10 +57,9 @@ Public Class ClsGravPunktdatei
             Exit Function
         End If
         Dim hstring As String
-        ' The scan starts at index 1, so the first character is never taken as a quote or
-        ' separator. A field loses its enclosing quotes only if it starts with a quote. Example:
+        ' A field loses its enclosing quotes only if it starts with a quote. Example:
         ' P1,"x,y",Z9 gives P1, x,y and Z9 and returns 1.
-        For i = 1 To zeile.Length - 1
+        For i = 0 To zeile.Length - 1
             If zeile.Substring(i, 1) = ControlChars.Quote Then
                 inAnfuehrungszeichen = Not inAnfuehrungszeichen
             End If
@@ -76,10 +75,13 @@ Public Class ClsGravPunktdatei
             End If
         Next i
         ' After the loop i equals zeile.Length, so this takes the rest after the last separator.
-        ' The last field is kept only if it is longer than one character, is not unquoted and is
-        ' not counted in the return value.
+        ' The last field is unquoted like the others and kept unless it is empty; it is not
+        ' counted in the return value.
         hstring = zeile.Substring(Letzt_Komma, i - Letzt_Komma)
         If hstring.Length > 1 Then
+            If hstring.Substring(0, 1) = ControlChars.Quote Then hstring = hstring.Substring(1, hstring.Length - 2)
+        End If
+        If hstring.Length > 0 Then
             felder.Add(hstring)
         End If
         ' The return value is the number of unquoted commas minus one; the fields themselves are
@@ -436,6 +438,7 @@ Public Class ClsGravPunktdatei
         Dim saZeile(colGravPunkte.Count - 1) As String
 
         Dim i = 0
+        Dim feld As Func(Of String, String) = Function(t) If(t IsNot Nothing AndAlso t.Contains(","), ControlChars.Quote & t & ControlChars.Quote, t)
         For Each gdp As clsGravPunkt In colGravPunkte
             Dim sschwere As String
             ' Zero is written as an empty field, so the next read recomputes schwere from the
@@ -464,9 +467,9 @@ Public Class ClsGravPunktdatei
             End If
 
             ' Same 13-column order that Read expects. strBreite and strLaenge are written as read,
-            ' not the converted values. Culture decimal commas become dots, and fields are not
-            ' quoted.
-            saZeile(i) = gdp.pkz & "," & gdp.ap & "," & gdp.pst & "," & gdp.lst & "," & gdp.strBreite & "," & gdp.strLaenge & "," & gdp.hst & "," & gdp.hoehe.ToString.Replace(",", ".") & "," & gdp.sst & "," & sschwere & "," & sgradiente & "," & sdh & "," & gdp.name
+            ' not the converted values. Culture decimal commas become dots, and a text field
+            ' holding a comma is quoted, as Kommatext reads it back.
+            saZeile(i) = feld(gdp.pkz) & "," & feld(gdp.ap) & "," & feld(gdp.pst) & "," & feld(gdp.lst) & "," & feld(gdp.strBreite) & "," & feld(gdp.strLaenge) & "," & feld(gdp.hst) & "," & gdp.hoehe.ToString.Replace(",", ".") & "," & feld(gdp.sst) & "," & sschwere & "," & sgradiente & "," & sdh & "," & feld(gdp.name)
             i += 1
         Next
 

@@ -55,7 +55,8 @@ Public Class clsGravdatei
             Do
                 l = sr.ReadLine
                 If l IsNot Nothing Then
-                    If l IsNot "" Then
+                    ' Lines too short for a tag are skipped like empty ones.
+                    If l.Length >= 3 Then
                         zn = zn + 1
                         ' The first counted line must be the format tag "[5]"; any other format is
                         ' rejected at once.
@@ -89,8 +90,9 @@ Public Class clsGravdatei
                         End If
 
                         If l.Substring(0, 3) = "[M]" Then
-                            felder = l.Split(CChar(","))
-                            If felder.Length <> 14 Then
+                            ' Split outside quotes, so a comma in the quoted name stays in it.
+                            felder = New String(l.Length) {}
+                            If Kommatext(l & ",", felder) <> 13 Then
                                 fehler.Add("Zeile: " & zn & ". Formatfehler. Es werden 14 Elemente erwartet")
                             Else
                                 ' An empty index counts as 0, but only for this check.
@@ -154,12 +156,13 @@ Public Class clsGravdatei
                     str = "[G]," & Geraet.typ
                     str = str & "," & Geraet.bezeichnung
                     str = str & "," & Geraet.polynom
+                    ' Without the device file Read expects scale and height reference as well.
+                    If Not FrmOptionen.optMitGeraetedatei.Checked Then str = str & "," & Geraet.gravimetermassstab & "," & Geraet.hoehenbezug
                     datenfeld.WriteLine(str)
                     For Each mess In Geraet.colMessungen
                         str = "[M]," & mess.indexN
-                        ' The name is quoted; Read turns the quotes into spaces and trims them.
-                        ' Read and TestDatei split on every comma, so a comma inside a name
-                        ' changes the field count.
+                        ' The name is quoted; Read and TestDatei split outside quotes, so a
+                        ' comma inside a name stays in the name.
                         str = str & ",""" & mess.bezeichnung & """"
                         str = str & "," & mess.status
                         str = str & "," & mess.indexP
@@ -177,9 +180,9 @@ Public Class clsGravdatei
                             ' Only readings whose indexM equals the measurement name are written.
                             If abl.indexM = mess.bezeichnung Then
                                 str = "[A]," & abl.UhrzeitHMS
-                                ' The counter comes from the measurement, not from the reading,
-                                ' and every [A] line gets six fields.
-                                str = str & "," & mess.zaehlwerk
+                                ' Each reading keeps its own counter, and every [A] line gets six
+                                ' fields.
+                                str = str & "," & abl.Zaehlwerk
                                 str = str & "," & abl.Zaehlscheibe
                                 str = str & "," & abl.Feedback
                                 str = str & "," & abl.Aktiv
@@ -215,7 +218,8 @@ Public Class clsGravdatei
             Do
                 l = sr.ReadLine
                 If l IsNot Nothing Then
-                    If l IsNot "" Then
+                    ' Lines too short for a tag are skipped like empty ones.
+                    If l.Length >= 3 Then
                         zn = zn + 1
                         If zn = 1 Then
                             If l <> "[5]" Then
@@ -230,17 +234,15 @@ Public Class clsGravdatei
                             Else
                                 fah = New clsGravFahrt
                                 fah.bezeichnung = CStr(felder(1))
-                                ' Appends "(1)", "(2)" and so on while the name equals an already
-                                ' loaded trip, because Add with a key that is already present
-                                ' throws. Example: with "A" loaded, a second "A" becomes "A(1)".
-                                ' Each trip is checked once, in collection order.
-                                For Each cfah As clsGravFahrt In colFah
-                                    Dim n As Integer = 1
-                                    Do While cfah.bezeichnung = fah.bezeichnung
-                                        fah.bezeichnung = fah.bezeichnung & "(" & n.ToString & ")"
-                                        n = n + 1
-                                    Loop
-                                Next
+                                ' Appends "(1)", "(2)" and so on while the name is already a key
+                                ' (keys ignore case), because Add with a key that is already present
+                                ' throws. Example: with "A" and "A(1)" loaded, a third "A" becomes
+                                ' "A(2)".
+                                Dim n As Integer = 1
+                                Do While colFah.Contains(fah.bezeichnung)
+                                    fah.bezeichnung = CStr(felder(1)) & "(" & n.ToString & ")"
+                                    n = n + 1
+                                Loop
                                 fah.datum = CStr(felder(2))
                                 ' CInt throws on non-numeric text. TestDatei reports fields 3, 4
                                 ' and 6 of [F] lines for this.
@@ -293,8 +295,9 @@ Public Class clsGravdatei
                             End If
                         End If
                         If l.Substring(0, 3) = "[M]" Then
-                            felder = l.Split(CChar(","))
-                            If felder.Length <> 14 Then
+                            ' Split outside quotes, so a comma in the quoted name stays in it.
+                            felder = New String(l.Length) {}
+                            If Kommatext(l & ",", felder) <> 13 Then
                                 fehler.Add("Zeile: " & zn & ". Formatfehler. Es werden 14 Elemente erwartet")
                             Else
                                 mess = New clsGravMessung

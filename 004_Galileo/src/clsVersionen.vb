@@ -142,6 +142,8 @@ Public Class ClsVersionen
 			Return False
 		Catch ex As Exception
 			FehlerTxt = "Möglicherweise ist die XML-Struktur ungültig."
+			' A version read before the failing node is dropped, so the next check reads the file again.
+			NeuesteVersion = Nothing
 			Return False
 		End Try
 

@@ -18,8 +18,12 @@ Public Class frmAnschlusspunkt
         ' The array gets Count + 1 slots, so the last one stays Nothing.
         ReDim Preserve zwischenSpeicher(clsGravPunte.colGravPunkte.Count)
         Dim i As Integer = 0
+        ' Each slot holds a copy of its point, so Abbrechen can restore what the edits changed.
         For Each grpunkt As clsGravPunkt In clsGravPunte.colGravPunkte
-            zwischenSpeicher(i) = grpunkt
+            zwischenSpeicher(i) = New clsGravPunkt
+            For Each feld In GetType(clsGravPunkt).GetFields()
+                feld.SetValue(zwischenSpeicher(i), feld.GetValue(grpunkt))
+            Next
             i += 1
         Next
         gravPunkt = clsGravPunte
@@ -95,6 +99,9 @@ Public Class frmAnschlusspunkt
         Dim i As Integer = 0
         For Each grpunkt As clsGravPunkt In gravPunkt.colGravPunkte
             Dim zwischenpunkt As clsGravPunkt = zwischenSpeicher(i)
+            For Each feld In GetType(clsGravPunkt).GetFields()
+                feld.SetValue(grpunkt, feld.GetValue(zwischenpunkt))
+            Next
             i += 1
         Next
         _inhaltChanged = False
@@ -122,29 +129,31 @@ Public Class frmAnschlusspunkt
     End Sub
 
     ''' <summary>
-    ''' Rewrites every point from every row, not just the edited cell.
+    ''' Rewrites every point from every row, not just the edited cell. A cleared cell holds
+    ''' DBNull, which Convert.ToString turns into "".
     ''' </summary>
     Private Sub dgvPunktdaten_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs)
         Dim i As Integer = 0
         For Each grpunkt As clsGravPunkt In gravPunkt.colGravPunkte
-            grpunkt.pkz = dgvPunktdaten.Rows(i).Cells(0).Value
+            grpunkt.pkz = Convert.ToString(dgvPunktdaten.Rows(i).Cells(0).Value)
             If dgvPunktdaten.Rows(i).Cells(1).Value.ToString() = "True" Then
                 grpunkt.ap = 1
             Else
                 grpunkt.ap = 0
             End If
-            grpunkt.pst = dgvPunktdaten.Rows(i).Cells(2).Value
-            grpunkt.lst = dgvPunktdaten.Rows(i).Cells(3).Value
-            grpunkt.strBreite = dgvPunktdaten.Rows(i).Cells(4).Value
-            grpunkt.strLaenge = dgvPunktdaten.Rows(i).Cells(5).Value
-            grpunkt.hst = dgvPunktdaten.Rows(i).Cells(6).Value
-            ' Val stops at the first character it cannot read, so "9,81" becomes 9.
-            grpunkt.hoehe = Val(dgvPunktdaten.Rows(i).Cells(7).Value)
-            grpunkt.sst = dgvPunktdaten.Rows(i).Cells(8).Value
-            grpunkt.schwere = Val(dgvPunktdaten.Rows(i).Cells(9).Value)
-            grpunkt.gradiente = Val(dgvPunktdaten.Rows(i).Cells(10).Value)
-            grpunkt.dh = Val(dgvPunktdaten.Rows(i).Cells(11).Value)
-            grpunkt.name = dgvPunktdaten.Rows(i).Cells(12).Value
+            grpunkt.pst = Convert.ToString(dgvPunktdaten.Rows(i).Cells(2).Value)
+            grpunkt.lst = Convert.ToString(dgvPunktdaten.Rows(i).Cells(3).Value)
+            grpunkt.strBreite = Convert.ToString(dgvPunktdaten.Rows(i).Cells(4).Value)
+            grpunkt.strLaenge = Convert.ToString(dgvPunktdaten.Rows(i).Cells(5).Value)
+            grpunkt.hst = Convert.ToString(dgvPunktdaten.Rows(i).Cells(6).Value)
+            ' Val stops at the first character it cannot read, so a decimal comma becomes a point
+            ' first: "9,81" gives 9.81, as "9.81" does.
+            grpunkt.hoehe = Val(Convert.ToString(dgvPunktdaten.Rows(i).Cells(7).Value).Replace(",", "."))
+            grpunkt.sst = Convert.ToString(dgvPunktdaten.Rows(i).Cells(8).Value)
+            grpunkt.schwere = Val(Convert.ToString(dgvPunktdaten.Rows(i).Cells(9).Value).Replace(",", "."))
+            grpunkt.gradiente = Val(Convert.ToString(dgvPunktdaten.Rows(i).Cells(10).Value).Replace(",", "."))
+            grpunkt.dh = Val(Convert.ToString(dgvPunktdaten.Rows(i).Cells(11).Value).Replace(",", "."))
+            grpunkt.name = Convert.ToString(dgvPunktdaten.Rows(i).Cells(12).Value)
             i += 1
         Next
         _inhaltChanged = True

@@ -175,8 +175,8 @@ Partial Public Class frmMain
 
 #Region "Recent Menu scripts"
     ''' <summary>
-    ''' Each recent entry's menu text is used as the file path. glbVerfahrensdatei is not set here,
-    ''' so a later Save targets the previously set file.
+    ''' Each recent entry's menu text is used as the file path. VerfahrenAktuell sets
+    ''' glbVerfahrensdatei to it, so a later Save targets the file just opened.
     ''' </summary>
     Private Sub MVerfahren0_Click(sender As Object, e As EventArgs) _
         Handles mVerfahren0.Click

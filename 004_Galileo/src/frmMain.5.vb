@@ -992,9 +992,11 @@ Partial Public Class frmMain
                             ' anfZeit takes the time of the first active measurement in collection
                             ' order.
                             If objGms.anfZeit = 0 Then objGms.anfZeit = objMessung.zeit
+                            ' A measurement whose point the device measures nowhere else adds
+                            ' to anzNichtgezaehlt; the measurement itself is no match.
                             komplett = False
                             For Each comp As clsGravMessung In objGms.colMessungen
-                                If objMessung.indexP = comp.indexP Then komplett = True
+                                If objMessung.indexP = comp.indexP And comp IsNot objMessung Then komplett = True
                             Next
                             If komplett = False Then anzNichtgezaehlt += 1
                         End If
@@ -1005,7 +1007,7 @@ Partial Public Class frmMain
                         ' The drift polynomial degree per device starts from the number of
                         ' measurements minus anzNichtgezaehlt. It is capped by the device's
                         ' polynom and by 3, with at least 1. Example: 6 measurements and polynom 2
-                        ' give 2; 2 measurements and polynom 4 give 2.
+                        ' give 2; 2 measurements of one point and polynom 4 give 2.
                         objGms.mPolynom = objGms.colMessungen.Count - anzNichtgezaehlt
                         If objGms.mPolynom > objGms.polynom Then objGms.mPolynom = objGms.polynom
                         If objGms.mPolynom > 3 Then objGms.mPolynom = 3
@@ -2312,6 +2314,12 @@ Partial Public Class frmMain
                             Else
                                 VonPunkt = NachPunkt
                                 NachPunkt = objMes.indexP
+                                ' A point no longer in the list (removed above for lack of active
+                                ' measurements) keeps the placeholders, not the last pair's values.
+                                VonX = "x"
+                                VonY = "y"
+                                NachX = "x"
+                                NachY = "y"
                                 For Each objPkt In GravPunkte.colGravPunkte
                                     If objPkt.pkz = VonPunkt Then
                                         VonX = objPkt.laenge

@@ -49,21 +49,21 @@ Partial Public Class frmMain
 						' every following line is parsed, including lines under later sections.
 						If strauswertung.Length > 8 And strauswertung = "[Galileo]" Then blnStart = True
 						If blnStart = True Then
-							' The strict ">" means a key with an empty value, such as "Datei
-							' Messdaten=", does not match. The text box then keeps whatever it
-							' held before the file was read. The same holds for every key below.
-							If strauswertung.Length > 16 AndAlso strauswertung.Substring(0, 16) = "Datei Messdaten=" Then txtMessdatendatei.Text = strauswertung.Substring(16, strauswertung.Length - 16)
-							If strauswertung.Length > 17 AndAlso strauswertung.Substring(0, 17) = "Datei Punktdaten=" Then txtPunktdatendatei.Text = strauswertung.Substring(17, strauswertung.Length - 17)
-							If strauswertung.Length > 22 AndAlso strauswertung.Substring(0, 22) = "Datei Gravimeterdaten=" Then txtGeraetedatendatei.Text = strauswertung.Substring(22, strauswertung.Length - 22)
-							If strauswertung.Length > 16 AndAlso strauswertung.Substring(0, 16) = "Datei Protokoll=" Then txtErgebnisdatei.Text = strauswertung.Substring(16, strauswertung.Length - 16)
-							If strauswertung.Length > 15 AndAlso strauswertung.Substring(0, 15) = "Datei Nachweis=" Then txtNachweisdatei.Text = strauswertung.Substring(15, strauswertung.Length - 15)
-							If strauswertung.Length > 13 AndAlso strauswertung.Substring(0, 13) = "Datei Grafik=" Then txtGrafikdatei1.Text = strauswertung.Substring(13, strauswertung.Length - 13)
-							If strauswertung.Length > 14 AndAlso strauswertung.Substring(0, 14) = "Arbeitsnummer=" Then txtArbeitsnummer.Text = strauswertung.Substring(14, strauswertung.Length - 14)
-							If strauswertung.Length > 12 AndAlso strauswertung.Substring(0, 12) = "Arbeitsname=" Then txtArbeitsname.Text = strauswertung.Substring(12, strauswertung.Length - 12)
-							If strauswertung.Length > 8 AndAlso strauswertung.Substring(0, 8) = "Ordnung=" Then txtOrdnung.Text = strauswertung.Substring(8, strauswertung.Length - 8)
-							If strauswertung.Length > 4 AndAlso strauswertung.Substring(0, 4) = "SST=" Then txtSST.Text = strauswertung.Substring(4, strauswertung.Length - 4)
-							If strauswertung.Length > 4 AndAlso strauswertung.Substring(0, 4) = "HST=" Then txtHST.Text = strauswertung.Substring(4, strauswertung.Length - 4)
-							If strauswertung.Length > 18 AndAlso strauswertung.Substring(0, 18) = "Genauigkeitsstufe=" Then txtStufe.Text = strauswertung.Substring(18, strauswertung.Length - 18)
+							' ">=" lets a key with an empty value, such as "Datei Messdaten=",
+							' match too, so the text box is emptied rather than keeping what it
+							' held before the file was read. The same holds for the text keys below.
+							If strauswertung.Length >= 16 AndAlso strauswertung.Substring(0, 16) = "Datei Messdaten=" Then txtMessdatendatei.Text = strauswertung.Substring(16, strauswertung.Length - 16)
+							If strauswertung.Length >= 17 AndAlso strauswertung.Substring(0, 17) = "Datei Punktdaten=" Then txtPunktdatendatei.Text = strauswertung.Substring(17, strauswertung.Length - 17)
+							If strauswertung.Length >= 22 AndAlso strauswertung.Substring(0, 22) = "Datei Gravimeterdaten=" Then txtGeraetedatendatei.Text = strauswertung.Substring(22, strauswertung.Length - 22)
+							If strauswertung.Length >= 16 AndAlso strauswertung.Substring(0, 16) = "Datei Protokoll=" Then txtErgebnisdatei.Text = strauswertung.Substring(16, strauswertung.Length - 16)
+							If strauswertung.Length >= 15 AndAlso strauswertung.Substring(0, 15) = "Datei Nachweis=" Then txtNachweisdatei.Text = strauswertung.Substring(15, strauswertung.Length - 15)
+							If strauswertung.Length >= 13 AndAlso strauswertung.Substring(0, 13) = "Datei Grafik=" Then txtGrafikdatei1.Text = strauswertung.Substring(13, strauswertung.Length - 13)
+							If strauswertung.Length >= 14 AndAlso strauswertung.Substring(0, 14) = "Arbeitsnummer=" Then txtArbeitsnummer.Text = strauswertung.Substring(14, strauswertung.Length - 14)
+							If strauswertung.Length >= 12 AndAlso strauswertung.Substring(0, 12) = "Arbeitsname=" Then txtArbeitsname.Text = strauswertung.Substring(12, strauswertung.Length - 12)
+							If strauswertung.Length >= 8 AndAlso strauswertung.Substring(0, 8) = "Ordnung=" Then txtOrdnung.Text = strauswertung.Substring(8, strauswertung.Length - 8)
+							If strauswertung.Length >= 4 AndAlso strauswertung.Substring(0, 4) = "SST=" Then txtSST.Text = strauswertung.Substring(4, strauswertung.Length - 4)
+							If strauswertung.Length >= 4 AndAlso strauswertung.Substring(0, 4) = "HST=" Then txtHST.Text = strauswertung.Substring(4, strauswertung.Length - 4)
+							If strauswertung.Length >= 18 AndAlso strauswertung.Substring(0, 18) = "Genauigkeitsstufe=" Then txtStufe.Text = strauswertung.Substring(18, strauswertung.Length - 18)
 
 							If strauswertung.Length > 23 AndAlso strauswertung.Substring(0, 23) = "Korrektur Aufstellhöhe=" Then
 								strTokken = strauswertung.Substring(23, strauswertung.Length - 23)
@@ -131,7 +131,7 @@ Partial Public Class frmMain
 								End If
 							End If
 
-							If strauswertung.Length > 18 AndAlso strauswertung.Substring(0, 18) = "Auswertung mf vdA=" Then
+							If strauswertung.Length >= 18 AndAlso strauswertung.Substring(0, 18) = "Auswertung mf vdA=" Then
 								txtmfvdA.Text = strauswertung.Substring(18, strauswertung.Length - 18)
 							End If
 
@@ -300,8 +300,11 @@ Partial Public Class frmMain
 
 	Private Sub TxtmfvdA_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtmfvdA.TextChanged
 		' Dots become commas, so the value is kept and saved with a decimal comma. Setting Text
-		' raises TextChanged again, and that second pass finds no dot and changes nothing.
+		' raises TextChanged again, and that second pass finds no dot and changes nothing. Setting
+		' Text also moves the caret to the start, so it is put back where the user was typing.
+		Dim caret As Integer = txtmfvdA.SelectionStart
 		txtmfvdA.Text = txtmfvdA.Text.Replace(".", ",")
+		txtmfvdA.SelectionStart = caret
 	End Sub
 
 	Private Sub InfoToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles InfoToolStripMenuItem.Click

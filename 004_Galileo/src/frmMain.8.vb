@@ -17,7 +17,8 @@ Partial Public Class frmMain
 
         strDateiname = Me.txtMessdatendatei.Text
 
-        ' Cleared once here and not between files, so later reads add to the same collection.
+        ' Cleared once here and not between files, so later reads add to the same collection and
+        ' each file's messages are those added by its own read.
         colFehler.Clear()
 
         'die Messungen einlesen
@@ -42,28 +43,30 @@ Partial Public Class frmMain
         Dim strPunktdatei As String
         strPunktdatei = Me.txtPunktdatendatei.Text
 
-        ' Punktdatei lesen
+        ' Punktdatei lesen. Its messages are the entries after the first bisher ones.
         Me.GravPunkte.colGravPunkte.Clear()
+        Dim bisher As Integer = colFehler.Count
         Me.GravPunkte.Read(strPunktdatei, 1, colFehler)
 
-        If colFehler.Count > 0 Then
-            For i = 1 To colFehler.Count
+        If colFehler.Count > bisher Then
+            For i = bisher + 1 To colFehler.Count
                 strError = strError & colFehler.Item(i) & vbNewLine
-                If i = ERG_UNBDRIFT Then Exit For
+                If i = bisher + ERG_UNBDRIFT Then Exit For
             Next i
-            strError = strError & vbNewLine & colFehler.Count & " Fehler beim Lesen der Punktdatendatei."
+            strError = strError & vbNewLine & (colFehler.Count - bisher) & " Fehler beim Lesen der Punktdatendatei."
         End If
 
         ' Gerätedateiinhalte lesen
         If FrmOptionen.optMitGeraetedatei.Checked = True Then
             Me.GravHT.colGravHT.Clear()
+            bisher = colFehler.Count
             Me.GravHT.Read(strGeräte, 1, colFehler)
-            If colFehler.Count > 0 Then
-                For i = 1 To colFehler.Count
+            If colFehler.Count > bisher Then
+                For i = bisher + 1 To colFehler.Count
                     strError = strError & colFehler.Item(i) & vbNewLine
-                    If i = ERG_UNBDRIFT Then Exit For
+                    If i = bisher + ERG_UNBDRIFT Then Exit For
                 Next i
-                strError = strError & vbNewLine & colFehler.Count & " Fehler beim Lesen der Gerätedatendatei."
+                strError = strError & vbNewLine & (colFehler.Count - bisher) & " Fehler beim Lesen der Gerätedatendatei."
             End If
         End If
 

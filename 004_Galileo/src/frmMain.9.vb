@@ -378,7 +378,8 @@ Partial Public Class frmMain
                 Dim i As Integer = pkt.colGravPunkte.Count
                 For x = 1 To i
                     Punkt = pkt.colGravPunkte(x)
-                    txtobj.Add(Punkt.pkz & "=" & Punkt.klaffung.ToString("0.00000").PadLeft(ERG_MESSUNGEN))
+                    ' A decimal point, as in the other sections, whatever the culture.
+                    txtobj.Add(Punkt.pkz & "=" & Punkt.klaffung.ToString("0.00000").PadLeft(ERG_MESSUNGEN).Replace(",", "."))
                 Next
                 System.IO.File.AppendAllLines(Polynomdatei, txtobj)
             Finally

@@ -83,7 +83,7 @@ Public Class frmMessfahrtdrift
     End Sub
 
     Private Sub chartMenuDatei_Click(sender As Object, e As EventArgs)
-        Dim d As New OpenFileDialog
+        Dim d As New SaveFileDialog
         d.InitialDirectory = "C:\"
         d.Filter = "BMP-Dateien (*.bmp)|*.bmp"
         d.FilterIndex = 1
@@ -92,8 +92,8 @@ Public Class frmMessfahrtdrift
             datei = d.FileName
         End If
         ' The bitmap is rendered even when the dialog is cancelled, but it is written only if a
-        ' file was chosen. OpenFileDialog by default accepts only existing files, so that file is
-        ' overwritten.
+        ' file was chosen. SaveFileDialog accepts a new file name, and asks before an existing file
+        ' is overwritten.
         Dim bmp As New Bitmap(Chart1.Width, Chart1.Height)
         Chart1.DrawToBitmap(bmp, New Rectangle(0, 0, Chart1.Width, Chart1.Height))
         If datei <> "" Then
@@ -106,6 +106,8 @@ Public Class frmMessfahrtdrift
         Dim dok As New PrintDocument
         dok.DefaultPageSettings.Color = True
         AddHandler dok.PrintPage, AddressOf PrintPageHandler
+        ' Linked, so the printer chosen in the dialog is the one dok prints on.
+        dlg.Document = dok
 
         If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
             dok.Print()
@@ -134,7 +136,8 @@ Public Class frmMessfahrtdrift
         cmbMessfahrt.Items.Clear()
         cmbMessfahrt.Items.AddRange(sections)
         ' Setting Text raises cmbMessfahrt_TextChanged, so the first run is drawn here, while the
-        ' constructor is still running and before Load.
+        ' constructor is still running and before Load. A section without keys draws nothing.
+        If sections.Length = 0 Then Exit Sub
         cmbMessfahrt.Text = CStr(cmbMessfahrt.Items(0))
     End Sub
 
@@ -198,6 +201,9 @@ Public Class frmMessfahrtdrift
 
         Dim tmp() As String = Globales.IniMF.Read("Messfahrten", cmbMessfahrt.Text, "", datei).Split(","c)
         daten.AddRange(tmp)
+        ' A text typed into the combo that is no key gives one empty field: nothing to draw until
+        ' the text names a run with its 5 header fields and at least one station.
+        If daten.Count < 9 Then Exit Sub
 
         ' Fields that fail to parse stay 0. polynomgrad is capped at 3 and is used only in the
         ' title; the curve always evaluates all three coefficients.

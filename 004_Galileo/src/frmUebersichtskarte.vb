@@ -93,7 +93,8 @@ Public Class frmUebersichtskarte
 
         Try
 
-            WebRequest.Create(_wmsAdresse).GetResponse()
+            ' Closed at once, so the connection is given back for the next check.
+            WebRequest.Create(_wmsAdresse).GetResponse().Close()
 
         Catch ex As Exception
 

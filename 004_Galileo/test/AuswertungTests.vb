@@ -181,4 +181,145 @@ Public Class AuswertungTests
             Assert.Contains("""123456"" Punktkennzeichen ist nicht 10 stellig.", u.Dialoge.Texte.Single())
         End Using
     End Sub
+
+    <Fact>
+    Public Sub G3_G9_MessdateiLesenUndSpeichern()
+        Using u As New Umgebung
+            ' A stray short line, a name holding a comma, a reading in the four-field form with its
+            ' own counter, and a run name read again after its suffixed form.
+            Dim ms = File.ReadAllText(u.Datei("beispiel.ms")).Replace("Nr.1""", "Nr.1, Anfang""").Replace("[A],08:00:00,3456,462,0.010,1", "[A],08:00:00,3457.462,0.010").Replace("Fahrt1", "Fahrt2(1)")
+            File.WriteAllText(u.Datei("beispiel.ms"), ms & "x" & vbLf & ms.Substring(ms.IndexOf("[F],Fahrt2,")))
+            u.Einlesen()
+            Assert.Empty(u.Dialoge.Texte)
+            Assert.Equal({"Fahrt2(1)", "Fahrt2", "Fahrt2(2)"}, u.Haupt.GravMessung.colFah.Cast(Of Global.Galileo.clsGravFahrt).Select(Function(f) f.bezeichnung))
+            Dim messung As Global.Galileo.clsGravMessung = u.Haupt.GravMessung.colFah(1).colGeräte(1).colMessungen(1)
+            Assert.Equal("Messung Nr.1, Anfang", messung.bezeichnung)
+            Using grid As New DataGridView
+                messung.ShowInGrd(grid)
+                Assert.Equal("Messung Nr.1, Anfang", grid.Rows(0).Cells(1).Value)
+            End Using
+
+            u.Dialoge.Bei("frmAblesungen") = Sub(f)
+                                                 Dim dlg = CType(f, Global.Galileo.frmAblesungen)
+                                                 dlg.dgvAblesungen.Rows(1).Cells("AktivColumn").Value = False
+                                                 dlg.btSpeichern.PerformClick()
+                                             End Sub
+            u.Haupt.Ablesungen.PerformClick()
+            Dim zeilen = File.ReadAllLines(u.Datei("beispiel.ms"))
+            Assert.Equal("[A],08:00:00,3457,462,0.010,1", zeilen(4))
+            u.Einlesen()
+            Assert.Empty(u.Dialoge.Texte)
+            Assert.Equal("Messung Nr.1, Anfang", u.Haupt.GravMessung.colFah(1).colGeräte(1).colMessungen(1).bezeichnung)
+        End Using
+        Using u As New Umgebung("Geraetedatei=OHNE")
+            ' Without the device file, scale and height reference come with each gravimeter.
+            File.WriteAllText(u.Datei("beispiel.ms"), File.ReadAllText(u.Datei("beispiel.ms")).Replace("[G],LCR,G-123,1", "[G],LCR,G-123,1,1.0,0.215"))
+            u.Einlesen()
+            u.Dialoge.Bei("frmAblesungen") = Sub(f)
+                                                 Dim dlg = CType(f, Global.Galileo.frmAblesungen)
+                                                 dlg.dgvAblesungen.Rows(1).Cells("AktivColumn").Value = False
+                                                 dlg.btSpeichern.PerformClick()
+                                             End Sub
+            u.Haupt.Ablesungen.PerformClick()
+            Assert.Equal("[G],LCR,G-123,1,1.0,0.215", File.ReadAllLines(u.Datei("beispiel.ms"))(2))
+            u.Einlesen()
+            Assert.Empty(u.Dialoge.Texte)
+            Assert.Equal("Dateien sind eingeladen!", u.Haupt.cmdDateienEinlesen.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub G3_G8_PunktdateiMitAnfuehrungszeichenUndKurzemLetztemFeld()
+        Using u As New Umgebung
+            ' Point 2 named with a comma, point 3 with its code quoted, point 4 ending in a one-digit height.
+            Dim ps = File.ReadAllLines(u.Datei("beispiel.ps"))
+            ps(1) = ps(1).Replace("Punkt 2", """Punkt 2, Turm""")
+            ps(2) = """1234500003""" & ps(2).Substring(10)
+            ps(3) = "1234500004,0,100,000,50.92000,7.02000,100,5"
+            File.WriteAllLines(u.Datei("beispiel.ps"), ps)
+            u.Einlesen()
+            Assert.Empty(u.Dialoge.Texte)
+            Dim punkte = u.Haupt.GravPunkte.colGravPunkte.Cast(Of Global.Galileo.clsGravPunkt).ToDictionary(Function(p) p.pkz)
+            Assert.Equal("Punkt 2, Turm", punkte("1234500002").name)
+            Assert.Equal("50.95000", punkte("1234500003").breite)
+            Assert.Equal(5, punkte("1234500004").hoehe)
+
+            u.Dialoge.Bei("frmAnschlusspunkt") = Sub(f)
+                                                     Dim dlg = CType(f, Global.Galileo.frmAnschlusspunkt)
+                                                     dlg.dgvPunktdaten.Rows(3).Cells("Name").Value = "Turm, Nord"
+                                                     dlg.btSpeichern.PerformClick()
+                                                 End Sub
+            u.Haupt.Anschlusspunkte.PerformClick()
+            u.Einlesen()
+            Assert.Empty(u.Dialoge.Texte)
+            punkte = u.Haupt.GravPunkte.colGravPunkte.Cast(Of Global.Galileo.clsGravPunkt).ToDictionary(Function(p) p.pkz)
+            Assert.Equal("Punkt 2, Turm", punkte("1234500002").name)
+            Assert.Equal("Turm, Nord", punkte("1234500004").name)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BKGAusgabe_HaengtAnUndZaehltMessungenJePunkt()
+        Using u As New Umgebung
+            u.Einlesen()
+            ' Point 5 is listed but never measured.
+            File.AppendAllText(u.Datei("beispiel.ps"), "1234500005,0,100,000,50.96000,7.05000,100,60.000,100,,-0.3086,0.0,Punkt 5" & vbLf)
+            Dim punkte As New Global.Galileo.ClsGravPunktdatei
+            punkte.Read(u.Datei("beispiel.ps"), 1, New Collection)
+            For durchgang = 1 To 2
+                Dim ausgabe As New Global.Galileo.clsBKGAusgabe(u.Datei("bkg.csv"), punkte, u.Haupt.GravMessung)
+            Next
+            Dim zeilen = File.ReadAllLines(u.Datei("bkg.csv"))
+            Assert.Equal(";;Position;;", zeilen(0))
+            Assert.Equal({"4", "3", "3", "3", "4", "3", "3", "3"}, zeilen.Skip(2).Select(Function(z) z.Split(";"c).Last()))
+            Assert.StartsWith("1234500001;15.03.2021;", zeilen(2))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub G4_GeraeteblockOhneGueltigkeitsdatenGiltImmer()
+        Using u As New Umgebung
+            ' A validity period written as "- -": from the earliest date, with no end.
+            File.WriteAllText(u.Datei("beispiel.gs"), File.ReadAllText(u.Datei("beispiel.gs")).Replace("01.01.2000 31.12.2099", "- -"))
+            Dim g = Schwerewerte(Auswerten(u))
+            For Each p In Wahr
+                Assert.InRange(g(p.Key), p.Value - 0.003, p.Value + 0.003)
+            Next
+        End Using
+        Dim block As New Global.Galileo.clsGravHT With {.datum = "", .mf = "", .mg = ""}
+        Assert.Equal({"01.01.0001", "1.0", "1.0"}, {block.datum, block.mf, block.mg})
+    End Sub
+
+    <Fact>
+    Public Sub G4_MessungOhneAblesungenUndDriftbildEinesPunktes()
+        Using u As New Umgebung
+            ' Run 2 ends with a measurement that has no readings.
+            File.AppendAllText(u.Datei("beispiel.ms"), "[M],9,""Messung Nr.9"",1,1234500001,,49.8,12.5,1000.6,0.200,12.4,PKW,0.002,3456" & vbLf)
+            Dim g = Schwerewerte(Auswerten(u))
+            For Each p In Wahr
+                Assert.InRange(g(p.Key), p.Value - 0.003, p.Value + 0.003)
+            Next
+        End Using
+        Using u As New Umgebung
+            ' A third run that visits point 1 only.
+            File.AppendAllText(u.Datei("beispiel.ms"), "[F],Fahrt3,17.03.2021,-1,0,Mustermann,1" & vbLf & "[G],LCR,G-123,1" & vbLf &
+                "[M],1,""Messung Nr.1"",1,1234500001,,49.8,12.5,1005.0,0.215,12.4,PKW,0.002,3456" & vbLf & "[A],08:00:00,3456,100,0.010,1" & vbLf &
+                "[M],2,""Messung Nr.2"",1,1234500001,,49.8,12.5,1005.0,0.215,12.4,PKW,0.002,3456" & vbLf & "[A],09:00:00,3456,110,0.010,1" & vbLf)
+            u.Einlesen()
+            Dim fahrt As Global.Galileo.clsGravFahrt = u.Haupt.GravMessung.colFah("Fahrt3")
+            Using bild As New Drawing.Bitmap(800, 600)
+                Dim grafik = Drawing.Graphics.FromImage(bild)
+                Assert.Equal(0, fahrt.Messfahrtdrift(New Collection, grafik, 800, 600, fahrt, "G-123", u.Haupt.GravMessung, u.Haupt.GravPunkte, u.Haupt.GravHT, 1, 10, True))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Ablesung_FixFileSchreibtZeilenendenUm()
+        Dim datei = Path.GetTempFileName()
+        File.WriteAllText(datei, "a" & vbCr & "b")
+        Call New Global.Galileo.ClsGravAblesung().FixFile(datei)
+        Assert.Equal("a" & vbCrLf & "b", File.ReadAllText(datei))
+        File.Delete(datei)
+    End Sub
 End Class

@@ -100,6 +100,45 @@ Public Class GezeitenTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub G5_GezeitenEtgtabOhneEingabedateiImProgrammordner()
+        ' etgtab.inp is the caller's own output: neither the program folder nor the copy needs it beforehand.
+        Dim ablage = Path.Combine(Path.GetTempPath(), "ETGTAB")
+        If Directory.Exists(ablage) Then Directory.Delete(ablage, True)
+        Using u = Starte("Gezeitenberechnung=ETGTAB" & vbLf & "ETGTAB Kopieren=True")
+            File.Delete(u.Datei("programm/etgtab.inp"))
+            Dim kopie = Gezeiten(u)
+            Assert.Empty(u.Dialoge.Texte)
+            u.Optionen.ChkAblageETGTABdaten.Checked = False
+            Dim gez = Gezeiten(u)
+            Assert.Empty(u.Dialoge.Texte)
+            Assert.Equal(kopie, gez)
+            WieDll(u, gez)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub G5_GezeitenEternaMitRelativemProjektordner()
+        Using u = Starte("")
+            u.Dialoge.Bei("FrmOptionen") = Sub(f)
+                                               Dim o = CType(f, Global.Galileo.FrmOptionen)
+                                               o.cmdEternaEinstellungWiederherstellen.PerformClick()
+                                               o.cmdOK.PerformClick()
+                                           End Sub
+            u.Haupt.mExtrasOptionen.PerformClick()
+            ' A project folder of one's own, named relative to ETERNA's working folder, holding its control file.
+            Dim eterna = u.Datei("programm/et34-x-v80-gnusim/et34-ana-v80-gnusim/projects/")
+            Directory.CreateDirectory(eterna & "Lauf/PRED/600/etm")
+            File.Copy(eterna & "Auswertung/PRED/600/etm/Auswertung-PRED-600-etm.INI", eterna & "Lauf/PRED/600/etm/Lauf-PRED-600-etm.INI")
+            u.Optionen.ChkfreiWaehlbarEternaDatei.Checked = True
+            u.Optionen.txtExeETERNADateien.Text = "projects\Lauf\PRED\600\etm"
+            Dim gez = Gezeiten(u)
+            Assert.Equal({"Standardeinstellungen hergestellt"}, u.Dialoge.Texte)
+            Assert.True(File.Exists(eterna & "Lauf/PRED/600/etm/Lauf-PRED-600-etm.prd"))
+            WieDll(u, gez)
+        End Using
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         mono_runtime_set_main_args(argumente.Length, argumente)
         Environment.CurrentDirectory = arbeitsordner
