@@ -454,28 +454,28 @@ Public Class ClsGravAblesung
             Return 1
         End If
 
-        ' The compatibility layer is written to HKCU AppCompatFlags\Layers with the exe path as
-        ' value name. A selection not listed writes an empty string. With the option off, any
-        ' existing entry is removed.
+        ' The compatibility layer of the item chosen in the list is written to HKCU
+        ' AppCompatFlags\Layers with the exe path as value name. A selection not listed writes an
+        ' empty string. With the option off, any existing entry is removed.
         If FrmOptionen.ChkETGTABkompatibilitaet.Checked Then
             Dim Kompatibel As String = ""
-            If FrmOptionen.cbKompatibelEtgtab.SelectedText = "Windows 98 / Windows Me" Then
+            If FrmOptionen.cbKompatibelEtgtab.Text = "Windows 98 / Windows Me" Then
                 Kompatibel = "~ WIN98"
-            ElseIf FrmOptionen.cbKompatibelEtgtab.SelectedText = "Windows 95" Then
+            ElseIf FrmOptionen.cbKompatibelEtgtab.Text = "Windows 95" Then
                 Kompatibel = "~ WIN95"
-            ElseIf FrmOptionen.cbKompatibelEtgtab.SelectedText = "Windows XP (Service Pack 2)" Then
+            ElseIf FrmOptionen.cbKompatibelEtgtab.Text = "Windows XP (Service Pack 2)" Then
                 Kompatibel = "~ WINXPSP2"
-            ElseIf FrmOptionen.cbKompatibelEtgtab.SelectedText = "Windows XP (Service Pack 3)" Then
+            ElseIf FrmOptionen.cbKompatibelEtgtab.Text = "Windows XP (Service Pack 3)" Then
                 Kompatibel = "~ WINXPSP3"
-            ElseIf FrmOptionen.cbKompatibelEtgtab.SelectedText = "Windows Vista" Then
+            ElseIf FrmOptionen.cbKompatibelEtgtab.Text = "Windows Vista" Then
                 Kompatibel = "~ VISTARTM"
-            ElseIf FrmOptionen.cbKompatibelEtgtab.SelectedText = "Windows Vista (Service Pack 1)" Then
+            ElseIf FrmOptionen.cbKompatibelEtgtab.Text = "Windows Vista (Service Pack 1)" Then
                 Kompatibel = "~ VISTASP1"
-            ElseIf FrmOptionen.cbKompatibelEtgtab.SelectedText = "Windows Vista (Service Pack 2)" Then
+            ElseIf FrmOptionen.cbKompatibelEtgtab.Text = "Windows Vista (Service Pack 2)" Then
                 Kompatibel = "~ VISTASP2"
-            ElseIf FrmOptionen.cbKompatibelEtgtab.SelectedText = "Windows 7" Then
+            ElseIf FrmOptionen.cbKompatibelEtgtab.Text = "Windows 7" Then
                 Kompatibel = "~ WIN7RTM"
-            ElseIf FrmOptionen.cbKompatibelEtgtab.SelectedText = "Windows 8" Then
+            ElseIf FrmOptionen.cbKompatibelEtgtab.Text = "Windows 8" Then
                 Kompatibel = "~ WIN8RTM"
             End If
             SetCompatibility(pfad & "\etgtab.exe", Kompatibel)
@@ -731,8 +731,8 @@ Public Class ClsGravAblesung
         pathcommands = ""
         ' With pfadDatei set, segment 1 becomes the project name and the segments after it the sub
         ' path. Example: "D:\E\PRED\600" gives project "E", projectdir lines "D:\E\PRED\600\" and
-        ' "PRED\600\", and INI file "D:\E\PRED\600\E-PRED-600.INI". pfadDatei needs at least two
-        ' segments.
+        ' "PRED\600\", and INI file "D:\E\PRED\600\E-PRED-600.INI". A folder one level below the
+        ' drive, "D:\E", gives an empty sub path and the INI file "D:\E\E.INI".
         If Not pfadDatei = "" Then
 
             Dim lokalisierungsdatei As String = ""
@@ -759,9 +759,9 @@ Public Class ClsGravAblesung
             End Using
 
             lokalisierungsdatei = lokalisierungsdatei.Replace("\", "-")
-            lokalisierungsdatei = lokalisierungsdatei.Substring(0, lokalisierungsdatei.Length - 1) & ".INI"
+            If lokalisierungsdatei <> "" Then lokalisierungsdatei = "-" & lokalisierungsdatei.Substring(0, lokalisierungsdatei.Length - 1)
 
-            pathcommands = pfadDatei & "\" & lokalisierungsdatei_bearbeitung(1) & "-" & lokalisierungsdatei
+            pathcommands = pfadDatei & "\" & lokalisierungsdatei_bearbeitung(1) & lokalisierungsdatei & ".INI"
 
 
         Else

@@ -23,7 +23,7 @@ Public Class ClsGravPunktdatei
         inAnf = False
         anzFelder = -1
         felder.Clear()
-        For pos = 1 To zeile.Length - 1
+        For pos = 0 To zeile.Length - 1
             If zeile.Substring(pos, 1) = """" Then inAnf = Not inAnf 'Hochkommata werden erst einmal übernommen.
             If zeile.Substring(pos, 1) = "," And Not inAnf Then
                 Dim tmp As String
@@ -43,7 +43,7 @@ Public Class ClsGravPunktdatei
         ' After the loop pos equals zeile.Length, so this is the text after the last separating
         ' comma.
         t1 = zeile.Substring(lastPos, pos - lastPos)
-        If t1.Length > 1 Then
+        If t1.Length > 0 Then
             felder.Add(t1)
         End If
         Return anzFelder

@@ -317,7 +317,8 @@ Partial Public Class FrmMain
         Dim colF As New Collection
 
         colF.Clear()
-        diaSave.ShowDialog()
+        ' Cancel leaves the data unsaved and the current file name as it is.
+        If diaSave.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
         GravMessung.dateiname = diaSave.FileName
         GravMessung.Save(GravMessung.dateiname, GravMessung.veraendert, colF)
 
@@ -342,10 +343,9 @@ Partial Public Class FrmMain
     Private Sub NeuToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNeu.Click, NeuToolStripMenuItem.Click
         StatusStrip1.Items.Item(0).Text = "" 'Punktkennzeichen
         StatusStrip1.Items.Item(1).Text = ""
-        diaSave.ShowDialog()
-        ' An empty file name ends the handler before the data is cleared or the layout changes;
-        ' the status bar has already been cleared.
-        If diaSave.FileName = "" Then
+        ' Cancel or an empty file name ends the handler before the data is cleared or the layout
+        ' changes; the status bar has already been cleared.
+        If diaSave.ShowDialog <> Windows.Forms.DialogResult.OK OrElse diaSave.FileName = "" Then
             Exit Sub
         End If
         GravMessung.dateiname = diaSave.FileName
@@ -360,10 +360,10 @@ Partial Public Class FrmMain
 
         ' The pattern is preset as the file name, so the dialog opens showing .ms files.
         diaOpen.FileName = "*.ms"
-        diaOpen.ShowDialog()
-        GravMessung.dateiname = diaOpen.FileName
+        ' Cancel leaves the data and the current file name as they are.
+        If diaOpen.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
 
-        GravMessung.TestDatei(GravMessung.dateiname, colF)
+        GravMessung.TestDatei(diaOpen.FileName, colF)
         Dim sAntwort As String
         Dim i As Integer
 
@@ -375,6 +375,8 @@ Partial Public Class FrmMain
             MessageBox.Show(sAntwort, "Messdaten testen", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
+        ' Only a file that passed the test becomes the current file.
+        GravMessung.dateiname = diaOpen.FileName
 
         ' This is the same layout as when a file is opened from the command line.
         DisplayForm("11101", "101001001", "00000000-", "00000000-", "--00-00--")

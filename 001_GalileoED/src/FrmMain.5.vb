@@ -251,7 +251,8 @@ Partial Public Class FrmMain
                 DisplayFormMes("000000000")
             Else
                 cmbGms.SelectedIndex = 0
-                cmbMes.SelectedIndex = 0
+                ' The first remaining device may have no measurements.
+                If cmbMes.Items.Count > 0 Then cmbMes.SelectedIndex = 0
             End If
             DisplayFormAbl("xx00x00xx")
             Statusanzeige(True)
@@ -286,8 +287,9 @@ Partial Public Class FrmMain
                 DisplayFormMes("000000000")
             Else
                 cmbFah.SelectedIndex = 0
-                cmbGms.SelectedIndex = 0
-                cmbMes.SelectedIndex = 0
+                ' The first remaining trip may have no devices, its first device no measurements.
+                If cmbGms.Items.Count > 0 Then cmbGms.SelectedIndex = 0
+                If cmbMes.Items.Count > 0 Then cmbMes.SelectedIndex = 0
             End If
             DisplayFormAbl("xx00x00xx")
             Statusanzeige(True)

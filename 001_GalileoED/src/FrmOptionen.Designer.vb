@@ -607,7 +607,7 @@ Partial Class FrmOptionen
         '
         Me.cbKompatibelEtgtab.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cbKompatibelEtgtab.FormattingEnabled = True
-        Me.cbKompatibelEtgtab.Items.AddRange(New Object() {"Windows 95", "Windows 98 / Windows Me", "Windows XP (Service Pack 2)", "Windows XP (Service Pack 3) ", "Windows Vista", "Windows Vista (Service Pack 1)", "Windows Vista (Service Pack 2)", "Windows 7", "Windows 8"})
+        Me.cbKompatibelEtgtab.Items.AddRange(New Object() {"Windows 95", "Windows 98 / Windows Me", "Windows XP (Service Pack 2)", "Windows XP (Service Pack 3)", "Windows Vista", "Windows Vista (Service Pack 1)", "Windows Vista (Service Pack 2)", "Windows 7", "Windows 8"})
         Me.cbKompatibelEtgtab.Location = New System.Drawing.Point(451, 151)
         Me.cbKompatibelEtgtab.Name = "cbKompatibelEtgtab"
         Me.cbKompatibelEtgtab.Size = New System.Drawing.Size(295, 28)

@@ -213,18 +213,17 @@ Public Class FrmOptionen
 
             ' The file name joins all path segments after the drive with "-". Example:
             ' "D:\data\tides\run1" splits to D:, data, tides, run1; the loop gives "tides\run1\",
-            ' which becomes "tides-run1.INI", and Pfad2 is
-            ' "D:\data\tides\run1\data-tides-run1.INI".
+            ' which becomes "-tides-run1", and Pfad2 is
+            ' "D:\data\tides\run1\data-tides-run1.INI". A folder one level below the drive, such as
+            ' "D:\data", leaves pfad empty and gives "D:\data\data.INI".
             Dim splitPfad() As String = selDircektory.Split("\"c, "/"c)
             Dim Pfad2 As String
             For i As Integer = 2 To splitPfad.Length - 1
                 pfad &= splitPfad(i) & "\"
             Next
-            ' Needs at least two folder levels below the drive. With fewer, pfad is still empty,
-            ' Substring(0, -1) throws, and nothing here catches it.
-            pfad = pfad.Replace("\", "-").Substring(0, pfad.Length - 1) & ".INI"
+            If pfad <> "" Then pfad = "-" & pfad.Replace("\", "-").Substring(0, pfad.Length - 1)
 
-            Pfad2 = selDircektory & "\" & splitPfad(1) & "-" & pfad
+            Pfad2 = selDircektory & "\" & splitPfad(1) & pfad & ".INI"
 
             ' txtExeETERNADateien is updated even if writing failed, because
             ' EternaStandardeinstellungen shows its own error and does not rethrow.
@@ -284,11 +283,10 @@ Public Class FrmOptionen
             For i As Integer = 2 To teil.Length - 1
                 pfad = pfad & teil(i) & "\"
             Next
-            ' Same naming rule as in cmdBrowseExeETERNADateien_Click, with the same need for two
-            ' folder levels below the drive.
-            pfad = pfad.Replace("\", "-").Substring(0, pfad.Length - 1) & ".INI"
+            ' Same naming rule as in cmdBrowseExeETERNADateien_Click.
+            If pfad <> "" Then pfad = "-" & pfad.Replace("\", "-").Substring(0, pfad.Length - 1)
 
-            pfadEternaDateien = dateienPfad & "\" & teil(1) & "-" & pfad
+            pfadEternaDateien = dateienPfad & "\" & teil(1) & pfad & ".INI"
         Else
             If IO.Directory.Exists(Eternapfad & "\et34-ana-v80-gnusim\projects\Auswertung\PRED\600\etm") = False Then
                 IO.Directory.CreateDirectory(Eternapfad & "\et34-ana-v80-gnusim\projects\Auswertung\PRED\600\etm")

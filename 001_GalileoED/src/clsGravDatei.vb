@@ -71,6 +71,11 @@ Public Class clsGravdatei
                         Exit Sub
                     End If
                 End If
+                ' A line too short for a tag is reported like Read does.
+                If Meldung.Length < 3 Then
+                    fehler.Add("Zeile: " & CStr(count) & ". Formatfehler. Es werden mindestens 3 Zeichen erwartet")
+                    Continue Do
+                End If
                 If Meldung.Substring(0, 3) = "[F]" Then
                     felder = Meldung.Split(","c)
                     ' Counts include the tag, so [F] carries 6 values, [G] 3 and [M] 13, matching
@@ -102,8 +107,10 @@ Public Class clsGravdatei
                 End If
                 'Messung
                 If Meldung.Substring(0, 3) = "[M]" Then
-                    felder = Meldung.Split(","c)
-                    If felder.Length <> 14 Then
+                    ' Split outside quotes as in Read, so a comma in the quoted name or remark stays
+                    ' in it.
+                    felder = New String(Meldung.Length) {}
+                    If Kommatext(Meldung & ",", felder) <> 13 Then
                         fehler.Add("Zeile: " & CStr(count) & ". Formatfehler. Es werden 14 Elemente erwartet")
                     Else
                         If felder(1) = "" Then felder(1) = "0" 'Index P kann leer sein, dann wird 0 angenommen
@@ -131,9 +138,12 @@ Public Class clsGravdatei
                 'Ablesung
                 If Meldung.Substring(0, 3) = "[A]" Then
                     felder = Meldung.Split(","c)
-                    ' Only too many elements are rejected here; Read also rejects fewer than 5.
-                    If felder.Length > 6 Then
+                    ' The same element counts as in Read: 5 or 6, or 4 in the dotted form; a time
+                    ' of other than 5 or 8 characters is reported as Read does.
+                    If felder.Length < 4 OrElse felder.Length > 6 OrElse (felder.Length = 4 AndAlso Not felder(2).ToString.Contains(".")) Then
                         fehler.Add("Zeile: " & CStr(count) & ". Formatfehler. Es werden 5 oder 6 Elemente erwartet")
+                    ElseIf felder(1).ToString.Length <> 5 And felder(1).ToString.Length <> 8 Then
+                        fehler.Add("Zeile: " & CStr(count) & ". Formatfehler. Messzeitpunkt " & felder(1) & " falsch")
                     Else
                         'Feld 1. Sekunden optional
                         If IsNumeric(felder(1).ToString.Substring(0, 2)) = False Then 'Stunden
@@ -209,11 +219,12 @@ Public Class clsGravdatei
                     'Messung
                     For Each oMsg In oGrt.colMessungen
                         sMsg = "[M]," & oMsg.indexN
-                        ' The name alone is quoted so Kommatext can keep commas inside it.
+                        ' The name is quoted, and a remark with a comma too, so Kommatext can keep
+                        ' commas inside them.
                         sMsg &= ",""" & oMsg.bezeichnung & """"
                         sMsg &= "," & oMsg.status
                         sMsg &= "," & oMsg.indexP
-                        sMsg &= "," & oMsg.bemerkung
+                        If InStr(oMsg.bemerkung, ",") > 0 Then sMsg &= ",""" & oMsg.bemerkung & """" Else sMsg &= "," & oMsg.bemerkung
                         sMsg &= "," & oMsg.gravtemperatur
                         sMsg &= "," & oMsg.lufttemperatur
                         sMsg &= "," & oMsg.luftdruck
@@ -287,6 +298,11 @@ Public Class clsGravdatei
                         Exit Sub
                     End If
                 End If
+                ' A line too short for a tag is reported and skipped.
+                If Meldung.Length < 3 Then
+                    fehler.Add("Zeile: " & CStr(count) & ". Formatfehler. Es werden mindestens 3 Zeichen erwartet")
+                    Continue Do
+                End If
                 If Meldung.Substring(0, 3) = "[F]" Then
                     felder = Meldung.Split(","c)
                     If felder.Length <> 7 Then
@@ -322,10 +338,11 @@ Public Class clsGravdatei
                 End If
                 'Messung
                 If Meldung.Substring(0, 3) = "[M]" Then
-                    ' Split ignores quotes, so a comma inside the quoted name written by Save
-                    ' gives more than 14 elements and the line is rejected.
-                    felder = Meldung.Split(","c)
-                    If felder.Length <> 14 Then
+                    ' Kommatext splits outside quotes only, so a comma inside the quoted name or
+                    ' remark written by Save stays in its field; the comma appended makes it store
+                    ' the last field too.
+                    felder = New String(Meldung.Length) {}
+                    If Kommatext(Meldung & ",", felder) <> 13 Then
                         fehler.Add("Zeile: " & CStr(count) & ". Formatfehler. Es werden 14 Elemente erwartet")
                     Else
                         oMsg = New clsGravMessung
@@ -354,7 +371,8 @@ Public Class clsGravdatei
                 'Ablesung
                 If Meldung.Substring(0, 3) = "[A]" Then
                     felder = Meldung.Split(","c)
-                    If felder.Length <> 5 And felder.Length <> 6 Then
+                    ' 5 or 6 elements, or 4 in the dotted form "[A],08:15:30,5.0,12".
+                    If felder.Length < 4 OrElse felder.Length > 6 OrElse (felder.Length = 4 AndAlso Not felder(2).ToString.Contains(".")) Then
                         fehler.Add("Zeile: " & CStr(count) & ". Formatfehler. Es werden 5 oder 6 Elemente erwartet")
                     Else
                         oAbl = New ClsGravAblesung

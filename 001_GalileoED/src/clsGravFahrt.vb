@@ -230,11 +230,12 @@ Public Class clsGravFahrt
             If objGGerät2.bezeichnung = grav2 Then Exit For
         Next
 
-        If objGGerät1 Is Nothing Then
+        ' Without a match the loop variables keep the last gravimeter, so the names decide.
+        If objGGerät1 Is Nothing OrElse objGGerät1.bezeichnung <> grav1 Then
             colFehler.Add("Gravimeter Nr. 1 ist unbekannt")
             Gravimeterdrift = 1
             Exit Function
-        ElseIf objGGerät2 Is Nothing Then
+        ElseIf objGGerät2 Is Nothing OrElse objGGerät2.bezeichnung <> grav2 Then
             colFehler.Add("Gravimeter Nr. 2 ist unbekannt")
             Gravimeterdrift = 1
             Exit Function
@@ -427,7 +428,8 @@ Public Class clsGravFahrt
         For Each objGGerät In objFah.colGeräte
             If objGGerät.bezeichnung = grav Then Exit For
         Next
-        If objGGerät Is Nothing Then
+        ' Without a match the loop variable keeps the last gravimeter, so the name decides.
+        If objGGerät Is Nothing OrElse objGGerät.bezeichnung <> grav Then
             colFehler.Add("Gravimeter ist unbekannt")
             Messfahrtdrift = 1
             Exit Function
@@ -501,8 +503,9 @@ Public Class clsGravFahrt
                     px = CInt((max1 - minzeit) / maxll * px0)
                     py = CInt(py0 / 100 * rand)
                     ' Row i of n sits (i-1)/(n-1) of the usable height below the top margin. With
-                    ' three stations and 400 pixels the rows lie 0, 200 and 400 pixels down.
-                    py = CInt(py + (schrittgravzeit / (chla.Count - 1) * (i - 1)))
+                    ' three stations and 400 pixels the rows lie 0, 200 and 400 pixels down; a
+                    ' single station lies at the top margin.
+                    py = CInt(py + (schrittgravzeit / Math.Max(chla.Count - 1, 1) * (i - 1)))
                     py = CInt(py - (py0 / maxv * (min1 - min)))
 
                     ' Segments only join readings of the same station, never readings across rows.
@@ -529,7 +532,7 @@ Public Class clsGravFahrt
 
                     px = CInt((max1 - minzeit) / maxll * px0)
                     py = CInt(py0 / 100 * rand)
-                    py = CInt(py + (schrittgravzeit / (chla.Count - 1) * (i - 1)))
+                    py = CInt(py + (schrittgravzeit / Math.Max(chla.Count - 1, 1) * (i - 1)))
                     py = CInt(py - (py0 / maxv * (min1 - min)))
 
                     ' dif and zeit hold value and time of the previously labelled reading and

@@ -40,10 +40,8 @@ Public Class clsGravHT
         Set(ByVal Value As String)
             _datum = Value
             ' Dates must be ten characters with dots at positions 2 and 5, as in dd.mm.yyyy, or
-            ' the fallback is stored.
-            If Value.Length <> 10 Then _datum = "01.01.0000"
-            If Value.Substring(2, 1) <> "." Then _datum = "01.01.0000"
-            If Value.Substring(5, 1) <> "." Then _datum = "01.01.0000"
+            ' the fallback 01.01.0001, the earliest date CDate reads, is stored.
+            If Value.Length <> 10 OrElse Value.Substring(2, 1) <> "." OrElse Value.Substring(5, 1) <> "." Then _datum = "01.01.0001"
         End Set
     End Property
     Public Property von() As String
@@ -52,10 +50,8 @@ Public Class clsGravHT
         End Get
         Set(ByVal Value As String)
             _von = Value
-            ' An invalid start falls back to 01.01.0000.
-            If Value.Length <> 10 Then _von = "01.01.0000"
-            If Value.Substring(2, 1) <> "." Then _von = "01.01.0000"
-            If Value.Substring(5, 1) <> "." Then _von = "01.01.0000"
+            ' An invalid start falls back to 01.01.0001, the earliest date CDate reads.
+            If Value.Length <> 10 OrElse Value.Substring(2, 1) <> "." OrElse Value.Substring(5, 1) <> "." Then _von = "01.01.0001"
         End Set
     End Property
     Public Property bis() As String
@@ -65,9 +61,7 @@ Public Class clsGravHT
         Set(ByVal Value As String)
             _bis = Value
             ' An invalid end falls back to 31.12.9999.
-            If Value.Length <> 10 Then _bis = "31.12.9999"
-            If Value.Substring(2, 1) <> "." Then _bis = "31.12.9999"
-            If Value.Substring(5, 1) <> "." Then _bis = "31.12.9999"
+            If Value.Length <> 10 OrElse Value.Substring(2, 1) <> "." OrElse Value.Substring(5, 1) <> "." Then _bis = "31.12.9999"
         End Set
     End Property
     Public Property mf() As String

@@ -144,7 +144,7 @@ Public Class clsGravMessung
     Public Sub ShowInGrd(grd As DataGridView)
         grd.RowCount = 11
         grd.ColumnCount = 2
-        grd.Rows(0).Cells(1).Value = grd
+        grd.Rows(0).Cells(1).Value = Me.bezeichnung
         grd.Rows(1).Cells(1).Value = Me.indexP
         grd.Rows(2).Cells(1).Value = Me.status
         grd.Rows(3).Cells(1).Value = Me.mf

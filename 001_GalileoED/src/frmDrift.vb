@@ -70,10 +70,10 @@ Public Class frmDrift
     Private Sub mKontextSkala_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mKontextSkala.Click
         Dim st As String
         st = InputBox("Wert in Milligal (z.B.: 0,5)", "Skalenbereich der Gragifausgabe", maxv, 50, 50)
-        If st.Trim.Length > 0 Then
+        If IsNumeric(st) Then
             ' The string converts with the current culture, so the decimal separator follows the
-            ' system setting, as in the prompt's "0,5". Empty input, as on Cancel, keeps the old
-            ' value.
+            ' system setting, as in the prompt's "0,5". Empty input, as on Cancel, and text that
+            ' is no number keep the old value.
             maxv = st
         End If
         Anzeigen()
@@ -83,7 +83,7 @@ Public Class frmDrift
     Private Sub RandbereichInToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RandbereichInToolStripMenuItem.Click
         Dim st As String
         st = InputBox("Wert in Prozent (z.B.: 25)", "Randbereich der Gragifausgabe", rand, 50, 50)
-        If st.Trim.Length > 0 Then
+        If IsNumeric(st) Then
             rand = st
         End If
         Anzeigen()

@@ -171,6 +171,45 @@ Public Class FrmMainTests
         End Using
     End Sub
 
+    ''' <summary>Cancels a file dialog with its Cancel button, as the user does.</summary>
+    Private Shared Sub Abbrechen(o As Form)
+        Dim privat = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim dialog = o.GetType().GetField("owner", privat).GetValue(o)
+        CType(GetType(FileDialog).GetField("cancelButton", privat).GetValue(dialog), Button).PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub E2_AbbrechenUndAbgelehnteDateiBehaltenDenDateinamen()
+        Dim kaputt = Path.Combine(ordner, "kaputt.ms")
+        File.WriteAllLines(kaputt, {"[5]", "[F],Fahrt1"})
+        Dim kopie = Path.Combine(ordner, "kopie.ms")
+        Dim vorher = Inhalt(ms)
+        Using dialoge As New Dialoge, f = Starte()
+            Oeffnen(f, dialoge, ms)
+            dialoge.Bei("DialogForm") = AddressOf Abbrechen
+            ' Save as and open, both cancelled, then a file that fails the test.
+            f.SpeichernAlsToolStripMenuItem.PerformClick()
+            f.cmdRead.PerformClick()
+            Assert.Empty(dialoge.Texte)
+            Oeffnen(f, dialoge, kaputt)
+            Assert.Single(dialoge.Texte)
+            ' A change saved goes to the file opened first.
+            Waehle(f, "Fahrt1", "G-123", "Messung Nr.2")
+            f.cmdAblAdd.PerformClick()
+            f.cmdSave.PerformClick()
+            Assert.Equal(ms, f.StatusStrip1.Items(1).Text)
+            ' After a save under a new name, a cancelled New keeps the data.
+            dialoge.Dateinamen.Enqueue(kopie)
+            f.SpeichernAlsToolStripMenuItem.PerformClick()
+            f.cmdNeu.PerformClick()
+            Assert.Equal({"Fahrt1", "Fahrt2"}, f.cmbFah.Items.Cast(Of String))
+            Assert.Single(dialoge.Texte)
+        End Using
+        Assert.Equal({"[5]", "[F],Fahrt1"}, Inhalt(kaputt))
+        Assert.Equal(vorher.Length + 1, Inhalt(ms).Length)
+        Assert.Equal(Inhalt(ms), Inhalt(kopie))
+    End Sub
+
     <Fact>
     Public Sub E3_WerteBearbeitenUndSpeichern()
         Dim vorher = Inhalt(ms)
@@ -251,6 +290,76 @@ Public Class FrmMainTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub E3_LoeschenBisZuFahrtOhneGeraetUndGeraetOhneMessung()
+        ' An empty run first, and in run 1 a device without measurements before G-123.
+        Dim zeilen = Inhalt(ms).ToList()
+        zeilen.Insert(1, "[F],Leer,14.03.2021,-1,0,Mustermann,0")
+        zeilen.Insert(3, "[G],LCR,G-0,1")
+        File.WriteAllLines(ms, zeilen)
+        Using dialoge As New Dialoge, f = Starte()
+            Oeffnen(f, dialoge, ms)
+            Waehle(f, "Fahrt1", "G-123")
+            f.cmdGmsDel.PerformClick()
+            Assert.Equal({"G-0"}, f.cmbGms.Items.Cast(Of String))
+            Assert.Equal("G-0", f.cmbGms.Text)
+            Assert.Empty(f.cmbMes.Items)
+            Waehle(f, "Fahrt2")
+            f.cmdFahDel.PerformClick()
+            Assert.Equal({"Leer", "Fahrt1"}, f.cmbFah.Items.Cast(Of String))
+            Assert.Equal("Leer", f.cmbFah.Text)
+            Assert.Empty(f.cmbGms.Items)
+            Assert.Empty(dialoge.Texte)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub E3_MessdateiZeilenMitKommaPunktformUndFehlern()
+        ' A name and a remark with a comma are saved and read back.
+        Using dialoge As New Dialoge, f = Starte()
+            Oeffnen(f, dialoge, ms)
+            Waehle(f, "Fahrt1", "G-123", "Messung Nr.2")
+            Eintragen(f, f.grdMes, 0, 1, "Messung 2, Süd")
+            Eintragen(f, f.grdMes, 10, 1, "nass, windig")
+            f.SpeichernToolStripMenuItem.PerformClick()
+        End Using
+        Using dialoge As New Dialoge, f = Starte()
+            Oeffnen(f, dialoge, ms)
+            Assert.Empty(dialoge.Texte)
+            Waehle(f, "Fahrt1", "G-123", "Messung 2, Süd")
+            Assert.Equal("nass, windig", f.grdMes.Rows(10).Cells(1).Value)
+            Assert.Equal(2, f.grdAbl.RowCount)
+        End Using
+
+        ' A reading in the dotted form: counter.dial and feedback.
+        Dim punkt = Path.Combine(ordner, "punkt.ms")
+        File.WriteAllLines(punkt, Inhalt(ms).Select(Function(z, i) If(i = 4, "[A],08:00:00,3456.462,0.010", z)))
+        Using dialoge As New Dialoge, f = Starte()
+            Oeffnen(f, dialoge, punkt)
+            Assert.Empty(dialoge.Texte)
+            Waehle(f, "Fahrt1", "G-123", "Messung Nr.1")
+            Assert.Equal("462", f.grdAbl.Rows(0).Cells(2).Value)
+            Assert.Equal("0.010", f.grdAbl.Rows(0).Cells(3).Value)
+        End Using
+
+        ' Too few elements, a short time and a stray short line are reported, on opening and
+        ' when the last file is taken up again without the test.
+        Dim kaputt = Path.Combine(ordner, "kurz.ms")
+        File.WriteAllLines(kaputt, Inhalt(ms).Take(4).Concat({"[A],08:00,3456", "[A],8:00,3456,462,0.010,1", "xy"}))
+        Using dialoge As New Dialoge, f = Starte()
+            Oeffnen(f, dialoge, kaputt)
+            Assert.Equal({"Fehlerliste:" & vbNewLine & vbNewLine & "Zeile: 5. Formatfehler. Es werden 5 oder 6 Elemente erwartet" &
+                          vbNewLine & "Zeile: 6. Formatfehler. Messzeitpunkt 8:00 falsch" &
+                          vbNewLine & "Zeile: 7. Formatfehler. Es werden mindestens 3 Zeichen erwartet"}, dialoge.Texte)
+        End Using
+        ' The rejected file did not become the last file; the one opened before it did.
+        File.AppendAllLines(punkt, {"xy"})
+        Using dialoge As New Dialoge, f = Starte()
+            f.WeiterToolStripMenuItem.PerformClick()
+            Assert.Equal({"Fehlerliste:" & vbNewLine & vbNewLine & "Zeile: " & Inhalt(punkt).Length & ". Formatfehler. Es werden mindestens 3 Zeichen erwartet"}, dialoge.Texte)
+        End Using
+    End Sub
+
     ''' <summary>A copy of the program folder's tide stand-ins, so each test writes its own files.</summary>
     Private Function Programmkopie() As String
         Dim ziel = Path.Combine(ordner, "programm")
@@ -299,6 +408,62 @@ Public Class FrmMainTests
                 Assert.InRange(Math.Abs(etgtab(i) - ohne(i)), 0.002, 0.3)
                 Assert.InRange(eterna(i) - etgtab(i), -0.002, 0.002)
             Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub E4_MessungTestenMitPunktUndEichdateiInRandformen()
+        Dim erwartet As Double()
+        Using dialoge As New Dialoge, f = Starte()
+            Oeffnen(f, dialoge, ms)
+            Waehle(f, "Fahrt1", "G-123", "Messung Nr.3")
+            dialoge.Dateinamen.Enqueue(ps)
+            dialoge.Dateinamen.Enqueue(gs)
+            f.cmdMesTest.PerformClick()
+            erwartet = Reduziert(f)
+        End Using
+        ' The same point with its identifier quoted, a point whose last field is a one-digit height,
+        ' and the calibration block with a start and an end that are no dates.
+        Dim punkte = Path.Combine(ordner, "rand.ps")
+        File.WriteAllLines(punkte, {"""1234500003"",0,100,000,50.95000,7.00000,100,70.250,100,,-0.3086,0.0,Punkt 3",
+                                    "1234500004,0,100,000,50.92000,7.02000,100,5"})
+        Dim eichung = Path.Combine(ordner, "rand.gs")
+        File.WriteAllLines(eichung, Inhalt(gs).Select(Function(z) z.Replace("01.01.2000 31.12.2099", "2000 offen")))
+        Using dialoge As New Dialoge, f = Starte()
+            Oeffnen(f, dialoge, ms)
+            Waehle(f, "Fahrt1", "G-123", "Messung Nr.3")
+            dialoge.Dateinamen.Enqueue(punkte)
+            dialoge.Dateinamen.Enqueue(eichung)
+            f.cmdMesTest.PerformClick()
+            Assert.Empty(dialoge.Texte)
+            Assert.Equal(erwartet, Reduziert(f))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub E4_EtgtabKompatibilitaetNachListeneintrag()
+        Dim programm = Programmkopie()
+        Starten(programm)
+        File.WriteAllText(ini, "[Optionen]" & vbLf & "Gezeitenreduktion=1" & vbLf & "Gezeitenberechnung=ETGTAB" & vbLf &
+                               "ETGTAB Kompatibilitaet=True" & vbLf & "ETGTAB Kompatibilitaetsmodus=3" & vbLf)
+        Dim schluessel = "Software\Microsoft\Windows NT\CurrentVersion\AppCompatFlags\Layers"
+        Using dialoge As New Dialoge, f = Starte()
+            Oeffnen(f, dialoge, ms)
+            Waehle(f, "Fahrt1", "G-123", "Messung Nr.3")
+            dialoge.Dateinamen.Enqueue(ps)
+            dialoge.Dateinamen.Enqueue(gs)
+            f.cmdMesTest.PerformClick()
+            Assert.Equal("Windows XP (Service Pack 3)", Optionen.cbKompatibelEtgtab.Text)
+            Using layers = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(schluessel)
+                Assert.Equal("~ WINXPSP3", layers.GetValue(programm & "\etgtab.exe"))
+            End Using
+            ' With the option off the program takes its entry away again.
+            Optionen.ChkETGTABkompatibilitaet.Checked = False
+            f.cmdMesTest.PerformClick()
+            Using layers = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(schluessel)
+                Assert.Null(layers.GetValue(programm & "\etgtab.exe"))
+            End Using
+            Assert.Empty(dialoge.Texte)
         End Using
     End Sub
 
@@ -368,6 +533,71 @@ Public Class FrmMainTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub E5_DriftMitUnbekanntemGeraetEinerStationUndFalscherEingabe()
+        File.AppendAllLines(gs, File.ReadAllLines(gs).Skip(1).Select(Function(z) z.Replace("G-123", "G-124")))
+        Using dialoge As New Dialoge, f = Starte(), bild As New Bitmap(600, 400), g = Graphics.FromImage(bild)
+            ' A gravimeter the run does not have is reported, not replaced by another.
+            Oeffnen(f, dialoge, ms)
+            Waehle(f, "Fahrt1", "G-123")
+            dialoge.Dateinamen.Enqueue(gs)
+            dialoge.Eingaben.Enqueue("G-999")
+            f.cmdFahDrift.PerformClick()
+            Dialoge.Abarbeiten()
+            Assert.Equal(1, Drift.fah.Messfahrtdrift(Drift.colFehler, g, False, bild.Width, bild.Height, Drift.fah, Drift.grav1, Drift.mes,
+                                                     Drift.pkt, Drift.ht, Drift.maxv, Drift.rand, True))
+            Assert.Contains("Gravimeter ist unbekannt", Drift.colFehler.Cast(Of String))
+
+            ' Scale and border keep their values on text that is no number.
+            dialoge.Eingaben.Enqueue("viel")
+            Drift.mKontextSkala.PerformClick()
+            dialoge.Eingaben.Enqueue("breit")
+            Drift.RandbereichInToolStripMenuItem.PerformClick()
+            Assert.Equal(0.5, Drift.maxv)
+            Assert.Equal(25.0, Drift.rand)
+            dialoge.Eingaben.Enqueue("0,2")
+            Drift.mKontextSkala.PerformClick()
+            Assert.Equal(0.2, Drift.maxv)
+
+            ' A run measured at one station only.
+            Dim eine = Path.Combine(ordner, "eine.ms")
+            Dim zeilen = Inhalt(ms)
+            File.WriteAllLines(eine, zeilen.Take(6).Concat(zeilen.Skip(21).Take(3)))
+            Oeffnen(f, dialoge, eine)
+            Waehle(f, "Fahrt1", "G-123")
+            dialoge.Eingaben.Enqueue("G-123")
+            f.cmdFahDrift.PerformClick()
+            Dialoge.Abarbeiten()
+            Assert.Equal(0, Drift.fah.Messfahrtdrift(Drift.colFehler, g, False, bild.Width, bild.Height, Drift.fah, Drift.grav1, Drift.mes,
+                                                     Drift.pkt, Drift.ht, Drift.maxv, Drift.rand, True))
+            Assert.True(Blau(bild).Count() > 50)
+            Assert.Empty(dialoge.Texte)
+        End Using
+
+        ' Two gravimeters, one name unknown.
+        Dim zwei = Path.Combine(ordner, "zwei.ms")
+        Dim erste = Inhalt(ms).TakeWhile(Function(z) Not z.StartsWith("[F],Fahrt2")).ToList()
+        erste(1) = "[F],Fahrt1,15.03.2021,-1,0,Mustermann,2"
+        File.WriteAllLines(zwei, erste.Concat(erste.Skip(2).Select(Function(z) If(z.StartsWith("[G]"), "[G],LCR,G-124,1", z))))
+        Using dialoge As New Dialoge, f = Starte(), bild As New Bitmap(600, 400), g = Graphics.FromImage(bild)
+            Oeffnen(f, dialoge, zwei)
+            Waehle(f, "Fahrt1", "G-123")
+            dialoge.Dateinamen.Enqueue(ps)
+            dialoge.Dateinamen.Enqueue(gs)
+            dialoge.Eingaben.Enqueue("G-123")
+            dialoge.Eingaben.Enqueue("G-999")
+            f.GravimeterdriftToolStripMenuItem.PerformClick()
+            Dialoge.Abarbeiten()
+            Assert.Equal(1, Drift.fah.Gravimeterdrift(Drift.colFehler, g, bild.Width, bild.Height, Drift.fah, Drift.grav1, Drift.grav2,
+                                                      Drift.mes, Drift.pkt, Drift.ht, Drift.maxv, False))
+            Assert.Contains("Gravimeter Nr. 2 ist unbekannt", Drift.colFehler.Cast(Of String))
+            Assert.Equal(1, Drift.fah.Gravimeterdrift(Drift.colFehler, g, bild.Width, bild.Height, Drift.fah, "G-999", "G-124",
+                                                      Drift.mes, Drift.pkt, Drift.ht, Drift.maxv, False))
+            Assert.Contains("Gravimeter Nr. 1 ist unbekannt", Drift.colFehler.Cast(Of String))
+            Assert.Empty(dialoge.Texte)
+        End Using
+    End Sub
+
     Private Function Blau(b As Bitmap) As IEnumerable(Of Point)
         Return From x In Enumerable.Range(0, b.Width) From y In Enumerable.Range(0, b.Height)
                Where b.GetPixel(x, y).ToArgb() = Color.Blue.ToArgb() Select New Point(x, y)
@@ -432,6 +662,39 @@ Public Class FrmMainTests
             f.OptionenToolStripMenuItem1.PerformClick()
             Assert.Single(Directory.GetFiles(eigener, "*-gezeiten-lauf.INI"))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub E6_EternaDateienInOrdnerDirektUnterDemLaufwerk()
+        ' The top folder of the temporary folder, one level below the drive.
+        Dim oben = Path.Combine(Path.GetPathRoot(ordner), ordner.Substring(Path.GetPathRoot(ordner).Length).Split(Path.DirectorySeparatorChar)(0))
+        Dim steuerdatei = Path.Combine(oben, Path.GetFileName(oben) & ".INI")
+        Try
+            Using dialoge As New Dialoge, f = Starte()
+                dialoge.Bei("FrmOptionen") = Sub(o)
+                                                 Dim optionen = CType(o, GalileoED.FrmOptionen)
+                                                 optionen.ChkfreiWaehlbarEternaDatei.Checked = True
+                                                 optionen.txtExeETERNADateien.Text = oben
+                                                 optionen.cmdEternaEinstellungWiederherstellen.PerformClick()
+                                                 File.Delete(steuerdatei)
+                                                 optionen.cmdBrowseExeETERNADateien.PerformClick()
+                                                 optionen.cmdClose.PerformClick()
+                                             End Sub
+                ' The folder dialog: the folder chosen, then OK.
+                dialoge.Bei("DialogForm") = Sub(o)
+                                                Dim privat = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                                                Dim dialog = o.GetType().GetField("owner", privat).GetValue(o)
+                                                GetType(FolderBrowserDialog).GetField("selectedPath", privat).SetValue(dialog, oben)
+                                                CType(GetType(FolderBrowserDialog).GetField("okButton", privat).GetValue(dialog), Button).PerformClick()
+                                            End Sub
+                f.OptionenToolStripMenuItem1.PerformClick()
+                Assert.Equal({"Standardeinstellungen hergestellt", "Standardeinstellungen hergestellt"}, dialoge.Texte)
+                Assert.True(File.Exists(steuerdatei))
+                Assert.Equal(oben, Optionen.txtExeETERNADateien.Text)
+            End Using
+        Finally
+            File.Delete(steuerdatei)
+        End Try
     End Sub
 
     <Fact>
