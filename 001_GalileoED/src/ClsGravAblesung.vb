@@ -389,7 +389,7 @@ Public Class ClsGravAblesung
                     PfadETERNA &= "\et34-x-v80-gnusim"
                 Else
                     PfadETERNA = IO.Path.GetDirectoryName(PfadETERNA)
-                    Dim pfadeterna_zerlegt = PfadETERNA.Split(New Char() {"\"})
+                    Dim pfadeterna_zerlegt = PfadETERNA.Split(New Char() {"\"c, "/"c})
                     Dim gekürztePfad As String = ""
                     For i = 0 To pfadeterna_zerlegt.Count - 2
                         gekürztePfad &= pfadeterna_zerlegt(i) & "\"
@@ -736,7 +736,7 @@ Public Class ClsGravAblesung
         If Not pfadDatei = "" Then
 
             Dim lokalisierungsdatei As String = ""
-            Dim lokalisierungsdatei_bearbeitung() As String = pfadDatei.Split(New Char() {"\"})
+            Dim lokalisierungsdatei_bearbeitung() As String = pfadDatei.Split(New Char() {"\"c, "/"c})
 
             For i = 2 To lokalisierungsdatei_bearbeitung.Length - 1
                 lokalisierungsdatei &= lokalisierungsdatei_bearbeitung(i) & "\"

@@ -567,7 +567,7 @@ Korr_Feedb_Ende:
                 ' "D:\ET": both the file name and its folder are dropped, and the trailing
                 ' backslash is cut below.
                 pfadEXE = System.IO.Path.GetDirectoryName(pfadEXE)
-                Dim straePfadEXE() As String = pfadEXE.Split(CChar("\"))
+                Dim straePfadEXE() As String = pfadEXE.Split("\"c, "/"c)
                 Dim strPfadEXE As String = ""
                 For i As Integer = 0 To straePfadEXE.Count - 2
                     strPfadEXE = strPfadEXE & straePfadEXE(i) & "\"
@@ -922,7 +922,7 @@ Korr_Feedb_Ende:
 
             Dim pfadDatei1 As String = ""
             Dim pfadDatei2 As String = ""
-            Dim pfadDateistrane() As String = pfadDatei.Split(CChar("\"))
+            Dim pfadDateistrane() As String = pfadDatei.Split("\"c, "/"c)
             'Die ersten Verzeichnisse wählen wir nicht aus, da die Datei in diesem Verzeichnis angelegt wird und liegenbleibt
             For i As Integer = 2 To pfadDateistrane.Length - 1
                 pfadDatei1 = pfadDatei1 & pfadDateistrane(i) & "\"
