@@ -916,8 +916,8 @@ Korr_Feedb_Ende:
         ' Example: "projects\Auswertung\PRED\600\etm" gives pfadDatei2
         ' "projects\Auswertung\PRED\600\etm\", pfadDatei1 "PRED\600\etm\", project "Auswertung"
         ' and the INI "Auswertung-PRED-600-etm.INI" in that folder, the same layout as the default
-        ' branch. With only two parts pfadDatei1 stays empty and the Substring building the INI
-        ' name throws.
+        ' branch. With only two parts pfadDatei1 stays empty and the INI is "<project>.INI", as the
+        ' options dialog names it.
         If pfadDatei <> "" And FrmOptionen.ChkfreiWaehlbarEternaDatei.Checked Then
 
             Dim pfadDatei1 As String = ""
@@ -954,8 +954,8 @@ Korr_Feedb_Ende:
 
             End Using
 
-            pfadDatei1 = pfadDatei1.Replace("\", "-").Substring(0, pfadDatei1.Length - 1) & ".INI"
-            pfadIni = pfadDatei & "\" & pfadDateistrane(1) & "-" & pfadDatei1
+            If pfadDatei1 <> "" Then pfadDatei1 = "-" & pfadDatei1.Replace("\", "-").Substring(0, pfadDatei1.Length - 1)
+            pfadIni = pfadDatei & "\" & pfadDateistrane(1) & pfadDatei1 & ".INI"
         Else
             'projectdir = 'projects\Auswertung\
             '             'PRED\600\etm\

@@ -136,6 +136,13 @@ Public Class GezeitenTests
             Assert.Equal({"Standardeinstellungen hergestellt"}, u.Dialoge.Texte)
             Assert.True(File.Exists(eterna & "Lauf/PRED/600/etm/Lauf-PRED-600-etm.prd"))
             WieDll(u, gez)
+            ' A project folder with no sub path: its control file is "<project>.INI".
+            Directory.CreateDirectory(eterna & "Einzel")
+            File.Copy(eterna & "Lauf/PRED/600/etm/Lauf-PRED-600-etm.INI", eterna & "Einzel/Einzel.INI")
+            u.Optionen.txtExeETERNADateien.Text = "projects\Einzel"
+            u.Optionen.optGezeitenETERNA.Checked = True
+            WieDll(u, Gezeiten(u))
+            Assert.True(File.Exists(eterna & "Einzel/Einzel.prd"))
         End Using
     End Sub
 
