@@ -669,6 +669,7 @@ Public Class FrmMainTests
         ' The top folder of the temporary folder, one level below the drive.
         Dim oben = Path.Combine(Path.GetPathRoot(ordner), ordner.Substring(Path.GetPathRoot(ordner).Length).Split(Path.DirectorySeparatorChar)(0))
         Dim steuerdatei = Path.Combine(oben, Path.GetFileName(oben) & ".INI")
+        Starten(Programmkopie())
         Try
             Using dialoge As New Dialoge, f = Starte()
                 dialoge.Bei("FrmOptionen") = Sub(o)
@@ -691,9 +692,21 @@ Public Class FrmMainTests
                 Assert.Equal({"Standardeinstellungen hergestellt", "Standardeinstellungen hergestellt"}, dialoge.Texte)
                 Assert.True(File.Exists(steuerdatei))
                 Assert.Equal(oben, Optionen.txtExeETERNADateien.Text)
+
+                ' The tide correction by ETERNA uses that control file.
+                Optionen.chkGezeitenreduktion.Checked = True
+                Optionen.optGezeitenETERNA.Checked = True
+                Oeffnen(f, dialoge, ms)
+                Waehle(f, "Fahrt1", "G-123", "Messung Nr.3")
+                dialoge.Dateinamen.Enqueue(ps)
+                dialoge.Dateinamen.Enqueue(gs)
+                f.cmdMesTest.PerformClick()
+                Assert.Equal(2, Reduziert(f).Length)
+                Assert.True(File.Exists(Path.ChangeExtension(steuerdatei, "prd")))
             End Using
         Finally
             File.Delete(steuerdatei)
+            File.Delete(Path.ChangeExtension(steuerdatei, "prd"))
         End Try
     End Sub
 
