@@ -73,6 +73,24 @@ Public Class FrmMainTests
         Return File.ReadAllLines(datei)
     End Function
 
+    ''' <summary>Writes run 1 of the example, measured again with a second gravimeter G-124 whose first
+    ''' reading is 0.010 higher, to <paramref name="ziel"/>, opens it and asks for the drift of G-123
+    ''' against <paramref name="grav2"/>.</summary>
+    Private Sub GravimeterdriftZweierGeraete(f As FrmMain, dialoge As Dialoge, ziel As String, grav2 As String)
+        Dim zeilen = Inhalt(ms).TakeWhile(Function(z) Not z.StartsWith("[F],Fahrt2")).ToList()
+        zeilen(1) = "[F],Fahrt1,15.03.2021,-1,0,Mustermann,2"
+        zeilen.AddRange(zeilen.Skip(2).Select(Function(z) If(z.StartsWith("[G]"), "[G],LCR,G-124,1", z.Replace(",462,", ",472,"))).ToList())
+        File.WriteAllLines(ziel, zeilen)
+        Oeffnen(f, dialoge, ziel)
+        Waehle(f, "Fahrt1", "G-123")
+        dialoge.Dateinamen.Enqueue(ps)
+        dialoge.Dateinamen.Enqueue(gs)
+        dialoge.Eingaben.Enqueue("G-123")
+        dialoge.Eingaben.Enqueue(grav2)
+        f.GravimeterdriftToolStripMenuItem.PerformClick()
+        Dialoge.Abarbeiten()
+    End Sub
+
     <Fact>
     Public Sub E1_StartOeffnetDieDateiDerKommandozeile()
         Starten(Programmordner, ms)
@@ -491,20 +509,9 @@ Public Class FrmMainTests
     <Fact>
     Public Sub E5_GravimeterdriftZweierGeraete()
         ' Run 1 measured with two gravimeters in the same order of stations.
-        Dim zeilen = Inhalt(ms).TakeWhile(Function(z) Not z.StartsWith("[F],Fahrt2")).ToList()
-        zeilen(1) = "[F],Fahrt1,15.03.2021,-1,0,Mustermann,2"
-        zeilen.AddRange(zeilen.Skip(2).Select(Function(z) If(z.StartsWith("[G]"), "[G],LCR,G-124,1", z.Replace(",462,", ",472,"))).ToList())
-        File.WriteAllLines(ms, zeilen)
         File.AppendAllLines(gs, File.ReadAllLines(gs).Skip(1).Select(Function(z) z.Replace("G-123", "G-124")))
         Using dialoge As New Dialoge, f = Starte()
-            Oeffnen(f, dialoge, ms)
-            Waehle(f, "Fahrt1", "G-123")
-            dialoge.Dateinamen.Enqueue(ps)
-            dialoge.Dateinamen.Enqueue(gs)
-            dialoge.Eingaben.Enqueue("G-123")
-            dialoge.Eingaben.Enqueue("G-124")
-            f.GravimeterdriftToolStripMenuItem.PerformClick()
-            Dialoge.Abarbeiten()
+            GravimeterdriftZweierGeraete(f, dialoge, ms, "G-124")
             Assert.Equal("GalileoED - Gravimeterdrift", Drift.Text)
             Assert.Empty(dialoge.Texte)
             ' Without labels the blue is the curve and its markers. The first difference is 0 by
@@ -575,19 +582,8 @@ Public Class FrmMainTests
         End Using
 
         ' Two gravimeters, one name unknown.
-        Dim zwei = Path.Combine(ordner, "zwei.ms")
-        Dim erste = Inhalt(ms).TakeWhile(Function(z) Not z.StartsWith("[F],Fahrt2")).ToList()
-        erste(1) = "[F],Fahrt1,15.03.2021,-1,0,Mustermann,2"
-        File.WriteAllLines(zwei, erste.Concat(erste.Skip(2).Select(Function(z) If(z.StartsWith("[G]"), "[G],LCR,G-124,1", z))))
         Using dialoge As New Dialoge, f = Starte(), bild As New Bitmap(600, 400), g = Graphics.FromImage(bild)
-            Oeffnen(f, dialoge, zwei)
-            Waehle(f, "Fahrt1", "G-123")
-            dialoge.Dateinamen.Enqueue(ps)
-            dialoge.Dateinamen.Enqueue(gs)
-            dialoge.Eingaben.Enqueue("G-123")
-            dialoge.Eingaben.Enqueue("G-999")
-            f.GravimeterdriftToolStripMenuItem.PerformClick()
-            Dialoge.Abarbeiten()
+            GravimeterdriftZweierGeraete(f, dialoge, Path.Combine(ordner, "zwei.ms"), "G-999")
             Assert.Equal(1, Drift.fah.Gravimeterdrift(Drift.colFehler, g, bild.Width, bild.Height, Drift.fah, Drift.grav1, Drift.grav2,
                                                       Drift.mes, Drift.pkt, Drift.ht, Drift.maxv, False))
             Assert.Contains("Gravimeter Nr. 2 ist unbekannt", Drift.colFehler.Cast(Of String))

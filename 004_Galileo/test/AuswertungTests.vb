@@ -182,6 +182,16 @@ Public Class AuswertungTests
         End Using
     End Sub
 
+    ''' <summary>Switches the second reading off in the Ablesungen dialog and saves the .ms.</summary>
+    Private Shared Sub ZweiteAblesungAbschalten(u As Umgebung)
+        u.Dialoge.Bei("frmAblesungen") = Sub(f)
+                                             Dim dlg = CType(f, Global.Galileo.frmAblesungen)
+                                             dlg.dgvAblesungen.Rows(1).Cells("AktivColumn").Value = False
+                                             dlg.btSpeichern.PerformClick()
+                                         End Sub
+        u.Haupt.Ablesungen.PerformClick()
+    End Sub
+
     <Fact>
     Public Sub G3_G9_MessdateiLesenUndSpeichern()
         Using u As New Umgebung
@@ -199,12 +209,7 @@ Public Class AuswertungTests
                 Assert.Equal("Messung Nr.1, Anfang", grid.Rows(0).Cells(1).Value)
             End Using
 
-            u.Dialoge.Bei("frmAblesungen") = Sub(f)
-                                                 Dim dlg = CType(f, Global.Galileo.frmAblesungen)
-                                                 dlg.dgvAblesungen.Rows(1).Cells("AktivColumn").Value = False
-                                                 dlg.btSpeichern.PerformClick()
-                                             End Sub
-            u.Haupt.Ablesungen.PerformClick()
+            ZweiteAblesungAbschalten(u)
             Dim zeilen = File.ReadAllLines(u.Datei("beispiel.ms"))
             Assert.Equal("[A],08:00:00,3457,462,0.010,1", zeilen(4))
             u.Einlesen()
@@ -215,12 +220,7 @@ Public Class AuswertungTests
             ' Without the device file, scale and height reference come with each gravimeter.
             File.WriteAllText(u.Datei("beispiel.ms"), File.ReadAllText(u.Datei("beispiel.ms")).Replace("[G],LCR,G-123,1", "[G],LCR,G-123,1,1.0,0.215"))
             u.Einlesen()
-            u.Dialoge.Bei("frmAblesungen") = Sub(f)
-                                                 Dim dlg = CType(f, Global.Galileo.frmAblesungen)
-                                                 dlg.dgvAblesungen.Rows(1).Cells("AktivColumn").Value = False
-                                                 dlg.btSpeichern.PerformClick()
-                                             End Sub
-            u.Haupt.Ablesungen.PerformClick()
+            ZweiteAblesungAbschalten(u)
             Assert.Equal("[G],LCR,G-123,1,1.0,0.215", File.ReadAllLines(u.Datei("beispiel.ms"))(2))
             u.Einlesen()
             Assert.Empty(u.Dialoge.Texte)

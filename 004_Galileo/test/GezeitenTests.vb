@@ -41,6 +41,17 @@ Public Class GezeitenTests
     End Function
 
     ''' <summary>The same evaluation by Gezeiten.dll agrees within a few µGal.</summary>
+    ''' <summary>ETERNA, the default method: "Standardeinstellungen wiederherstellen" in the options, then OK.</summary>
+    Private Shared Sub EternaStandardeinstellungen(u As Umgebung)
+        u.Dialoge.Bei("FrmOptionen") = Sub(f)
+                                           Dim o = CType(f, Global.Galileo.FrmOptionen)
+                                           Assert.True(o.optGezeitenETERNA.Checked)
+                                           o.cmdEternaEinstellungWiederherstellen.PerformClick()
+                                           o.cmdOK.PerformClick()
+                                       End Sub
+        u.Haupt.mExtrasOptionen.PerformClick()
+    End Sub
+
     Private Shared Sub WieDll(u As Umgebung, gez As Double())
         u.Optionen.optGezeitenDll.Checked = True
         Dim dll = Gezeiten(u)
@@ -86,13 +97,7 @@ Public Class GezeitenTests
     <Fact>
     Public Sub G5_GezeitenEternaNachStandardeinstellungen()
         Using u = Starte("")
-            u.Dialoge.Bei("FrmOptionen") = Sub(f)
-                                               Dim o = CType(f, Global.Galileo.FrmOptionen)
-                                               Assert.True(o.optGezeitenETERNA.Checked)
-                                               o.cmdEternaEinstellungWiederherstellen.PerformClick()
-                                               o.cmdOK.PerformClick()
-                                           End Sub
-            u.Haupt.mExtrasOptionen.PerformClick()
+            EternaStandardeinstellungen(u)
             Dim gez = Gezeiten(u)
             Assert.Equal({"Standardeinstellungen hergestellt"}, u.Dialoge.Texte)
             Assert.True(File.Exists(u.Datei("programm/et34-x-v80-gnusim/et34-ana-v80-gnusim/projects/Auswertung/PRED/600/etm/Auswertung-PRED-600-etm.prd")))
@@ -120,12 +125,7 @@ Public Class GezeitenTests
     <Fact>
     Public Sub G5_GezeitenEternaMitRelativemProjektordner()
         Using u = Starte("")
-            u.Dialoge.Bei("FrmOptionen") = Sub(f)
-                                               Dim o = CType(f, Global.Galileo.FrmOptionen)
-                                               o.cmdEternaEinstellungWiederherstellen.PerformClick()
-                                               o.cmdOK.PerformClick()
-                                           End Sub
-            u.Haupt.mExtrasOptionen.PerformClick()
+            EternaStandardeinstellungen(u)
             ' A project folder of one's own, named relative to ETERNA's working folder, holding its control file.
             Dim eterna = u.Datei("programm/et34-x-v80-gnusim/et34-ana-v80-gnusim/projects/")
             Directory.CreateDirectory(eterna & "Lauf/PRED/600/etm")
