@@ -242,12 +242,9 @@ Partial Public Class ucKarte
                                     ' M carries klaffung, but only for points whose ap is not "0"
                                     ' and only when artAusgl is not 0. Otherwise M is 0.0.
                                     If Punkt.ap = "0" Or artAusgl = 0 Then
-                                        ' A comma is swapped for a point and read invariantly, so
-                                        ' "7.5" and "7,5" both read as 7.5 in any culture. The same
-                                        ' swap is used wherever coordinates are parsed below.
-                                        punktentwurf = MapPoint.CreateWithM(Double.Parse(Punkt.laenge.Replace(",", "."), Globalization.CultureInfo.InvariantCulture), Double.Parse(Punkt.breite.Replace(",", "."), Globalization.CultureInfo.InvariantCulture), Punkt.hoehe, 0.0, spatialRefStart)
+                                        punktentwurf = MapPoint.CreateWithM(Koordinate(Punkt.laenge), Koordinate(Punkt.breite), Punkt.hoehe, 0.0, spatialRefStart)
                                     Else
-                                        punktentwurf = MapPoint.CreateWithM(Double.Parse(Punkt.laenge.Replace(",", "."), Globalization.CultureInfo.InvariantCulture), Double.Parse(Punkt.breite.Replace(",", "."), Globalization.CultureInfo.InvariantCulture), Punkt.hoehe, Punkt.klaffung, spatialRefStart)
+                                        punktentwurf = MapPoint.CreateWithM(Koordinate(Punkt.laenge), Koordinate(Punkt.breite), Punkt.hoehe, Punkt.klaffung, spatialRefStart)
                                     End If
 
 
@@ -597,8 +594,8 @@ Partial Public Class ucKarte
                         For Each punkt As clsGravPunkt In gravPunkte.punkte
                             If messung.indexP = punkt.pkz Then
                                 punktenTdeckung = True
-                                Dim y As Double = Double.Parse(punkt.breite.Replace(",", "."), Globalization.CultureInfo.InvariantCulture)
-                                Dim x As Double = Double.Parse(punkt.laenge.Replace(",", "."), Globalization.CultureInfo.InvariantCulture)
+                                Dim y As Double = Koordinate(punkt.breite)
+                                Dim x As Double = Koordinate(punkt.laenge)
                                 If first = True Then
                                     yVorher = y
                                     xVorher = x
@@ -747,7 +744,7 @@ Partial Public Class ucKarte
 
                 ' Z is the height and M is the gravity value here. The shapefile export instead
                 ' puts klaffung, or 0, into M.
-                Dim lagePunkt As MapPoint = GeometryEngine.Project(MapPoint.CreateWithM(Double.Parse(punkt.laenge.Replace(",", "."), Globalization.CultureInfo.InvariantCulture), Double.Parse(punkt.breite.Replace(",", "."), Globalization.CultureInfo.InvariantCulture), punkt.hoehe, punkt.schwere, spatialRefStart), spatialRefZiel)
+                Dim lagePunkt As MapPoint = GeometryEngine.Project(MapPoint.CreateWithM(Koordinate(punkt.laenge), Koordinate(punkt.breite), punkt.hoehe, punkt.schwere, spatialRefStart), spatialRefZiel)
                 Dim roadStopGraphic As New Graphic(lagePunkt, attdictionary, simpleMarkerSymbolCross_Trieb)
                 symbolListe.Add(roadStopGraphic)
             End If
@@ -1308,6 +1305,14 @@ Partial Public Class ucKarte
         End If
     End Sub
 
+    ''' <summary>
+    ''' Reads a coordinate of the handover file: a comma is swapped for a point and read
+    ''' invariantly, so "7.5" and "7,5" both give 7.5 in any culture.
+    ''' </summary>
+    Private Shared Function Koordinate(text As String) As Double
+        Return Double.Parse(text.Replace(",", "."), Globalization.CultureInfo.InvariantCulture)
+    End Function
+
     Private Sub SetzeViewPointCenter()
         Try
             Dim x As New List(Of Double)
@@ -1315,8 +1320,8 @@ Partial Public Class ucKarte
             Dim xStart As Double = 0
             Dim yStart As Double = 0
             For Each punkt As clsGravPunkt In gravPunkte.punkte
-                x.Add(Double.Parse(punkt.laenge.Replace(",", "."), Globalization.CultureInfo.InvariantCulture))
-                y.Add(Double.Parse(punkt.breite.Replace(",", "."), Globalization.CultureInfo.InvariantCulture))
+                x.Add(Koordinate(punkt.laenge))
+                y.Add(Koordinate(punkt.breite))
 
                 xStart = xStart + x(x.Count - 1)
                 yStart = yStart + y(y.Count - 1)
@@ -1335,7 +1340,7 @@ Partial Public Class ucKarte
             Dim first As Boolean = True
             ' The view is centred on the real point nearest to that mean, not on the mean itself.
             For Each punkt As clsGravPunkt In gravPunkte.punkte
-                Dim Punkt79 As MapPoint = GeometryEngine.Project(New MapPoint(Double.Parse(punkt.laenge.Replace(",", "."), Globalization.CultureInfo.InvariantCulture), Double.Parse(punkt.breite.Replace(",", "."), Globalization.CultureInfo.InvariantCulture), spatialRefStart), spatialRefZiel)
+                Dim Punkt79 As MapPoint = GeometryEngine.Project(New MapPoint(Koordinate(punkt.laenge), Koordinate(punkt.breite), spatialRefStart), spatialRefZiel)
                 Dim aBetrag As Double = Math.Sqrt(Math.Pow(Punkt79.X - centerPoint.X, 2) + Math.Pow(Punkt79.Y - centerPoint.Y, 2))
 
                 If first = True Then

@@ -21,9 +21,7 @@ Public Class frmAnschlusspunkt
         ' Each slot holds a copy of its point, so Abbrechen can restore what the edits changed.
         For Each grpunkt As clsGravPunkt In clsGravPunte.colGravPunkte
             zwischenSpeicher(i) = New clsGravPunkt
-            For Each feld In GetType(clsGravPunkt).GetFields()
-                feld.SetValue(zwischenSpeicher(i), feld.GetValue(grpunkt))
-            Next
+            FelderKopieren(grpunkt, zwischenSpeicher(i))
             i += 1
         Next
         gravPunkt = clsGravPunte
@@ -99,13 +97,18 @@ Public Class frmAnschlusspunkt
         Dim i As Integer = 0
         For Each grpunkt As clsGravPunkt In gravPunkt.colGravPunkte
             Dim zwischenpunkt As clsGravPunkt = zwischenSpeicher(i)
-            For Each feld In GetType(clsGravPunkt).GetFields()
-                feld.SetValue(grpunkt, feld.GetValue(zwischenpunkt))
-            Next
+            FelderKopieren(zwischenpunkt, grpunkt)
             i += 1
         Next
         _inhaltChanged = False
         Me.Close()
+    End Sub
+
+    ''' <summary>Copies every field of one point to another.</summary>
+    Private Shared Sub FelderKopieren(von As clsGravPunkt, nach As clsGravPunkt)
+        For Each feld In GetType(clsGravPunkt).GetFields()
+            feld.SetValue(nach, feld.GetValue(von))
+        Next
     End Sub
 
     Private Sub btSpeichern_Click(sender As Object, e As EventArgs) Handles btSpeichern.Click
