@@ -132,8 +132,7 @@ Partial Public Class ucKarte
         Me._wmsDienst = dienstAdresse
         Me._variante = varianteName
 
-        Dim _wmsLayerID As List(Of String) = New List(Of String)
-        _wmsLayerID = Me.GetLayerName(dienstAdresse)
+        Dim _wmsLayerID As List(Of String) = Me.GetLayerName(dienstAdresse)
 
         ' If no layer name could be read, the index access below throws, and the constructor's
         ' catch shows the message.
@@ -281,7 +280,7 @@ Partial Public Class ucKarte
             For Each teilLine As Polyline In polyLinienfurshp
                 ' Segments built in ErstellLinienSymbole have a single part, so each one becomes
                 ' one shapefile polyline and matches one index entry.
-                For Each partLine As ReadOnlyPart In CType(teilLine, Multipart).Parts
+                For Each partLine As ReadOnlyPart In teilLine.Parts
                     Dim punktListe As New List(Of ShapePunkt)
                     For Each punkt As MapPoint In partLine.Points
                         punktListe.Add(New ShapePunkt(punkt.X, punkt.Y))
@@ -402,8 +401,7 @@ Partial Public Class ucKarte
         wmsLayer.Id = ID
 
         'Add WMS layers to mapview
-        Dim layers1 As WmsLayer = wmsLayer
-        nrwMapView.Map.OperationalLayers.Add(layers1)
+        nrwMapView.Map.OperationalLayers.Add(wmsLayer)
     End Sub
 
     ''' <summary>
@@ -627,10 +625,8 @@ Partial Public Class ucKarte
                                         polyLineBuilderPfeil.AddPoint(punktPfeilA)
                                         polyLineBuilderPfeil.AddPoint(punktPfeilb)
                                         polyLinienListe.Add(polyLineBuilderPfeil.ToGeometry)
-                                        Dim lineShift As Esri.ArcGISRuntime.Geometry.Geometry
                                         ' An offset distance of 0 leaves the line in place.
-                                        lineShift = GeometryEngine.Offset(polyLineBuilderPfeil.ToGeometry, 0, OffsetType.Rounded, 0.0, 0.0)
-                                        symbolListe.Add(New Graphic(lineShift, pointSymbol_TriebFahrgestell))
+                                        symbolListe.Add(New Graphic(GeometryEngine.Offset(polyLineBuilderPfeil.ToGeometry, 0, OffsetType.Rounded, 0.0, 0.0), pointSymbol_TriebFahrgestell))
 
                                         yVorher = y
                                         xVorher = x
@@ -745,8 +741,7 @@ Partial Public Class ucKarte
                 ' Z is the height and M is the gravity value here. The shapefile export instead
                 ' puts klaffung, or 0, into M.
                 Dim lagePunkt As MapPoint = GeometryEngine.Project(MapPoint.CreateWithM(Koordinate(punkt.laenge), Koordinate(punkt.breite), punkt.hoehe, punkt.schwere, spatialRefStart), spatialRefZiel)
-                Dim roadStopGraphic As New Graphic(lagePunkt, attdictionary, simpleMarkerSymbolCross_Trieb)
-                symbolListe.Add(roadStopGraphic)
+                symbolListe.Add(New Graphic(lagePunkt, attdictionary, simpleMarkerSymbolCross_Trieb))
             End If
 
             punktID = punktID + 1
@@ -781,9 +776,7 @@ Partial Public Class ucKarte
 
     Private Sub nrwMapView_MouseRightButtonUp(sender As Object, e As MouseButtonEventArgs) Handles nrwMapView.MouseRightButtonUp
 
-        Dim Location As System.Drawing.Point = System.Windows.Forms.Control.MousePosition
-
-        kontextMenu.Show(Location)
+        kontextMenu.Show(System.Windows.Forms.Control.MousePosition)
 
     End Sub
 
@@ -1013,13 +1006,13 @@ Partial Public Class ucKarte
                     If count <> countZweiteSchleife Then
                         Dim PunkteReversList As List(Of MapPoint) = New List(Of MapPoint)
                         'Speichert die umgekehrte Punkteliste der forschleife zwei ab damit die beiden Schleifen verglichen werden können
-                        PunkteReversList.AddRange(CType(liniePart2, Multipart).Parts(0).Points.Reverse)
+                        PunkteReversList.AddRange(liniePart2.Parts(0).Points.Reverse)
                         'Sind die Koordinaten der Punkte der ersten Liste (liniePart1)
                         '  gleich denen der 2ten Liste unabhängig davon ob die Punkte umgedreht sind gibt es eine Übereinstimmung.
                         'x-Zeile1 und y-Zeile1 sind die Punkt-Koordinate aus der ersten Liste 
                         '(PunkteReversList[0].X) ist der Punkt einer "Umgedreht"-Abgespeicherten Punkteliste.
-                        If CType(liniePart1, Multipart).Parts(0).Points(0).X = PunkteReversList(0).X AndAlso CType(liniePart1, Multipart).Parts(0).Points(0).Y = PunkteReversList(0).Y _
-                           AndAlso CType(liniePart1, Multipart).Parts(0).Points(1).X = PunkteReversList(1).X AndAlso CType(liniePart1, Multipart).Parts(0).Points(1).Y = PunkteReversList(1).Y Then
+                        If liniePart1.Parts(0).Points(0).X = PunkteReversList(0).X AndAlso liniePart1.Parts(0).Points(0).Y = PunkteReversList(0).Y _
+                           AndAlso liniePart1.Parts(0).Points(1).X = PunkteReversList(1).X AndAlso liniePart1.Parts(0).Points(1).Y = PunkteReversList(1).Y Then
                             bistUmgedreht = True
 
                         End If
@@ -1041,17 +1034,16 @@ Partial Public Class ucKarte
 
             Dim punkteListe As List(Of MapPoint) = New List(Of MapPoint)
             For Each liniePart As Polyline In polyLineListeOriginal
-                For Each punkt As MapPoint In CType(liniePart, Multipart).Parts(0).Points
+                For Each punkt As MapPoint In liniePart.Parts(0).Points
 
 
-                    Dim pointXandY As MapPoint = New MapPoint(punkt.X, punkt.Y, CType(liniePart, Esri.ArcGISRuntime.Geometry.Geometry).SpatialReference)
-                    punkteListe.Add(pointXandY)
+                    punkteListe.Add(New MapPoint(punkt.X, punkt.Y, liniePart.SpatialReference))
                 Next
 
                 If punkteListe.Count = 0 Then
                     Continue For
                 End If
-                Dim polyLineBuilder As New PolylineBuilder(CType(liniePart, Esri.ArcGISRuntime.Geometry.Geometry).SpatialReference)
+                Dim polyLineBuilder As New PolylineBuilder(liniePart.SpatialReference)
 
 
                 polyLineBuilder.AddPoints(punkteListe)
@@ -1069,25 +1061,22 @@ Partial Public Class ucKarte
                 Dim polyLineBuilderPfeil As New PolylineBuilder(spatialRefZiel)
                 polyLineBuilderPfeil.AddPoint(punktPfeilA)
                 polyLineBuilderPfeil.AddPoint(punktPfeilb)
-                Dim lineShift As Esri.ArcGISRuntime.Geometry.Geometry
-                lineShift = GeometryEngine.Offset(polyLineBuilderPfeil.ToGeometry, 0, OffsetType.Rounded, 0.0, 0.0)
-                symbolListe.Add(New Graphic(lineShift, pointSymbol_TriebFahrgestell))
+                symbolListe.Add(New Graphic(GeometryEngine.Offset(polyLineBuilderPfeil.ToGeometry, 0, OffsetType.Rounded, 0.0, 0.0), pointSymbol_TriebFahrgestell))
 
             Next
 
             Dim punkteListeUmgedreht = New List(Of MapPoint)
             For Each liniePart As Polyline In polyLineListeUmgedreht
-                For Each punkt As MapPoint In CType(liniePart, Multipart).Parts(0).Points
+                For Each punkt As MapPoint In liniePart.Parts(0).Points
 
                     'This is to set new points and set new spatial reference
-                    Dim pointXandY As MapPoint = New MapPoint(punkt.X, punkt.Y, CType(liniePart, Esri.ArcGISRuntime.Geometry.Geometry).SpatialReference)
-                    punkteListeUmgedreht.Add(pointXandY)
+                    punkteListeUmgedreht.Add(New MapPoint(punkt.X, punkt.Y, liniePart.SpatialReference))
                 Next
 
                 If punkteListeUmgedreht.Count = 0 Then
                     Continue For
                 End If
-                Dim polyLineBuilder As New PolylineBuilder(CType(liniePart, Esri.ArcGISRuntime.Geometry.Geometry).SpatialReference)
+                Dim polyLineBuilder As New PolylineBuilder(liniePart.SpatialReference)
 
                 polyLineBuilder.AddPoints(punkteListeUmgedreht)
                 punkteListeUmgedreht.Clear()
@@ -1102,9 +1091,7 @@ Partial Public Class ucKarte
                 polyLineBuilderPfeil.AddPoint(punktPfeilA)
                 polyLineBuilderPfeil.AddPoint(punktPfeilb)
 
-                Dim lineShift As Esri.ArcGISRuntime.Geometry.Geometry
-                lineShift = GeometryEngine.Offset(polyLineBuilderPfeil.ToGeometry, 0, OffsetType.Rounded, 0.0, 0.0)
-                symbolListe.Add(New Graphic(lineShift, pointSymbol_TriebFahrgestellUmgedreht))
+                symbolListe.Add(New Graphic(GeometryEngine.Offset(polyLineBuilderPfeil.ToGeometry, 0, OffsetType.Rounded, 0.0, 0.0), pointSymbol_TriebFahrgestellUmgedreht))
 
             Next
 
