@@ -144,7 +144,7 @@ Partial Public Class ucKarte
         End If
 
         'Add WMS layers to mapview
-        Dim layers As WmsLayer = New WmsLayer(New Uri(dienstAdresse), {_wmsLayerID(0)})
+        Dim layerWMS As WmsLayer = New WmsLayer(New Uri(dienstAdresse), {_wmsLayerID(0)})
 
         GetEPSG(_wmsDienst, _wmsLayerID(0))
         AddEpsgToListbox(GetEPSG(_wmsDienst, _wmsLayerID(0)), lblEPSG)
@@ -155,8 +155,8 @@ Partial Public Class ucKarte
 
         PrepareMap()
         ' 0.7 matches the slider's start value in the XAML.
-        layers.Opacity = 0.7
-        startMap.OperationalLayers.Add(layers)
+        layerWMS.Opacity = 0.7
+        startMap.OperationalLayers.Add(layerWMS)
 
         If varianteName = "Verfahrensgrafik" Then
             ' Index 4 is the "Schwerewertklaffung" entry, fixed by the add order in PrepareMap.
@@ -196,16 +196,16 @@ Partial Public Class ucKarte
     ''' <remarks></remarks>
     Private Sub Shape_Erstellen_Click(sender As Object, e As EventArgs)
         Dim auswahlPfad As String = ""
-        Dim sfw As New System.Windows.Forms.SaveFileDialog()
-        sfw.Filter = "ESRI-Shapedatei (*.shp)|.shp"
+        Dim speicherDialog As New System.Windows.Forms.SaveFileDialog()
+        speicherDialog.Filter = "ESRI-Shapedatei (*.shp)|.shp"
         ' Takes the file name after the last backslash and drops its last four characters, so
         ' "Lauf1.xml" gives "Lauf1". titelName needs at least four characters after the last
         ' backslash.
         Dim titelShape As String = titelName.Substring(titelName.LastIndexOf("\") + 1)
         titelShape = titelShape.Remove(titelShape.Length() - 4)
-        sfw.FileName = titelShape
-        If sfw.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            auswahlPfad = sfw.FileName
+        speicherDialog.FileName = titelShape
+        If speicherDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            auswahlPfad = speicherDialog.FileName
             ' The last four characters are cut off on the assumption that the chosen name ends in
             ' ".shp". The point file uses this base path, and the line file uses the same base
             ' with "line" appended.
@@ -260,9 +260,9 @@ Partial Public Class ucKarte
                 Next
             Next
 
-            Dim shapeDateiAInhalt As New ShapeDateiInhalt(auswahlPfad, shapePunkte, New ShapeAttribute(labelList), spatialRefZiel.Wkid)
-            Dim shapeDateiAExport As New ShapeDateiPunkteZExport(shapeDateiAInhalt)
-            shapeDateiAExport.ErstelleShapeDatei()
+            Dim shapePunkteInhalt As New ShapeDateiInhalt(auswahlPfad, shapePunkte, New ShapeAttribute(labelList), spatialRefZiel.Wkid)
+            Dim shapePunkteExport As New ShapeDateiPunkteZExport(shapePunkteInhalt)
+            shapePunkteExport.ErstelleShapeDatei()
 
             'Erstellt einen Shape-Export für die Polyline
             '1. Erstelle den Inhalt für die zu exportierende Shape-Datei
@@ -289,9 +289,9 @@ Partial Public Class ucKarte
                 Next
             Next
 
-            Dim shapeDateiBInhalt As ShapeDateiInhalt = New ShapeDateiInhalt(auswahlPfad + "line", shapeLine, New ShapeAttribute(labelAnzahlListeLine), spatialRefZiel.Wkid)
-            Dim shapeBDatei As ShapeDateiPolyLineExport = New ShapeDateiPolyLineExport(shapeDateiBInhalt)
-            shapeBDatei.ErstelleShapeDatei()
+            Dim shapeLinienInhalt As ShapeDateiInhalt = New ShapeDateiInhalt(auswahlPfad + "line", shapeLine, New ShapeAttribute(labelAnzahlListeLine), spatialRefZiel.Wkid)
+            Dim shapeLinienExport As ShapeDateiPolyLineExport = New ShapeDateiPolyLineExport(shapeLinienInhalt)
+            shapeLinienExport.ErstelleShapeDatei()
             shapeLine.Clear()
         End If
     End Sub
@@ -331,23 +331,23 @@ Partial Public Class ucKarte
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub PrintPageHandler(sender As Object, e As PrintPageEventArgs)
-        Dim bTemp As Bitmap
+        Dim druckBild As Bitmap
         Dim image As RenderTargetBitmap = Me.GetMapImage(nrwMapView)
-        bTemp = New Bitmap(image.PixelWidth, image.PixelHeight, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
+        druckBild = New Bitmap(image.PixelWidth, image.PixelHeight, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
 
         ' Pbgra32 holds 4 bytes per pixel, so the stride is width × 4. For example, 800 × 600
         ' pixels need 1,920,000 bytes. The byte order B, G, R, A matches the in-memory layout of
         ' Format32bppArgb, which allows a direct copy.
         Dim bData = New Byte(image.PixelWidth * image.PixelHeight * 4 - 1) {}
         image.CopyPixels(bData, image.PixelWidth * 4, 0)
-        Dim bmpData As BitmapData = bTemp.LockBits(New Rectangle(0, 0, bTemp.Width, bTemp.Height),
-                                       ImageLockMode.WriteOnly, bTemp.PixelFormat)
+        Dim bmpData As BitmapData = druckBild.LockBits(New Rectangle(0, 0, druckBild.Width, druckBild.Height),
+                                       ImageLockMode.WriteOnly, druckBild.PixelFormat)
         ' A 32-bit bitmap's stride is always width × 4, so the whole buffer goes over in one copy.
         Marshal.Copy(bData, 0, bmpData.Scan0, bData.Length)
-        bTemp.UnlockBits(bmpData)
+        druckBild.UnlockBits(bmpData)
 
         ' The image is stretched to the printable area without keeping its aspect ratio.
-        e.Graphics.DrawImage(bTemp, e.Graphics.VisibleClipBounds())
+        e.Graphics.DrawImage(druckBild, e.Graphics.VisibleClipBounds())
 
 
         ' The whole map is printed on one page.
@@ -519,11 +519,11 @@ Partial Public Class ucKarte
         If nrwMapView.GraphicsOverlays.Contains(nrwMapView.GraphicsOverlays("Linien")) Then
             RemoveLayer("Linien")
         End If
-        Dim labelListe As List(Of Graphic) = ErstellLinienSymbole()
+        Dim linienListe As List(Of Graphic) = ErstellLinienSymbole()
 
         Dim LinienLayer As New GraphicsOverlay With {.Id = "Linien", .RenderingMode = GraphicsRenderingMode.Static}
 
-        For Each p As Graphic In labelListe
+        For Each p As Graphic In linienListe
             LinienLayer.Graphics.Add(p)
             If cts.Token.IsCancellationRequested Then
                 Exit Sub
@@ -571,9 +571,9 @@ Partial Public Class ucKarte
         Dim punktListe As New Esri.ArcGISRuntime.Geometry.PointCollection
 
         'Das Aussehen der Messfahrtverbindung wird festgelegt
-        Dim pointSymbol_TriebFahrgestell As New SimpleLineSymbol(SimpleLineSymbolStyle.Solid, System.Windows.Media.Color.FromRgb(0, 0, 0), 2.0)
-        pointSymbol_TriebFahrgestell.MarkerStyle = SimpleLineSymbolMarkerStyle.Arrow
-        pointSymbol_TriebFahrgestell.MarkerPlacement = SimpleLineSymbolMarkerPlacement.[End]
+        Dim pfeilSymbol As New SimpleLineSymbol(SimpleLineSymbolStyle.Solid, System.Windows.Media.Color.FromRgb(0, 0, 0), 2.0)
+        pfeilSymbol.MarkerStyle = SimpleLineSymbolMarkerStyle.Arrow
+        pfeilSymbol.MarkerPlacement = SimpleLineSymbolMarkerPlacement.[End]
         Dim lagePunkt As MapPoint
         Dim yVorher As Double
         Dim xVorher As Double
@@ -588,10 +588,10 @@ Partial Public Class ucKarte
                     ' Only measurements whose status is not "0" form the route. Each device's
                     ' route runs from one such measurement to the next in list order.
                     If messung.status <> "0" Then
-                        Dim punktenTdeckung As Boolean = False
+                        Dim punktGefunden As Boolean = False
                         For Each punkt As clsGravPunkt In gravPunkte.punkte
                             If messung.indexP = punkt.pkz Then
-                                punktenTdeckung = True
+                                punktGefunden = True
                                 Dim y As Double = Koordinate(punkt.breite)
                                 Dim x As Double = Koordinate(punkt.laenge)
                                 If first = True Then
@@ -620,13 +620,13 @@ Partial Public Class ucKarte
                                         ' at each end, leaving a gap at both points. A 250-unit
                                         ' segment gives an arrow from 10 to 240.
                                         Dim punktPfeilA As MapPoint = GeometryEngine.CreatePointAlong(polyLineBuilder.ToGeometry, 10)
-                                        Dim punktPfeilb As MapPoint = GeometryEngine.CreatePointAlong(polyLineBuilder.ToGeometry, GeometryEngine.Length(polyLineBuilder.ToGeometry) - 10)
+                                        Dim punktPfeilB As MapPoint = GeometryEngine.CreatePointAlong(polyLineBuilder.ToGeometry, GeometryEngine.Length(polyLineBuilder.ToGeometry) - 10)
                                         Dim polyLineBuilderPfeil As New PolylineBuilder(spatialRefZiel)
                                         polyLineBuilderPfeil.AddPoint(punktPfeilA)
-                                        polyLineBuilderPfeil.AddPoint(punktPfeilb)
+                                        polyLineBuilderPfeil.AddPoint(punktPfeilB)
                                         polyLinienListe.Add(polyLineBuilderPfeil.ToGeometry)
                                         ' An offset distance of 0 leaves the line in place.
-                                        symbolListe.Add(New Graphic(GeometryEngine.Offset(polyLineBuilderPfeil.ToGeometry, 0, OffsetType.Rounded, 0.0, 0.0), pointSymbol_TriebFahrgestell))
+                                        symbolListe.Add(New Graphic(GeometryEngine.Offset(polyLineBuilderPfeil.ToGeometry, 0, OffsetType.Rounded, 0.0, 0.0), pfeilSymbol))
 
                                         yVorher = y
                                         xVorher = x
@@ -639,7 +639,7 @@ Partial Public Class ucKarte
                         first = False
                         ' A measurement whose point has no entry in the point file gets no segment
                         ' and shows this message instead.
-                        If punktenTdeckung = False Then
+                        If punktGefunden = False Then
                             MsgBox("Entwerder fehlen Koordinaten für Punkt: " & messung.indexP & vbCrLf & "oder es sind alle Ablesungen zum Punkt: " & messung.indexP & " deaktiviert (nicht schlimm)")
                         End If
                     End If
@@ -666,15 +666,15 @@ Partial Public Class ucKarte
         Dim punktID As Integer = 0
         For Each punkt As clsGravPunkt In gravPunkte.punkte
 
-            Dim simpleMarkerSymbolCross_Trieb As SimpleMarkerSymbol
+            Dim punktSymbol As SimpleMarkerSymbol
             If punkt.ap = 0 Then
-                simpleMarkerSymbolCross_Trieb = New SimpleMarkerSymbol() With {
+                punktSymbol = New SimpleMarkerSymbol() With {
                                                 .Size = 15,
                                                 .Style = SimpleMarkerSymbolStyle.Circle,
                                                 .Color = System.Windows.Media.Colors.Red
                                                 }
             Else
-                simpleMarkerSymbolCross_Trieb = New SimpleMarkerSymbol() With {
+                punktSymbol = New SimpleMarkerSymbol() With {
                                                .Size = 15,
                                                .Style = SimpleMarkerSymbolStyle.Circle,
                                                .Color = System.Windows.Media.Colors.Blue
@@ -706,11 +706,11 @@ Partial Public Class ucKarte
                 For Each Fahrt As clsGravFahrtUebergabe In gravDAT.fahrten
                     count = 0
                     For Each geraet As clsGravGerartUebergabe In Fahrt.geraete
-                        For Each messungen As clsGravMessungUebergabe In geraet.messungen
-                            For Each ablessung As clsGravAblessungUebergabe In messungen.ablessungen
+                        For Each messung As clsGravMessungUebergabe In geraet.messungen
+                            For Each ablessung As clsGravAblessungUebergabe In messung.ablessungen
                                 ' Matching uses the measurement's indexP, so every reading of a
                                 ' matching measurement is listed.
-                                If punkt.pkz = messungen.indexP Then
+                                If punkt.pkz = messung.indexP Then
                                     tempGeraet.Add("Gerät: " & geraet.bezeichnung & " " & ablessung.uhrzeitHMS & vbNewLine)
 
                                     count = count + 1
@@ -730,18 +730,18 @@ Partial Public Class ucKarte
                     End If
                 Next
 
-                Dim TempString As String = ""
+                Dim fahrtenText As String = ""
                 For i As Integer = 0 To tempFahrten.Count - 1
-                    TempString = TempString & tempFahrten(i)
+                    fahrtenText = fahrtenText & tempFahrten(i)
                 Next
-                attdictionary("DatumUndMesszeiten") = TempString
+                attdictionary("DatumUndMesszeiten") = fahrtenText
                 tempFahrten.Clear()
 
 
                 ' Z is the height and M is the gravity value here. The shapefile export instead
                 ' puts klaffung, or 0, into M.
                 Dim lagePunkt As MapPoint = GeometryEngine.Project(MapPoint.CreateWithM(Koordinate(punkt.laenge), Koordinate(punkt.breite), punkt.hoehe, punkt.schwere, spatialRefStart), spatialRefZiel)
-                symbolListe.Add(New Graphic(lagePunkt, attdictionary, simpleMarkerSymbolCross_Trieb))
+                symbolListe.Add(New Graphic(lagePunkt, attdictionary, punktSymbol))
             End If
 
             punktID = punktID + 1
@@ -890,15 +890,15 @@ Partial Public Class ucKarte
     Private Sub HideGraphic(ByVal LayerID As String)
         Try
 
-            Dim simpleMarkerSymbolCross_Trieb As New SimpleMarkerSymbol() With {
+            Dim transparentSymbol As New SimpleMarkerSymbol() With {
                                                 .Size = 10,
                                                 .Style = SimpleMarkerSymbolStyle.Circle,
                                                 .Color = System.Windows.Media.Colors.Transparent
                                                 }
 
 
-            For Each exp As Graphic In nrwMapView.GraphicsOverlays(LayerID).Graphics
-                exp.Symbol = simpleMarkerSymbolCross_Trieb
+            For Each punktGraphic As Graphic In nrwMapView.GraphicsOverlays(LayerID).Graphics
+                punktGraphic.Symbol = transparentSymbol
             Next
         Catch ex As Exception
         End Try
@@ -918,7 +918,7 @@ Partial Public Class ucKarte
                 RemoveLayer("TitelLayer")
             End If
 
-            Dim simpleMarkerSymbolCross_Trieb = New SimpleMarkerSymbol() With {
+            Dim transparentSymbol = New SimpleMarkerSymbol() With {
                                                 .Size = 20,
                                                 .Style = SimpleMarkerSymbolStyle.Circle,
                                                 .Color = System.Windows.Media.Colors.Transparent
@@ -927,11 +927,11 @@ Partial Public Class ucKarte
             ' The transparent marker only carries the title attribute; just its label is visible.
             Dim attdictionary As New Dictionary(Of String, Object)
             attdictionary("Titel") = titelName
-            Dim roadStopGraphic As New Graphic(nrwMapView.ScreenToLocation(New System.Windows.Point(0, 0)), attdictionary, simpleMarkerSymbolCross_Trieb)
+            Dim titelGraphic As New Graphic(nrwMapView.ScreenToLocation(New System.Windows.Point(0, 0)), attdictionary, transparentSymbol)
 
             Dim TitelLayer As New GraphicsOverlay With {.Id = "TitelLayer", .RenderingMode = GraphicsRenderingMode.Static}
 
-            TitelLayer.Graphics.Add(roadStopGraphic)
+            TitelLayer.Graphics.Add(titelGraphic)
 
 
             If cts IsNot Nothing And Not cts.Token.IsCancellationRequested Then
@@ -979,13 +979,13 @@ Partial Public Class ucKarte
     ''' </summary>
     Private Sub NrwMapView_ScaleChanged()
         If nrwMapView.GraphicsOverlays.Contains(nrwMapView.GraphicsOverlays("Linien")) Then
-            Dim pointSymbol_TriebFahrgestell As New SimpleLineSymbol(SimpleLineSymbolStyle.Solid, System.Windows.Media.Color.FromRgb(0, 0, 0), 2.0)
-            pointSymbol_TriebFahrgestell.MarkerStyle = SimpleLineSymbolMarkerStyle.Arrow
-            pointSymbol_TriebFahrgestell.MarkerPlacement = SimpleLineSymbolMarkerPlacement.[End]
+            Dim pfeilSymbol As New SimpleLineSymbol(SimpleLineSymbolStyle.Solid, System.Windows.Media.Color.FromRgb(0, 0, 0), 2.0)
+            pfeilSymbol.MarkerStyle = SimpleLineSymbolMarkerStyle.Arrow
+            pfeilSymbol.MarkerPlacement = SimpleLineSymbolMarkerPlacement.[End]
 
-            Dim pointSymbol_TriebFahrgestellUmgedreht As New SimpleLineSymbol(SimpleLineSymbolStyle.Solid, System.Windows.Media.Color.FromRgb(0, 0, 0), 2.0)
-            pointSymbol_TriebFahrgestellUmgedreht.MarkerStyle = SimpleLineSymbolMarkerStyle.Arrow
-            pointSymbol_TriebFahrgestellUmgedreht.MarkerPlacement = SimpleLineSymbolMarkerPlacement.[End]
+            Dim pfeilSymbolUmgedreht As New SimpleLineSymbol(SimpleLineSymbolStyle.Solid, System.Windows.Media.Color.FromRgb(0, 0, 0), 2.0)
+            pfeilSymbolUmgedreht.MarkerStyle = SimpleLineSymbolMarkerStyle.Arrow
+            pfeilSymbolUmgedreht.MarkerPlacement = SimpleLineSymbolMarkerPlacement.[End]
 
             Dim symbolListe As List(Of Graphic) = New List(Of Graphic)
             Dim polyLineListeOriginal As List(Of Polyline) = New List(Of Polyline)
@@ -1051,17 +1051,17 @@ Partial Public Class ucKarte
 
                 ' The inset grows with the scale. At 1:50,000, each end is cut by 100 map units.
                 Dim punktPfeilA As MapPoint = GeometryEngine.CreatePointAlong(polyLineBuilder.ToGeometry, nrwMapView.MapScale / 500)
-                Dim punktPfeilb As MapPoint = GeometryEngine.CreatePointAlong(polyLineBuilder.ToGeometry, GeometryEngine.Length(polyLineBuilder.ToGeometry) - nrwMapView.MapScale / 500)
+                Dim punktPfeilB As MapPoint = GeometryEngine.CreatePointAlong(polyLineBuilder.ToGeometry, GeometryEngine.Length(polyLineBuilder.ToGeometry) - nrwMapView.MapScale / 500)
 
                 ' Projecting puts the arrow ends into the current spatialRefZiel, which changes
                 ' when an EPSG entry is chosen.
-                punktPfeilb = GeometryEngine.Project(punktPfeilb, spatialRefZiel)
+                punktPfeilB = GeometryEngine.Project(punktPfeilB, spatialRefZiel)
                 punktPfeilA = GeometryEngine.Project(punktPfeilA, spatialRefZiel)
 
                 Dim polyLineBuilderPfeil As New PolylineBuilder(spatialRefZiel)
                 polyLineBuilderPfeil.AddPoint(punktPfeilA)
-                polyLineBuilderPfeil.AddPoint(punktPfeilb)
-                symbolListe.Add(New Graphic(GeometryEngine.Offset(polyLineBuilderPfeil.ToGeometry, 0, OffsetType.Rounded, 0.0, 0.0), pointSymbol_TriebFahrgestell))
+                polyLineBuilderPfeil.AddPoint(punktPfeilB)
+                symbolListe.Add(New Graphic(GeometryEngine.Offset(polyLineBuilderPfeil.ToGeometry, 0, OffsetType.Rounded, 0.0, 0.0), pfeilSymbol))
 
             Next
 
@@ -1082,16 +1082,16 @@ Partial Public Class ucKarte
                 punkteListeUmgedreht.Clear()
 
                 Dim punktPfeilA As MapPoint = GeometryEngine.CreatePointAlong(polyLineBuilder.ToGeometry, nrwMapView.MapScale / 500)
-                Dim punktPfeilb As MapPoint = GeometryEngine.CreatePointAlong(polyLineBuilder.ToGeometry, GeometryEngine.Length(polyLineBuilder.ToGeometry) - nrwMapView.MapScale / 500)
+                Dim punktPfeilB As MapPoint = GeometryEngine.CreatePointAlong(polyLineBuilder.ToGeometry, GeometryEngine.Length(polyLineBuilder.ToGeometry) - nrwMapView.MapScale / 500)
 
-                punktPfeilb = GeometryEngine.Project(punktPfeilb, spatialRefZiel)
+                punktPfeilB = GeometryEngine.Project(punktPfeilB, spatialRefZiel)
                 punktPfeilA = GeometryEngine.Project(punktPfeilA, spatialRefZiel)
 
                 Dim polyLineBuilderPfeil As New PolylineBuilder(spatialRefZiel)
                 polyLineBuilderPfeil.AddPoint(punktPfeilA)
-                polyLineBuilderPfeil.AddPoint(punktPfeilb)
+                polyLineBuilderPfeil.AddPoint(punktPfeilB)
 
-                symbolListe.Add(New Graphic(GeometryEngine.Offset(polyLineBuilderPfeil.ToGeometry, 0, OffsetType.Rounded, 0.0, 0.0), pointSymbol_TriebFahrgestellUmgedreht))
+                symbolListe.Add(New Graphic(GeometryEngine.Offset(polyLineBuilderPfeil.ToGeometry, 0, OffsetType.Rounded, 0.0, 0.0), pfeilSymbolUmgedreht))
 
             Next
 
@@ -1149,8 +1149,8 @@ Partial Public Class ucKarte
                 Dim item As XmlNode = LayerTag.Item(i)
                 For Each element As XmlNode In item
                     If element.Name = "Name" AndAlso element.InnerText = layerName Then
-                        Dim paratn = element.ParentNode
-                        For Each sub_element As XmlNode In paratn
+                        Dim layerElement = element.ParentNode
+                        For Each sub_element As XmlNode In layerElement
                             If sub_element.Name = "CRS" Then
                                 ' Every non-digit is removed, so "EPSG:25832" becomes "25832" and
                                 ' "CRS:84" becomes "84". AddEpsgToListbox later drops codes that
@@ -1260,16 +1260,16 @@ Partial Public Class ucKarte
         listBox.Items.Clear()
         If epsgCodes.Count > 0 Then
             For Each item In epsgCodes
-                Dim test As Boolean = True
+                Dim epsgGueltig As Boolean = True
                 Try
                     ' A code is listed only if SpatialReference accepts it. Codes that fail to
                     ' parse or are unknown are dropped.
                     Dim newSp As SpatialReference = New SpatialReference(Integer.Parse(item))
-                    test = True
+                    epsgGueltig = True
                 Catch ex As Exception
-                    test = False
+                    epsgGueltig = False
                 End Try
-                If test = True Then
+                If epsgGueltig = True Then
                     listBox.Items.Add(item)
                 End If
 
@@ -1327,18 +1327,18 @@ Partial Public Class ucKarte
             Dim first As Boolean = True
             ' The view is centred on the real point nearest to that mean, not on the mean itself.
             For Each punkt As clsGravPunkt In gravPunkte.punkte
-                Dim Punkt79 As MapPoint = GeometryEngine.Project(New MapPoint(Koordinate(punkt.laenge), Koordinate(punkt.breite), spatialRefStart), spatialRefZiel)
-                Dim aBetrag As Double = Math.Sqrt(Math.Pow(Punkt79.X - centerPoint.X, 2) + Math.Pow(Punkt79.Y - centerPoint.Y, 2))
+                Dim projektPunkt As MapPoint = GeometryEngine.Project(New MapPoint(Koordinate(punkt.laenge), Koordinate(punkt.breite), spatialRefStart), spatialRefZiel)
+                Dim aBetrag As Double = Math.Sqrt(Math.Pow(projektPunkt.X - centerPoint.X, 2) + Math.Pow(projektPunkt.Y - centerPoint.Y, 2))
 
                 If first = True Then
-                    xNah = Punkt79.X
-                    yNah = Punkt79.Y
+                    xNah = projektPunkt.X
+                    yNah = projektPunkt.Y
                     entNah = aBetrag
                     first = False
                 Else
                     If aBetrag < entNah Then
-                        xNah = Punkt79.X
-                        yNah = Punkt79.Y
+                        xNah = projektPunkt.X
+                        yNah = projektPunkt.Y
                         entNah = aBetrag
 
                     End If
@@ -1363,25 +1363,25 @@ Partial Public Class ucKarte
     Private Async Sub Grafik_In_Datei_Click(sender As Object, e As EventArgs)
 
 
-        Dim resetImage As RuntimeImage = Await Me.nrwMapView.ExportImageAsync()
+        Dim kartenBild As RuntimeImage = Await Me.nrwMapView.ExportImageAsync()
         Try
-            Await resetImage.LoadAsync()
-            If resetImage.LoadStatus = LoadStatus.Loaded Then
-                Dim sfw As New System.Windows.Forms.SaveFileDialog()
+            Await kartenBild.LoadAsync()
+            If kartenBild.LoadStatus = LoadStatus.Loaded Then
+                Dim speicherDialog As New System.Windows.Forms.SaveFileDialog()
                 Dim titelImage As String = titelName.Substring(titelName.LastIndexOf("\") + 1)
                 titelImage = titelImage.Remove(titelImage.Length() - 4)
-                sfw.FileName = titelImage & ".bmp"
-                If sfw.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                    Using strm As New FileStream(sfw.FileName, FileMode.Create)
+                speicherDialog.FileName = titelImage & ".bmp"
+                If speicherDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                    Using strm As New FileStream(speicherDialog.FileName, FileMode.Create)
                         Dim encoder As New PngBitmapEncoder
 
-                        encoder.Frames.Add(BitmapFrame.Create(resetImage.GetEncodedBufferAsync.Result))
+                        encoder.Frames.Add(BitmapFrame.Create(kartenBild.GetEncodedBufferAsync.Result))
                         encoder.Save(strm)
 
                     End Using
                 End If
             Else
-                System.Windows.Forms.MessageBox.Show(resetImage.LoadError.Message)
+                System.Windows.Forms.MessageBox.Show(kartenBild.LoadError.Message)
             End If
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(ex.Message)
@@ -1395,7 +1395,7 @@ Partial Public Class ucKarte
         Dim results As IdentifyGraphicsOverlayResult = Await nrwMapView.IdentifyGraphicsOverlayAsync(nrwMapView.GraphicsOverlays(0), e.Position, 10, False)
         If results.Graphics.Count > 0 Then
             Dim graphic As Graphic = results.Graphics(0)
-            Dim postalCodeName As String = graphic.Attributes("Name").ToString()
+            Dim punktBezeichnung As String = graphic.Attributes("Name").ToString()
             Dim PKZ As String = graphic.Attributes("PKZ").ToString()
             Dim x As String = graphic.Attributes("Ostwert").ToString()
             Dim y As String = graphic.Attributes("Nordwert").ToString()
@@ -1404,7 +1404,7 @@ Partial Public Class ucKarte
 
             ' {9} and {10} are both line breaks, leaving a blank line before the run list.
             System.Windows.Forms.MessageBox.Show(String.Format("Name: {0}{1}Punktkennzeichen: {2}{3}Ostwert: {4}{5}Nordwert: {6}{7}Schwerewertklaffung: {8}{9}Fahrten: {10}{11}",
-                                          postalCodeName, Environment.NewLine, PKZ, Environment.NewLine, x, Environment.NewLine, y, Environment.NewLine, schwerewertklaffung, Environment.NewLine, Environment.NewLine, DatumUndMesszeiten), "Informationen")
+                                          punktBezeichnung, Environment.NewLine, PKZ, Environment.NewLine, x, Environment.NewLine, y, Environment.NewLine, schwerewertklaffung, Environment.NewLine, Environment.NewLine, DatumUndMesszeiten), "Informationen")
         End If
 
     End Sub
