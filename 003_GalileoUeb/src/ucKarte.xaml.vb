@@ -147,10 +147,10 @@ Partial Public Class ucKarte
         Dim layerWMS As WmsLayer = New WmsLayer(New Uri(dienstAdresse), {_wmsLayerID(0)})
 
         GetEPSG(_wmsDienst, _wmsLayerID(0))
-        AddEpsgToListbox(GetEPSG(_wmsDienst, _wmsLayerID(0)), lblEPSG)
+        AddEpsgToListbox(GetEPSG(_wmsDienst, _wmsLayerID(0)), lbEPSG)
         ' The first usable CRS of the first layer becomes the target reference, and all points
         ' and runs are projected into it. Each GetEPSG call loads the capabilities document again.
-        Me.spatialRefZiel = New SpatialReference(Integer.Parse(lblEPSG.Items.Item(0).ToString))
+        Me.spatialRefZiel = New SpatialReference(Integer.Parse(lbEPSG.Items.Item(0).ToString))
         startMap = New Esri.ArcGISRuntime.Mapping.Map(spatialRefZiel)
 
         PrepareMap()
@@ -1174,9 +1174,9 @@ Partial Public Class ucKarte
         Dim layerWMS As WmsLayer = New WmsLayer(New Uri(_wmsDienst), {lbLayer.SelectedItem.ToString()})
         ' When an entry was selected, clearing the EPSG list raises its SelectionChanged with no
         ' selection, and that handler ignores a Nothing selection.
-        AddEpsgToListbox(GetEPSG(_wmsDienst, lbLayer.SelectedItem.ToString), lblEPSG)
+        AddEpsgToListbox(GetEPSG(_wmsDienst, lbLayer.SelectedItem.ToString), lbEPSG)
         ' The new map takes the first usable CRS of the selected layer.
-        Dim _SpatialRefZiel As SpatialReference = New SpatialReference(Integer.Parse(lblEPSG.Items.Item(0).ToString))
+        Dim _SpatialRefZiel As SpatialReference = New SpatialReference(Integer.Parse(lbEPSG.Items.Item(0).ToString))
         Dim _startMap As Esri.ArcGISRuntime.Mapping.Map = New Esri.ArcGISRuntime.Mapping.Map(_SpatialRefZiel)
         _startMap.OperationalLayers.Add(layerWMS)
         startMap = _startMap
@@ -1184,14 +1184,14 @@ Partial Public Class ucKarte
         ' Keeps the visible area across the map swap.
         nrwMapView.SetViewpointGeometryAsync(nrwMapView.VisibleArea)
         ' The new layer is shown fully opaque, and the slider is set to match.
-        trasnparenzSlider.Value = 1
+        transparenzSlider.Value = 1
     End Sub
 
-    Private Sub lblEPSG_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles lblEPSG.SelectionChanged
-        If lblEPSG.SelectedItem <> Nothing Then
+    Private Sub lbEPSG_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles lbEPSG.SelectionChanged
+        If lbEPSG.SelectedItem <> Nothing Then
             ' The chosen code becomes the target reference used for arrows and the title position
             ' from then on.
-            spatialRefZiel = New SpatialReference(Integer.Parse(lblEPSG.SelectedItem.ToString))
+            spatialRefZiel = New SpatialReference(Integer.Parse(lbEPSG.SelectedItem.ToString))
             Dim layerWMS As WmsLayer
             ' Without a chosen layer, the first listed layer is used.
             If lbLayer.SelectedItem = Nothing Then
@@ -1205,7 +1205,7 @@ Partial Public Class ucKarte
             startMap = _startMap
             nrwMapView.Map = startMap
             nrwMapView.SetViewpointGeometryAsync(nrwMapView.VisibleArea)
-            trasnparenzSlider.Value = 1
+            transparenzSlider.Value = 1
         End If
 
     End Sub
@@ -1410,11 +1410,11 @@ Partial Public Class ucKarte
     End Sub
 
 #End Region
-    Private Sub trasnparenzSlider_ValueChanged(sender As Object, e As RoutedPropertyChangedEventArgs(Of Double))
+    Private Sub transparenzSlider_ValueChanged(sender As Object, e As RoutedPropertyChangedEventArgs(Of Double))
         ' wmsDienst is set only from the handover file. Item 0 is the WMS layer, because it is the
         ' first operational layer of every map built here.
         If wmsDienst <> "" AndAlso startMap IsNot Nothing Then
-            startMap.OperationalLayers.Item(0).Opacity = trasnparenzSlider.Value
+            startMap.OperationalLayers.Item(0).Opacity = transparenzSlider.Value
         End If
 
     End Sub
