@@ -818,7 +818,7 @@ Partial Public Class ucKarte
             nrwMapView.GraphicsOverlays("PKZ").LabelsEnabled = True
         End If
     End Sub
-    Public Function LabalParcels(labelInfo As LabelClassInfo) As String
+    Public Function LabelPunkte(labelInfo As LabelClassInfo) As String
         Dim json As String = ""
 
         Try
