@@ -45,14 +45,14 @@ Public Class frmMain
             Exit Sub
         End If
         Dim eingabe As New StreamReader(txtCG5.Text)
-        Dim hilfs2 As StreamReader = Nothing
+        Dim zielLeser As StreamReader = Nothing
         ' Checked before writing, so the final message can tell appended from created.
         Dim zielVorhanden As Boolean = System.IO.File.Exists(txtGalileo.Text)
-        Dim erste As Boolean = True
+        Dim ersteStation As Boolean = True
         Dim split_Zeichen = {"+"c}
         Dim messung As New TMessung
         Dim ablesungen As New List(Of TAblesung)
-        Dim hilfs1 As New List(Of String)
+        Dim zielZeilen As New List(Of String)
         Dim hilfsAblesungen As New List(Of String)
         Dim protokoll As New List(Of String)
 
@@ -63,17 +63,17 @@ Public Class frmMain
             ' An existing target file is read in full and written back with the new lines
             ' appended.
             If System.IO.File.Exists(txtGalileo.Text) Then
-                hilfs2 = New StreamReader(txtGalileo.Text)
+                zielLeser = New StreamReader(txtGalileo.Text)
                 Do
-                    Dim hilfsString As String = hilfs2.ReadLine
+                    Dim hilfsString As String = zielLeser.ReadLine
                     If hilfsString Is Nothing Then
                         Exit Do
                     End If
-                    hilfs1.Add(hilfsString)
+                    zielZeilen.Add(hilfsString)
                 Loop
             Else
                 ' A new target file starts with this line.
-                hilfs1.Add("[5]")
+                zielZeilen.Add("[5]")
             End If
 
 
@@ -93,7 +93,7 @@ Public Class frmMain
             Exit Sub
         Finally
             eingabe.Close()
-            If hilfs2 IsNot Nothing Then hilfs2.Close()
+            If zielLeser IsNot Nothing Then zielLeser.Close()
         End Try
 
         messung.luftdruck = ""
@@ -123,37 +123,37 @@ Public Class frmMain
                 messung.zeitdiff = hilfsString.Substring(16, 1).Trim()
                 ' The header takes date, instrument and operator from earlier lines, so these must
                 ' precede the GMT DIFF line.
-                hilfs1.Add("[F]," + messung.datum + "_" + messung.instrument + "," + messung.datum + "," + messung.zeitdiff + ",0," + messung.beobachter + ",1")
-                hilfs1.Add("[G],SCT," + messung.instrument + ",1")
+                zielZeilen.Add("[F]," + messung.datum + "_" + messung.instrument + "," + messung.datum + "," + messung.zeitdiff + ",0," + messung.beobachter + ",1")
+                zielZeilen.Add("[G],SCT," + messung.instrument + ",1")
             End If
 
             If hilfsString.IndexOf("Note:") >= 0 Then
                 Dim hilfsNote = hilfsString.PadRight(11).Substring(11)
-                Dim hilfsarray As String() = hilfsNote.Split(split_Zeichen, StringSplitOptions.RemoveEmptyEntries)
+                Dim noteFelder As String() = hilfsNote.Split(split_Zeichen, StringSplitOptions.RemoveEmptyEntries)
                 ' A note whose first "+" field has exactly 10 characters opens a new station and
                 ' closes the previous one. Any other note supplies pressure and marks and closes
                 ' the current station at once, and so does an empty note.
-                If hilfsarray.Count > 0 AndAlso hilfsarray(0).Length = 10 Then
-                    If Not erste Then
-                        MessungAdd(ablesungen, messung, protokoll, hilfs1)
+                If noteFelder.Count > 0 AndAlso noteFelder(0).Length = 10 Then
+                    If Not ersteStation Then
+                        MessungAdd(ablesungen, messung, protokoll, zielZeilen)
                     End If
-                    erste = False
-                    If hilfsarray.Count > 0 Then
-                        messung.pkz = hilfsarray(0)
+                    ersteStation = False
+                    If noteFelder.Count > 0 Then
+                        messung.pkz = noteFelder(0)
                     End If
 
-                    If hilfsarray.Count > 1 Then
-                        messung.dh = hilfsarray(1)
+                    If noteFelder.Count > 1 Then
+                        messung.dh = noteFelder(1)
                     End If
                 Else
-                    If hilfsarray.Count > 0 Then
-                        messung.luftdruck = hilfsarray(0)
+                    If noteFelder.Count > 0 Then
+                        messung.luftdruck = noteFelder(0)
                     End If
-                    If hilfsarray.Count > 1 Then
-                        messung.mark = hilfsarray(1)
+                    If noteFelder.Count > 1 Then
+                        messung.mark = noteFelder(1)
                     End If
-                    MessungAdd(ablesungen, messung, protokoll, hilfs1)
-                    erste = False
+                    MessungAdd(ablesungen, messung, protokoll, zielZeilen)
+                    ersteStation = False
                 End If
             ElseIf hilfsString.Substring(0, 1) <> "/" Then
                 AblesungAdd(hilfsString, ablesungen)
@@ -161,9 +161,9 @@ Public Class frmMain
         Next
 
         ' Closes the last station, which no following note would close.
-        MessungAdd(ablesungen, messung, protokoll, hilfs1)
+        MessungAdd(ablesungen, messung, protokoll, zielZeilen)
         Dim sw As New System.IO.StreamWriter(txtGalileo.Text)
-        For Each Zeile In hilfs1
+        For Each Zeile In zielZeilen
             sw.WriteLine(Zeile)
         Next
         sw.Flush()
@@ -200,17 +200,17 @@ Public Class frmMain
         If zeile.Length > 0 Then
             ' Data lines are recognised by a "." at index 2.
             If zeile.Substring(2, 1) = "." Then
-                Dim messung As New TAblesung
+                Dim ablesung As New TAblesung
                 ' Val parses with "." regardless of culture and stops at the first non-numeric
                 ' character.
-                messung.scheibe = Val(zeile.Substring(35, 8))
-                messung.sd = Val(zeile.Substring(44, 5))
+                ablesung.scheibe = Val(zeile.Substring(35, 8))
+                ablesung.sd = Val(zeile.Substring(44, 5))
                 ' Fixed columns, with the time as "hh:mm:ss".
-                messung.zeit = zeile.Substring(85, 8)
+                ablesung.zeit = zeile.Substring(85, 8)
 
                 ' Decimal hours, e.g. "14:18:02" gives 14 + 18/60 + 2/3600 = 14.3006.
-                messung.dblZeit = CInt(messung.zeit.Substring(0, 2)) + CInt(messung.zeit.Substring(3, 2)) / 60 + CInt(messung.zeit.Substring(6, 2)) / 60 / 60
-                ablesungen.Add(messung)
+                ablesung.dblZeit = CInt(ablesung.zeit.Substring(0, 2)) + CInt(ablesung.zeit.Substring(3, 2)) / 60 + CInt(ablesung.zeit.Substring(6, 2)) / 60 / 60
+                ablesungen.Add(ablesung)
             End If
         End If
     End Sub
@@ -220,7 +220,7 @@ Public Class frmMain
     ''' clears the caller's station fields. Filters run in a fixed order (note marks, sd, outlier,
     ''' drift), and each one only sees the readings the earlier ones kept.
     ''' </summary>
-    Private Sub MessungAdd(ByVal ablesungen As List(Of TAblesung), ByRef messung As TMessung, ByVal protokoll As List(Of String), ByVal aliste As List(Of String))
+    Private Sub MessungAdd(ByVal ablesungen As List(Of TAblesung), ByRef messung As TMessung, ByVal protokoll As List(Of String), ByVal zielZeilen As List(Of String))
         If messung.mark = "999" Then
             protokoll.Add(messung.pkz + " Ausschluß aller Ablesungen durch Notezeile '999'")
             ablesungen.Clear()
@@ -257,21 +257,21 @@ Public Class frmMain
             End If
             If chk2.Checked Then
                 If ablesungen.Count > 0 Then
-                    Dim durchschnitt As Double = 0
-                    Dim scheibe As Double = 0
+                    Dim summeScheibe As Double = 0
+                    Dim durchschnittScheibe As Double = 0
                     For i = 0 To ablesungen.Count - 1
-                        durchschnitt += ablesungen.Item(i).scheibe
+                        summeScheibe += ablesungen.Item(i).scheibe
                     Next
                     ' This is the plain mean after the sd filter, not the weighted mean used for
                     ' the output.
-                    scheibe = durchschnitt / ablesungen.Count
+                    durchschnittScheibe = summeScheibe / ablesungen.Count
                     For i = 0 To ablesungen.Count - 1
-                        If Math.Abs(ablesungen.Item(i).scheibe - scheibe) > upd2.Value Then
-                            protokoll.Add(messung.pkz + " / " + ablesungen.Item(i).zeit + " Grenzwert für Ausreißer überschritten (" + Format(ablesungen.Item(i).scheibe - scheibe, "0.000") + " mGal)")
+                        If Math.Abs(ablesungen.Item(i).scheibe - durchschnittScheibe) > upd2.Value Then
+                            protokoll.Add(messung.pkz + " / " + ablesungen.Item(i).zeit + " Grenzwert für Ausreißer überschritten (" + Format(ablesungen.Item(i).scheibe - durchschnittScheibe, "0.000") + " mGal)")
                         End If
                     Next
                     For i = ablesungen.Count - 1 To 0 Step -1
-                        If Math.Abs(ablesungen.Item(i).scheibe - scheibe) > upd2.Value Then
+                        If Math.Abs(ablesungen.Item(i).scheibe - durchschnittScheibe) > upd2.Value Then
                             ablesungen.RemoveAt(i)
                         End If
                     Next
@@ -298,13 +298,13 @@ Public Class frmMain
                         nennerm += (ablesungen.Item(i).scheibe - durchschnittScheibe) * (ablesungen.Item(i).scheibe - durchschnittScheibe)
                     Next
 
-                    ' dblZeit is in hours, so b is mGal per hour. If all times are equal, this is
+                    ' dblZeit is in hours, so drift is mGal per hour. If all times are equal, this is
                     ' 0/0 = NaN, the comparison below is False and nothing is dropped.
-                    Dim b As Double = zaehler / nenner
-                    Dim a As Double = durchschnittScheibe - b * durchschnittZeit
-                    ' Dividing by 12 gives mGal per 5 minutes, e.g. b = 0.06 mGal/h gives 0.005.
-                    If Math.Abs(b / 12) > upd3.Value Then
-                        protokoll.Add(messung.pkz + " / " + ablesungen.Item(ablesungen.Count - 1).zeit + " Grenzwert für Drift überschritten (" + Format(b / 12, "0.000") + " mGal/5Min.)")
+                    Dim drift As Double = zaehler / nenner
+                    Dim achsenabschnitt As Double = durchschnittScheibe - drift * durchschnittZeit
+                    ' Dividing by 12 gives mGal per 5 minutes, e.g. drift = 0.06 mGal/h gives 0.005.
+                    If Math.Abs(drift / 12) > upd3.Value Then
+                        protokoll.Add(messung.pkz + " / " + ablesungen.Item(ablesungen.Count - 1).zeit + " Grenzwert für Drift überschritten (" + Format(drift / 12, "0.000") + " mGal/5Min.)")
                         ' On a drift overrun, only the latest reading is kept.
                         Dim ablesung As New TAblesung
                         ablesung.scheibe = ablesungen.Item(ablesungen.Count - 1).scheibe
@@ -320,28 +320,28 @@ Public Class frmMain
         End If
 
         If ablesungen.Count > 0 Then
-            Dim zaehler As Double = 0
-            Dim nenner As Double = 0
+            Dim gewichtSumme As Double = 0
+            Dim gewichteteSumme As Double = 0
             Dim durchschnittZeit As Double = 0
-            Dim erster_sd As String = ""
+            Dim sdWert As String = ""
             For i = 0 To ablesungen.Count - 1
-                zaehler += CDbl(1) / ablesungen.Item(i).sd
+                gewichtSumme += CDbl(1) / ablesungen.Item(i).sd
                 ' Weighted mean with weights 1/sd: readings 772.380 (sd 0.01) and 772.386 (sd
                 ' 0.02) give (77238.0 + 38619.3) / 150 = 772.382.
-                nenner += ablesungen.Item(i).scheibe * CDbl(1) / ablesungen.Item(i).sd
+                gewichteteSumme += ablesungen.Item(i).scheibe * CDbl(1) / ablesungen.Item(i).sd
                 durchschnittZeit += (ablesungen.Item(i).dblZeit)
             Next
 
             If chk4.Checked Then
                 ' Harmonic mean of sd: sd 0.01 and 0.02 give 1 / ((100 + 50) / 2) = 0.0133.
-                erster_sd = Format(CDbl(1) / (zaehler / ablesungen.Count), "0.000")
+                sdWert = Format(CDbl(1) / (gewichtSumme / ablesungen.Count), "0.000")
             Else
-                erster_sd = txtSdDefault.Text
+                sdWert = txtSdDefault.Text
             End If
             ' Format follows the current culture, and the output file needs a decimal point.
-            erster_sd = erster_sd.Replace(",", ".")
+            sdWert = sdWert.Replace(",", ".")
 
-            Dim scheibe As String = Format(nenner / zaehler, "0.000")
+            Dim scheibe As String = Format(gewichteteSumme / gewichtSumme, "0.000")
             durchschnittZeit /= ablesungen.Count
             Dim stunde As Integer = 0
             Dim minute As Integer = 0
@@ -357,8 +357,8 @@ Public Class frmMain
             Dim zeit As String = Format(stunde, "00") + ":" + Format(minute, "00") + ":" + Format(sekunde, "00")
             messung.n += 1
             ' Measurement numbering continues over all stations of one run.
-            aliste.Add("[M],0,""Messung Nr." + CStr(messung.n) + """,1," + messung.pkz + ",,,," + messung.luftdruck + "," + messung.dh + ",,1," + erster_sd + "," & Math.Truncate(ablesungen(0).scheibe))
-            aliste.Add("[A]," + zeit + "," + scheibe + ",0")
+            zielZeilen.Add("[M],0,""Messung Nr." + CStr(messung.n) + """,1," + messung.pkz + ",,,," + messung.luftdruck + "," + messung.dh + ",,1," + sdWert + "," & Math.Truncate(ablesungen(0).scheibe))
+            zielZeilen.Add("[A]," + zeit + "," + scheibe + ",0")
         End If
 
         ablesungen.Clear()
