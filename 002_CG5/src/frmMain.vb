@@ -325,16 +325,16 @@ Public Class frmMain
             Dim durchschnittZeit As Double = 0
             Dim sdWert As String = ""
             For i = 0 To ablesungen.Count - 1
-                gewichtSumme += CDbl(1) / ablesungen.Item(i).sd
+                gewichtSumme += 1 / ablesungen.Item(i).sd
                 ' Weighted mean with weights 1/sd: readings 772.380 (sd 0.01) and 772.386 (sd
                 ' 0.02) give (77238.0 + 38619.3) / 150 = 772.382.
-                gewichteteSumme += ablesungen.Item(i).scheibe * CDbl(1) / ablesungen.Item(i).sd
+                gewichteteSumme += ablesungen.Item(i).scheibe / ablesungen.Item(i).sd
                 durchschnittZeit += (ablesungen.Item(i).dblZeit)
             Next
 
             If chk4.Checked Then
                 ' Harmonic mean of sd: sd 0.01 and 0.02 give 1 / ((100 + 50) / 2) = 0.0133.
-                sdWert = Format(CDbl(1) / (gewichtSumme / ablesungen.Count), "0.000")
+                sdWert = Format(1 / (gewichtSumme / ablesungen.Count), "0.000")
             Else
                 sdWert = txtSdDefault.Text
             End If
