@@ -1,6 +1,6 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-''' <summary>Jobs C1 and C2 through the converter's own form.</summary>
+''' <summary>Runs the converter through its own form.</summary>
 Public Class FrmMainTests
     Private ReadOnly ordner As String = Path.Combine(Path.GetTempPath(), "cg5test_" & Guid.NewGuid().ToString("N"))
 
@@ -28,7 +28,7 @@ Public Class FrmMainTests
     Private Shared ReadOnly Beispiel As String = File.ReadAllText("cg5_beispiel.txt")
 
     <Fact>
-    Public Sub C1_WandeltDumpUmUndErgaenztVorhandeneDatei()
+    Public Sub WandeltDumpUmUndErgaenztVorhandeneDatei()
         Dim erwartet = "[F],21.05.2009_123,21.05.2009,1,0,MUELLER,1" & vbCrLf &
             "[G],SCT,123,1" & vbCrLf &
             "[M],0,""Messung Nr.1"",1,0000100001,,,,1008.3,0.215,,1,0.012,3876" & vbCrLf &
@@ -51,7 +51,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub C1_AusreisserUndDriftfilterUndFesteSd()
+    Public Sub AusreisserUndDriftfilterUndFesteSd()
         ' Station 1: the 3rd reading lies 0.054 mGal off the mean; station 2 drifts 0.045 mGal in
         ' 4 minutes, so only its last reading is kept, at a whole minute; the fixed sd is written.
         Dim ergebnis = Umsetzen(Beispiel.Replace("3912.403", "3912.432").Replace("3912.402 0.016", "3912.447 0.016").Replace("09:48:30", "09:49:00"),
@@ -70,7 +70,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub C1_Notezeile999VerwirftAlleAblesungen()
+    Public Sub Notezeile999VerwirftAlleAblesungen()
         Dim ergebnis = Umsetzen(Beispiel.Replace("1007.9+2", "1007.9+999"))
         Assert.DoesNotContain("0000100002", ergebnis.ms)
         Assert.Contains("0000100002 Ausschluß aller Ablesungen durch Notezeile '999'", ergebnis.pro)
@@ -78,7 +78,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub C1_LeereNotezeileUndLesefehler()
+    Public Sub LeereNotezeileUndLesefehler()
         ' Note lines with nothing after the note column: like any other note they close the
         ' (here already closed) station.
         Dim erwartet = Umsetzen(Beispiel).ms
@@ -105,7 +105,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub C2_EingabenWerdenBeimNaechstenStartWiederhergestellt()
+    Public Sub EingabenWerdenBeimNaechstenStartWiederhergestellt()
         Umsetzen(Beispiel, Sub(f)
                                f.chk2.Checked = True : f.upd2.Value = 0.025D
                                f.chk4.Checked = False : f.txtSdDefault.Text = "0.030"
