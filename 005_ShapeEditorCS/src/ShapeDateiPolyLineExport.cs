@@ -27,17 +27,17 @@ namespace ShapeEditor_CS
         {
             // The template path depends on the current working directory, not on the assembly
             // location.
-            string pfad2 = System.IO.Path.Combine(System.IO.Directory.GetCurrentDirectory(), "Templates", "linien");
-            List<byte[]> ergebnis = ShapeExportTools.ImportDateien(pfad2);
+            string templatePfad = System.IO.Path.Combine(System.IO.Directory.GetCurrentDirectory(), "Templates", "linien");
+            List<byte[]> templateDateien = ShapeExportTools.ImportDateien(templatePfad);
 
             // Files are copied before any stream opens, so every later offset counts from the
             // template's own byte length.
-            ShapeExportTools.CopyDateien(pfad2, inhalt.Pfad);
+            ShapeExportTools.CopyDateien(templatePfad, inhalt.Pfad);
             ShapeExportTools.CreatePRJDatei(inhalt.EPSG, inhalt.Pfad);
 
             // File length in bytes; the header stores it in 16-bit words and halves it further
             // down.
-            int len = ergebnis[0].Length;
+            int len = templateDateien[0].Length;
 
             // Each record takes an 8-byte header plus 44 fixed bytes, 4 per part index and 16 per
             // point. One part with 2 points gives 52 + 4 + 32 = 88 bytes.
@@ -48,7 +48,7 @@ namespace ShapeEditor_CS
             }
 
             // Each index entry is two ints, offset and content length, so 8 bytes per line.
-            int lenshx = ergebnis[1].Length + 8 * inhalt.Linien.Count;
+            int lenshx = templateDateien[1].Length + 8 * inhalt.Linien.Count;
 
             //SHP-Datei
             using (FileStream fs = new FileStream(inhalt.Pfad + ".shp", FileMode.Open, FileAccess.ReadWrite))
@@ -74,9 +74,9 @@ namespace ShapeEditor_CS
 
 
             //shx
-            using (FileStream fs2 = new FileStream(inhalt.Pfad + ".shx", FileMode.Open, FileAccess.ReadWrite))
-            using (BinaryReader shxReader = new BinaryReader(fs2))
-            using (BinaryWriter shxWriter = new BinaryWriter(fs2))
+            using (FileStream fs = new FileStream(inhalt.Pfad + ".shx", FileMode.Open, FileAccess.ReadWrite))
+            using (BinaryReader shxReader = new BinaryReader(fs))
+            using (BinaryWriter shxWriter = new BinaryWriter(fs))
             {
                 // The index header has the same layout, so its length also sits at byte 24.
                 shxWriter.Seek(24, SeekOrigin.Begin);
@@ -85,7 +85,7 @@ namespace ShapeEditor_CS
 
                 // Offsets are given in 16-bit words; the first record starts right after the shp
                 // template bytes.
-                int shxOffset = ergebnis[0].Length / 2;
+                int shxOffset = templateDateien[0].Length / 2;
                 for (int i = 0; i < inhalt.Linien.Count; i++)
                 {
                     //Die Extents (min/max) werden geandert
@@ -104,9 +104,9 @@ namespace ShapeEditor_CS
 
 
             //dbf
-            using (FileStream fs3 = new FileStream(inhalt.Pfad + ".dbf", FileMode.Open, FileAccess.ReadWrite))
-            using (BinaryWriter dbfWriter = new BinaryWriter(fs3))
-            using (BinaryReader dbfReader = new BinaryReader(fs3))
+            using (FileStream fs = new FileStream(inhalt.Pfad + ".dbf", FileMode.Open, FileAccess.ReadWrite))
+            using (BinaryWriter dbfWriter = new BinaryWriter(fs))
+            using (BinaryReader dbfReader = new BinaryReader(fs))
             {
                 // The three field reads move the reader, so the record count is read after seeking
                 // explicitly to byte 4.
@@ -117,13 +117,13 @@ namespace ShapeEditor_CS
                 int goingToAdd = inhalt.Linien.Count;
 
                 // Bytes 4-7 of the dBASE header hold the record count as a little-endian int.
-                fs3.Seek(4, SeekOrigin.Begin);
+                fs.Seek(4, SeekOrigin.Begin);
                 int anzahlRecords = dbfReader.ReadInt32();
-                fs3.Seek(4, SeekOrigin.Begin); //seek back to the amount of Records
+                fs.Seek(4, SeekOrigin.Begin); //seek back to the amount of Records
                 dbfWriter.Write(anzahlRecords + goingToAdd);
                 // Writing starts one byte before the end so the template's 0x1A end marker is
                 // overwritten.
-                fs3.Seek(-1, SeekOrigin.End);
+                fs.Seek(-1, SeekOrigin.End);
                 ShapeExportTools.WriteDbfRecord(dbfWriter, inhalt.Attribute, attrName, attrLen, isNum);
 
                 dbfWriter.Write((byte)26); // EOF-Marker

@@ -24,16 +24,16 @@ namespace ShapeEditor_CS
         /// </summary>
         public override void ErstelleShapeDatei()
         {
-            string pfad2 = System.IO.Path.Combine(System.IO.Directory.GetCurrentDirectory(), "Templates", "leer");
-            List<byte[]> ergebnis = ShapeExportTools.ImportDateien(pfad2);
+            string templatePfad = System.IO.Path.Combine(System.IO.Directory.GetCurrentDirectory(), "Templates", "leer");
+            List<byte[]> templateDateien = ShapeExportTools.ImportDateien(templatePfad);
 
-            ShapeExportTools.CopyDateien(pfad2, inhalt.Pfad);
+            ShapeExportTools.CopyDateien(templatePfad, inhalt.Pfad);
             ShapeExportTools.CreatePRJDatei(inhalt.EPSG, inhalt.Pfad);
 
             // A Point record takes 8 header bytes plus 4 for the type and 16 for X and Y, so 28
             // bytes.
-            int len = ergebnis[0].Length + 28 * inhalt.Punkte.Count;
-            int lenshx = ergebnis[1].Length + 8 * inhalt.Punkte.Count;
+            int len = templateDateien[0].Length + 28 * inhalt.Punkte.Count;
+            int lenshx = templateDateien[1].Length + 8 * inhalt.Punkte.Count;
 
             //SHP-Datei
             using (FileStream fs = new FileStream(inhalt.Pfad + ".shp", FileMode.Open, FileAccess.ReadWrite))
@@ -56,9 +56,9 @@ namespace ShapeEditor_CS
             }
 
             //shx
-            using (FileStream fs2 = new FileStream(inhalt.Pfad + ".shx", FileMode.Open, FileAccess.ReadWrite))
-            using (BinaryReader shxReader = new BinaryReader(fs2))
-            using (BinaryWriter shxWriter = new BinaryWriter(fs2))
+            using (FileStream fs = new FileStream(inhalt.Pfad + ".shx", FileMode.Open, FileAccess.ReadWrite))
+            using (BinaryReader shxReader = new BinaryReader(fs))
+            using (BinaryWriter shxWriter = new BinaryWriter(fs))
             {
                 shxWriter.Seek(24, SeekOrigin.Begin);
                 // Length of the file, in 16-bit words
@@ -70,15 +70,15 @@ namespace ShapeEditor_CS
                     shxWriter.Seek(0, SeekOrigin.End);
                     // Each record takes 14 words (28 bytes), so record i starts 14*i words after
                     // the template; the content is 10 words.
-                    ShapeExportTools.WriteShxRecord(shxWriter, ergebnis[0].Length / 2 + i * 14, 10);
+                    ShapeExportTools.WriteShxRecord(shxWriter, templateDateien[0].Length / 2 + i * 14, 10);
 
                 }
             }
 
             //dbf
-            using (FileStream fs3 = new FileStream(inhalt.Pfad + ".dbf", FileMode.Open, FileAccess.ReadWrite))
-            using (BinaryWriter dbfWriter = new BinaryWriter(fs3))
-            using (BinaryReader dbfReader = new BinaryReader(fs3))
+            using (FileStream fs = new FileStream(inhalt.Pfad + ".dbf", FileMode.Open, FileAccess.ReadWrite))
+            using (BinaryWriter dbfWriter = new BinaryWriter(fs))
+            using (BinaryReader dbfReader = new BinaryReader(fs))
             {
                 // The field reads leave the reader at 0, so the count below is read after a seek
                 // to byte 4.
@@ -88,13 +88,13 @@ namespace ShapeEditor_CS
                 //Anzahl Records zu insgesammt
                 int goingToAdd = inhalt.Punkte.Count;
 
-                fs3.Seek(4, SeekOrigin.Begin);
+                fs.Seek(4, SeekOrigin.Begin);
                 int anzahlRecords = dbfReader.ReadInt32();
-                fs3.Seek(4, SeekOrigin.Begin); //seek back to the amount of Records
+                fs.Seek(4, SeekOrigin.Begin); //seek back to the amount of Records
                 dbfWriter.Write(anzahlRecords + goingToAdd);
                 // Writing starts one byte before the end to replace the template's 0x1A end
                 // marker.
-                fs3.Seek(-1, SeekOrigin.End);
+                fs.Seek(-1, SeekOrigin.End);
 
                 ShapeExportTools.WriteDbfRecord(dbfWriter, inhalt.Attribute, attrName, attrLen, isNum);
 

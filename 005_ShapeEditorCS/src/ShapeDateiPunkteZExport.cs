@@ -25,16 +25,16 @@ namespace ShapeEditor_CS
         /// </summary>
         public override void ErstelleShapeDatei()
         {
-            string pfad2 = System.IO.Path.Combine(System.IO.Directory.GetCurrentDirectory(), "Templates", "PunkteNeu");
-            List<byte[]> ergebnis = ShapeExportTools.ImportDateien(pfad2);
+            string templatePfad = System.IO.Path.Combine(System.IO.Directory.GetCurrentDirectory(), "Templates", "PunkteNeu");
+            List<byte[]> templateDateien = ShapeExportTools.ImportDateien(templatePfad);
 
-            ShapeExportTools.CopyDateien(pfad2, inhalt.Pfad);
+            ShapeExportTools.CopyDateien(templatePfad, inhalt.Pfad);
             ShapeExportTools.CreatePRJDatei(inhalt.EPSG, inhalt.Pfad);
 
             // A PointZ record takes 8 header bytes plus 4 for the type and 32 for X, Y, Z and M,
             // so 44 bytes.
-            int len = ergebnis[0].Length + 44 * inhalt.Punkte.Count;
-            int lenshx = ergebnis[1].Length + 8 * inhalt.Punkte.Count;
+            int len = templateDateien[0].Length + 44 * inhalt.Punkte.Count;
+            int lenshx = templateDateien[1].Length + 8 * inhalt.Punkte.Count;
 
             //SHP-Datei
             using (FileStream fs = new FileStream(inhalt.Pfad + ".shp", FileMode.Open, FileAccess.ReadWrite))
@@ -59,9 +59,9 @@ namespace ShapeEditor_CS
             }
 
             //shx
-            using (FileStream fs2 = new FileStream(inhalt.Pfad + ".shx", FileMode.Open, FileAccess.ReadWrite))
-            using (BinaryReader shxReader = new BinaryReader(fs2))
-            using (BinaryWriter shxWriter = new BinaryWriter(fs2))
+            using (FileStream fs = new FileStream(inhalt.Pfad + ".shx", FileMode.Open, FileAccess.ReadWrite))
+            using (BinaryReader shxReader = new BinaryReader(fs))
+            using (BinaryWriter shxWriter = new BinaryWriter(fs))
             {
                 shxWriter.Seek(24, SeekOrigin.Begin);
                 // Length of the file, in 16-bit words
@@ -73,16 +73,16 @@ namespace ShapeEditor_CS
                     shxWriter.Seek(0, SeekOrigin.End);
                     // Each record takes 22 words (44 bytes), so that is the step between offsets;
                     // the content is 18 words.
-                    ShapeExportTools.WriteShxRecord(shxWriter, ergebnis[0].Length / 2 + i * 22, 18);
+                    ShapeExportTools.WriteShxRecord(shxWriter, templateDateien[0].Length / 2 + i * 22, 18);
 
                 }
             }
 
 
             //dbf
-            using (FileStream fs3 = new FileStream(inhalt.Pfad + ".dbf", FileMode.Open, FileAccess.ReadWrite))
-            using (BinaryWriter dbfWriter = new BinaryWriter(fs3))
-            using (BinaryReader dbfReader = new BinaryReader(fs3))
+            using (FileStream fs = new FileStream(inhalt.Pfad + ".dbf", FileMode.Open, FileAccess.ReadWrite))
+            using (BinaryWriter dbfWriter = new BinaryWriter(fs))
+            using (BinaryReader dbfReader = new BinaryReader(fs))
             {
                 // Field metadata is read before the record count; the reads leave the stream at 0,
                 // so the count at byte 4 is read after a seek there.
@@ -92,11 +92,11 @@ namespace ShapeEditor_CS
                 //Anzahl Records zu insgesammt
                 int goingToAdd = inhalt.Punkte.Count;
 
-                fs3.Seek(4, SeekOrigin.Begin);
+                fs.Seek(4, SeekOrigin.Begin);
                 int anzahlRecords = dbfReader.ReadInt32();
-                fs3.Seek(4, SeekOrigin.Begin); //seek back to the amount of Records
+                fs.Seek(4, SeekOrigin.Begin); //seek back to the amount of Records
                 dbfWriter.Write(anzahlRecords + goingToAdd);
-                fs3.Seek(-1, SeekOrigin.End);
+                fs.Seek(-1, SeekOrigin.End);
 
                 ShapeExportTools.WriteDbfRecord(dbfWriter, inhalt.Attribute, attrName, attrLen, isNum);
 

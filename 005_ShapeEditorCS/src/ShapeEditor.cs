@@ -17,8 +17,8 @@ namespace ShapeEditor_CS
         /// </summary>
         public ShapeEditor(string pfad, List<string> attributListe, List<int> attributLaenge, List<bool> isnumeric, List<double> rechtswerte, List<double> hochwerte, List<List<string>> attributWerte)
         {
-            string pfad2 = System.IO.Path.Combine(System.IO.Directory.GetCurrentDirectory(), "Templates", "leer");
-            ErstelleShape(pfad, pfad2, attributListe, attributLaenge, isnumeric, rechtswerte, hochwerte, attributWerte);
+            string templatePfad = System.IO.Path.Combine(System.IO.Directory.GetCurrentDirectory(), "Templates", "leer");
+            ErstelleShape(pfad, templatePfad, attributListe, attributLaenge, isnumeric, rechtswerte, hochwerte, attributWerte);
 
         }
 
@@ -30,7 +30,7 @@ namespace ShapeEditor_CS
              List<double> Rechtswerte,
              List<double> Hochwerte)
         {
-            string pfad2 = System.IO.Path.Combine(System.IO.Directory.GetCurrentDirectory(), "Templates", "linien");
+            string templatePfad = System.IO.Path.Combine(System.IO.Directory.GetCurrentDirectory(), "Templates", "linien");
 
         }
 
@@ -62,14 +62,14 @@ namespace ShapeEditor_CS
 
         // Speichert den Inhalt in einer Shape-Datei (Koordinaten):
         // attributListe, attributLaenge, rechtswerte(xShape), hochwerte(yShape), werte(attributWerte)
-        private void ErstelleShape(string pfad, string pfad2, List<string> attributListe, List<int> attributLaenge, List<bool> isnumeric, List<double> rechtswerte, List<double> hochwerte, List<List<string>> attributWerte)
+        private void ErstelleShape(string pfad, string templatePfad, List<string> attributListe, List<int> attributLaenge, List<bool> isnumeric, List<double> rechtswerte, List<double> hochwerte, List<List<string>> attributWerte)
         {
 
-            //In pfad2 liegen die 3 Templates für shp, shx & dbf.
-            Byte[] shpDatei = System.IO.File.ReadAllBytes(pfad2 + ".shp");
+            //In templatePfad liegen die 3 Templates für shp, shx & dbf.
+            Byte[] shpDatei = System.IO.File.ReadAllBytes(templatePfad + ".shp");
             // The templates are read fully only to get their lengths for the offset math.
-            Byte[] shxDatei = System.IO.File.ReadAllBytes(pfad2 + ".shx");
-            Byte[] dbfDatei = System.IO.File.ReadAllBytes(pfad2 + ".dbf");
+            Byte[] shxDatei = System.IO.File.ReadAllBytes(templatePfad + ".shx");
+            Byte[] dbfDatei = System.IO.File.ReadAllBytes(templatePfad + ".dbf");
 
             // The template length plus 28 bytes per Point record.
             int len = shpDatei.Length + 28 * rechtswerte.Count;
@@ -91,7 +91,7 @@ namespace ShapeEditor_CS
             //Beginn: shp
 
 
-            System.IO.File.Copy(pfad2 + ".shp", pfad + ".shp"); /* Datei kopieren, um eine Temp Datei zu haben */
+            System.IO.File.Copy(templatePfad + ".shp", pfad + ".shp"); /* Datei kopieren, um eine Temp Datei zu haben */
             // File.Copy throws if the target already exists, so the target paths must be free.
             using (FileStream fs = new FileStream(pfad + ".shp", FileMode.Open, FileAccess.ReadWrite))
             using (BinaryWriter shpWriter = new BinaryWriter(fs))
@@ -114,7 +114,7 @@ namespace ShapeEditor_CS
             //Ende
 
             //Beginn: shx
-            System.IO.File.Copy(pfad2 + ".shx", pfad + ".shx");
+            System.IO.File.Copy(templatePfad + ".shx", pfad + ".shx");
             using (FileStream fs = new FileStream(pfad + ".shx", FileMode.Open, FileAccess.ReadWrite))
             using (BinaryReader shxReader = new BinaryReader(fs))
             using (BinaryWriter shxWriter = new BinaryWriter(fs))
@@ -137,7 +137,7 @@ namespace ShapeEditor_CS
 
             //Beginn: dbf            
 
-            System.IO.File.Copy(pfad2 + ".dbf", pfad + ".dbf");
+            System.IO.File.Copy(templatePfad + ".dbf", pfad + ".dbf");
             // The count lives at bytes 4-7; the reader is moved there before each read and write.
             using (FileStream fs = new FileStream(pfad + ".dbf", FileMode.Open, FileAccess.ReadWrite))
             using (BinaryWriter dbfWriter = new BinaryWriter(fs))
@@ -161,12 +161,12 @@ namespace ShapeEditor_CS
 
 
             //Beginn: prj
-            System.IO.File.Copy(pfad2 + ".prj", pfad + ".prj");
+            System.IO.File.Copy(templatePfad + ".prj", pfad + ".prj");
             //Ende
 
 
             //Beginn: cpg
-            System.IO.File.Copy(pfad2 + ".cpg", pfad + ".cpg");
+            System.IO.File.Copy(templatePfad + ".cpg", pfad + ".cpg");
             //Ende
 
         }
@@ -195,13 +195,13 @@ namespace ShapeEditor_CS
             List<double> ERechtswerte,
             List<double> EHochwerte)
         {
-            //In varRoot liegen die 3 Templates für shp, shx & dbf
-            string varRoot = System.IO.Path.Combine(System.IO.Directory.GetCurrentDirectory(), "Templates", "linien");
+            //In templatePfad liegen die 3 Templates für shp, shx & dbf
+            string templatePfad = System.IO.Path.Combine(System.IO.Directory.GetCurrentDirectory(), "Templates", "linien");
 
 
             //Kopiere die 3 Templates in Listen
             //Hole die Bytes aus den 3 Templates
-            List<byte[]> templateDateien = ImportDateien(varRoot);
+            List<byte[]> templateDateien = ImportDateien(templatePfad);
 
             // A one-part, two-point line takes 8 + 44 + 4 + 32 = 88 bytes.
             int len = templateDateien[0].Length + 88 * ARechtswerte.Count;
@@ -209,7 +209,7 @@ namespace ShapeEditor_CS
 
 
             //Beginn: shp
-            System.IO.File.Copy(varRoot + ".shp", pfad + ".shp"); /* Datei kopieren, um eine Temp Datei zu haben */
+            System.IO.File.Copy(templatePfad + ".shp", pfad + ".shp"); /* Datei kopieren, um eine Temp Datei zu haben */
             using (FileStream fs = new FileStream(pfad + ".shp", FileMode.Open, FileAccess.ReadWrite))
             using (BinaryWriter shpWriter = new BinaryWriter(fs))
             using (BinaryReader shpReader = new BinaryReader(fs))
@@ -232,7 +232,7 @@ namespace ShapeEditor_CS
             //Ende
 
             //Beginn: shx
-            System.IO.File.Copy(varRoot + ".shx", pfad + ".shx");
+            System.IO.File.Copy(templatePfad + ".shx", pfad + ".shx");
             using (FileStream fs = new FileStream(pfad + ".shx", FileMode.Open, FileAccess.ReadWrite))
             using (BinaryReader shxReader = new BinaryReader(fs))
             using (BinaryWriter shxWriter = new BinaryWriter(fs))
@@ -256,7 +256,7 @@ namespace ShapeEditor_CS
 
             //Beginn: dbf            
 
-            System.IO.File.Copy(varRoot + ".dbf", pfad + ".dbf");
+            System.IO.File.Copy(templatePfad + ".dbf", pfad + ".dbf");
             using (FileStream fs = new FileStream(pfad + ".dbf", FileMode.Open, FileAccess.ReadWrite))
             using (BinaryWriter dbfWriter = new BinaryWriter(fs))
             using (BinaryReader dbfReader = new BinaryReader(fs))
@@ -277,12 +277,12 @@ namespace ShapeEditor_CS
 
 
             //Beginn: prj
-            System.IO.File.Copy(varRoot + ".prj", pfad + ".prj");
+            System.IO.File.Copy(templatePfad + ".prj", pfad + ".prj");
             //Ende
 
 
             //Beginn: cpg
-            System.IO.File.Copy(varRoot + ".cpg", pfad + ".cpg");
+            System.IO.File.Copy(templatePfad + ".cpg", pfad + ".cpg");
             //Ende
 
         }
@@ -290,14 +290,14 @@ namespace ShapeEditor_CS
         /// <summary>
         /// Returns shp, shx and dbf bytes in that order; callers index them as 0, 1 and 2.
         /// </summary>
-        private List<byte[]> ImportDateien(string pfad2)
+        private List<byte[]> ImportDateien(string templatePfad)
         {
             List<byte[]> ergebnis = new List<byte[]>();
-            Byte[] shpDatei = System.IO.File.ReadAllBytes(pfad2 + ".shp");
+            Byte[] shpDatei = System.IO.File.ReadAllBytes(templatePfad + ".shp");
             ergebnis.Add(shpDatei);
-            Byte[] shxDatei = System.IO.File.ReadAllBytes(pfad2 + ".shx");
+            Byte[] shxDatei = System.IO.File.ReadAllBytes(templatePfad + ".shx");
             ergebnis.Add(shxDatei);
-            Byte[] dbfDatei = System.IO.File.ReadAllBytes(pfad2 + ".dbf");
+            Byte[] dbfDatei = System.IO.File.ReadAllBytes(templatePfad + ".dbf");
             ergebnis.Add(dbfDatei);
             return ergebnis;
         }
@@ -306,30 +306,30 @@ namespace ShapeEditor_CS
         /// Content length 40 words = 80 bytes: 4 type + 32 box + 4 parts + 4 points + 4 part index
         /// + 32 coordinates.
         /// </summary>
-        private void ErstelleLinie(BinaryWriter shpWriter2, int recordNumber, double AHochwerte, double EHochwerte, double ARechtswerte, double ERechtswerte)
+        private void ErstelleLinie(BinaryWriter shpWriter, int recordNumber, double AHochwert, double EHochwert, double ARechtswert, double ERechtswert)
         {
-            shpWriter2.Write(EndianReverse(recordNumber));
-            shpWriter2.Write(EndianReverse(40));
+            shpWriter.Write(EndianReverse(recordNumber));
+            shpWriter.Write(EndianReverse(40));
             int x = 3;
-            shpWriter2.Write(x);
+            shpWriter.Write(x);
 
-            double minmumx = Min(ARechtswerte, ERechtswerte);
-            double maximumx = Max(ARechtswerte, ERechtswerte);
-            double minmumy = Min(AHochwerte, EHochwerte);
-            double maximumy = Max(AHochwerte, EHochwerte);
+            double minimumx = Min(ARechtswert, ERechtswert);
+            double maximumx = Max(ARechtswert, ERechtswert);
+            double minimumy = Min(AHochwert, EHochwert);
+            double maximumy = Max(AHochwert, EHochwert);
 
-            shpWriter2.Write(minmumx);
-            shpWriter2.Write(minmumy);
-            shpWriter2.Write(maximumx);
-            shpWriter2.Write(maximumy);
+            shpWriter.Write(minimumx);
+            shpWriter.Write(minimumy);
+            shpWriter.Write(maximumx);
+            shpWriter.Write(maximumy);
             // One part with two points, and the part starts at point index 0.
-            shpWriter2.Write(1);
-            shpWriter2.Write(2);
-            shpWriter2.Write(0);
-            shpWriter2.Write(ARechtswerte);
-            shpWriter2.Write(AHochwerte);
-            shpWriter2.Write(ERechtswerte);
-            shpWriter2.Write(EHochwerte);
+            shpWriter.Write(1);
+            shpWriter.Write(2);
+            shpWriter.Write(0);
+            shpWriter.Write(ARechtswert);
+            shpWriter.Write(AHochwert);
+            shpWriter.Write(ERechtswert);
+            shpWriter.Write(EHochwert);
 
         }
 

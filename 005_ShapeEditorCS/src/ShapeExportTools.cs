@@ -193,10 +193,10 @@ namespace ShapeEditor_CS
                     }
                     else
                     {
-                        DateTime isDateTime;
+                        DateTime datum;
                         // Text in the form dd.MM.yyyy is turned into the dBASE date layout, for
                         // example 24.12.2020 becomes 20201224.
-                        if (DateTime.TryParseExact(attribute.AttributWerte[i][j].ToString(), "dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, out isDateTime))
+                        if (DateTime.TryParseExact(attribute.AttributWerte[i][j].ToString(), "dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, out datum))
                         {
 
                             string formattedDate = attribute.AttributWerte[i][j].ToString().Substring(6, 4) + attribute.AttributWerte[i][j].ToString().Substring(3, 2) + attribute.AttributWerte[i][j].ToString().Substring(0, 2);
@@ -245,9 +245,9 @@ namespace ShapeEditor_CS
 
             for (int i = 0; i < attributeAnzahl; i++)
             {
-                byte[] subarray = br.ReadBytes(32);
+                byte[] fieldDescriptor = br.ReadBytes(32);
                 // Byte 16 of a descriptor holds the field length, from 0 to 255.
-                int Laenge = subarray[16];
+                int Laenge = fieldDescriptor[16];
                 attributLength[i] = Laenge;
             }
 
@@ -272,10 +272,10 @@ namespace ShapeEditor_CS
 
             for (int i = 0; i < attributeAnzahl; i++)
             {
-                byte[] subarray = br.ReadBytes(32);
+                byte[] fieldDescriptor = br.ReadBytes(32);
 
                 // The name takes the first 11 bytes, and the zero padding is trimmed away.
-                string subString = System.Text.Encoding.ASCII.GetString(subarray, 0, 11);
+                string subString = System.Text.Encoding.ASCII.GetString(fieldDescriptor, 0, 11);
                 string trimmedString = subString.TrimEnd('\0');
 
                 attributName[i] = trimmedString;
@@ -300,12 +300,12 @@ namespace ShapeEditor_CS
 
             for (int i = 0; i < attributeAnzahl; i++)
             {
-                byte[] subarray = br.ReadBytes(32);
+                byte[] fieldDescriptor = br.ReadBytes(32);
 
                 // Byte 11 holds the field type. Only N and F count as numeric, so date and other
                 // types are handled as text.
-                char zeichen = (char)(subarray[11]);
-                if (zeichen == 'N' || zeichen == 'F')
+                char fieldType = (char)(fieldDescriptor[11]);
+                if (fieldType == 'N' || fieldType == 'F')
                 {
                     attributIsNumeric[i] = true;
                 }
