@@ -110,7 +110,7 @@ namespace ShapeEditor_CS
             writer.Write(ShapeExportTools.EndianReverse(recordNumber));
             // 20 content bytes: 4 for the type and 16 for X and Y, which makes 10 words.
             writer.Write(ShapeExportTools.EndianReverse(10));
-            writer.Write((int)1);
+            writer.Write(1);
             writer.Write(x);
             writer.Write(y);
         }

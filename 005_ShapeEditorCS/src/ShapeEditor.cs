@@ -293,12 +293,9 @@ namespace ShapeEditor_CS
         private List<byte[]> ImportDateien(string templatePfad)
         {
             List<byte[]> ergebnis = new List<byte[]>();
-            Byte[] shpDatei = System.IO.File.ReadAllBytes(templatePfad + ".shp");
-            ergebnis.Add(shpDatei);
-            Byte[] shxDatei = System.IO.File.ReadAllBytes(templatePfad + ".shx");
-            ergebnis.Add(shxDatei);
-            Byte[] dbfDatei = System.IO.File.ReadAllBytes(templatePfad + ".dbf");
-            ergebnis.Add(dbfDatei);
+            ergebnis.Add(System.IO.File.ReadAllBytes(templatePfad + ".shp"));
+            ergebnis.Add(System.IO.File.ReadAllBytes(templatePfad + ".shx"));
+            ergebnis.Add(System.IO.File.ReadAllBytes(templatePfad + ".dbf"));
             return ergebnis;
         }
 
@@ -310,8 +307,7 @@ namespace ShapeEditor_CS
         {
             shpWriter.Write(EndianReverse(recordNumber));
             shpWriter.Write(EndianReverse(40));
-            int x = 3;
-            shpWriter.Write(x);
+            shpWriter.Write(3);
 
             double minimumx = Min(ARechtswert, ERechtswert);
             double maximumx = Max(ARechtswert, ERechtswert);
@@ -348,7 +344,7 @@ namespace ShapeEditor_CS
         {
             writer.Write(EndianReverse(recordNumber));
             writer.Write(EndianReverse(10));
-            writer.Write((int)1);
+            writer.Write(1);
             writer.Write(x);
             writer.Write(y);
         }
@@ -381,11 +377,11 @@ namespace ShapeEditor_CS
                     if (isnumeric[i])
                     {
                         // A value longer than its width is cut, so the following fields stay in place.
-                        writer.Write(Encoding.ASCII.GetBytes(attributWerte[p][i].ToString().PadLeft(attributLaenge[i], ' ').Substring(0, attributLaenge[i])));
+                        writer.Write(Encoding.ASCII.GetBytes(attributWerte[p][i].PadLeft(attributLaenge[i], ' ').Substring(0, attributLaenge[i])));
                     }
                     else
                     {
-                        writer.Write(Encoding.ASCII.GetBytes(attributWerte[p][i].ToString().PadRight(attributLaenge[i], ' ').Substring(0, attributLaenge[i])));
+                        writer.Write(Encoding.ASCII.GetBytes(attributWerte[p][i].PadRight(attributLaenge[i], ' ').Substring(0, attributLaenge[i])));
                     }
                 }
 
@@ -407,9 +403,7 @@ namespace ShapeEditor_CS
         private string base64Text(string pfad)
         {
             byte[] fileBytes = System.IO.File.ReadAllBytes(pfad);
-            string base64String = Convert.ToBase64String(fileBytes);
-
-            return base64String;
+            return Convert.ToBase64String(fileBytes);
         }
 
         /// <summary>

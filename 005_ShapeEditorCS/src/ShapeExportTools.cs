@@ -24,16 +24,13 @@ namespace ShapeEditor_CS
             List<byte[]> liste = new List<byte[]>();
 
             // SHP-Datei laden als Bytes
-            var shp = File.ReadAllBytes(pfad + ".shp");
-            liste.Add(shp);
+            liste.Add(File.ReadAllBytes(pfad + ".shp"));
 
             // SHX-Datei laden als Bytes
-            var shx = File.ReadAllBytes(pfad + ".shx");
-            liste.Add(shx);
+            liste.Add(File.ReadAllBytes(pfad + ".shx"));
 
             // DBF-Datei laden als Bytes
-            var dbf = File.ReadAllBytes(pfad + ".dbf");
-            liste.Add(dbf);
+            liste.Add(File.ReadAllBytes(pfad + ".dbf"));
 
             return liste;
         }
@@ -159,11 +156,11 @@ namespace ShapeEditor_CS
                     // value longer than the width is cut, so the following fields stay in place.
                     if (attribute.IsNumeric[j])
                     {
-                        writer.Write(Encoding.ASCII.GetBytes(attribute.AttributWerte[i][j].ToString().PadLeft(attribute.AttributLaenge[j], ' ').Substring(0, attribute.AttributLaenge[j])));
+                        writer.Write(Encoding.ASCII.GetBytes(attribute.AttributWerte[i][j].PadLeft(attribute.AttributLaenge[j], ' ').Substring(0, attribute.AttributLaenge[j])));
                     }
                     else
                     {
-                        writer.Write(Encoding.ASCII.GetBytes(attribute.AttributWerte[i][j].ToString().PadRight(attribute.AttributLaenge[j], ' ').Substring(0, attribute.AttributLaenge[j])));
+                        writer.Write(Encoding.ASCII.GetBytes(attribute.AttributWerte[i][j].PadRight(attribute.AttributLaenge[j], ' ').Substring(0, attribute.AttributLaenge[j])));
                     }
                 }
             }
@@ -196,17 +193,17 @@ namespace ShapeEditor_CS
                         DateTime datum;
                         // Text in the form dd.MM.yyyy is turned into the dBASE date layout, for
                         // example 24.12.2020 becomes 20201224.
-                        if (DateTime.TryParseExact(attribute.AttributWerte[i][j].ToString(), "dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, out datum))
+                        if (DateTime.TryParseExact(attribute.AttributWerte[i][j], "dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, out datum))
                         {
 
-                            string formattedDate = attribute.AttributWerte[i][j].ToString().Substring(6, 4) + attribute.AttributWerte[i][j].ToString().Substring(3, 2) + attribute.AttributWerte[i][j].ToString().Substring(0, 2);
+                            string formattedDate = attribute.AttributWerte[i][j].Substring(6, 4) + attribute.AttributWerte[i][j].Substring(3, 2) + attribute.AttributWerte[i][j].Substring(0, 2);
                             writer.Write(Encoding.ASCII.GetBytes(formattedDate.PadRight(attributLaenge[j], ' ')));
 
                         }
                         else
                         {
 
-                            writer.Write(Encoding.ASCII.GetBytes(attribute.AttributWerte[i][j].ToString().PadRight(attributLaenge[j], ' ').Substring(0, attributLaenge[j])));
+                            writer.Write(Encoding.ASCII.GetBytes(attribute.AttributWerte[i][j].PadRight(attributLaenge[j], ' ').Substring(0, attributLaenge[j])));
                         }
                     }
                 }
@@ -247,8 +244,7 @@ namespace ShapeEditor_CS
             {
                 byte[] fieldDescriptor = br.ReadBytes(32);
                 // Byte 16 of a descriptor holds the field length, from 0 to 255.
-                int Laenge = fieldDescriptor[16];
-                attributLength[i] = Laenge;
+                attributLength[i] = fieldDescriptor[16];
             }
 
             // Rewinds to the start so the next Read method can read the header again. The three
@@ -276,9 +272,7 @@ namespace ShapeEditor_CS
 
                 // The name takes the first 11 bytes, and the zero padding is trimmed away.
                 string subString = System.Text.Encoding.ASCII.GetString(fieldDescriptor, 0, 11);
-                string trimmedString = subString.TrimEnd('\0');
-
-                attributName[i] = trimmedString;
+                attributName[i] = subString.TrimEnd('\0');
             }
 
             br.BaseStream.Seek(0, SeekOrigin.Begin);
