@@ -12,7 +12,7 @@ using Xunit;
 namespace ShapeEditor_CS.Tests
 {
     /// <summary>
-    /// Each job writes a shapefile set the way the map viewer does (003 ucKarte, Shape export) and reads it
+    /// Each test writes a shapefile set the way the map viewer does (003 ucKarte, Shape export) and reads it
     /// back with NetTopologySuite's shapefile reader.
     /// </summary>
     public class ShapeExportTests : IDisposable
@@ -54,7 +54,7 @@ namespace ShapeEditor_CS.Tests
         }
 
         [Fact]
-        public void S1_PunkteZ_mit_Attributen()
+        public void PunkteZ_mit_Attributen()
         {
             string pfad = Path.Combine(ordner, "Lauf1");
             var punkte = new List<ShapePunkt>
@@ -87,7 +87,7 @@ namespace ShapeEditor_CS.Tests
         }
 
         [Fact]
-        public void S2_PolyLinien_mit_Index()
+        public void PolyLinien_mit_Index()
         {
             string pfad = Path.Combine(ordner, "Lauf1line");
             var linien = new List<ShapePolyLinie>();
@@ -113,7 +113,7 @@ namespace ShapeEditor_CS.Tests
         }
 
         [Fact]
-        public void S3_Punkte_mit_Namen()
+        public void Punkte_mit_Namen()
         {
             string pfad = Path.Combine(ordner, "punkte");
             var punkte = new List<ShapePunkt> { new ShapePunkt(356789.123, 5643210.456), new ShapePunkt(357001.5, 5644000.25), new ShapePunkt(355500.75, 5642500.5) };
@@ -137,7 +137,7 @@ namespace ShapeEditor_CS.Tests
         }
 
         [Fact]
-        public void S1_S3_Dbf_lange_Werte_und_Dezimalpunkt()
+        public void Dbf_lange_Werte_und_Dezimalpunkt()
         {
             // A name longer than its field is cut to the field width; the following rows stay in place.
             string lang = new string('K', 45) + new string('X', 15);
@@ -169,7 +169,7 @@ namespace ShapeEditor_CS.Tests
         }
 
         [Fact]
-        public void S4_Prj_fuer_EPSG_25832()
+        public void Prj_fuer_EPSG_25832()
         {
             string pfad = Path.Combine(ordner, "lage");
 
