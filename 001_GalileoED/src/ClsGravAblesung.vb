@@ -166,7 +166,7 @@ Public Class ClsGravAblesung
 
         Dim uhrzeit() As String
 
-        Dim zwz, z, f, zae, zud, fomin, fohor, facht, faop, fata, mfact, mguni, faktfeedhor As Double
+        Dim sollHT, z, f, zae, istHT, fomin, fohor, facht, faop, fata, mfact, mguni, faktorHT As Double
         Dim zaehlwerkScheibe As Double
         Dim sollFeedback As Double
         Dim istFeedback As Double
@@ -179,82 +179,82 @@ Public Class ClsGravAblesung
         Dim ht() As String
         Dim delta As Double
         Dim fometerhorizont As Double
-        Dim arru() As Char = {" "}
-        Dim intOptionen As Integer
+        Dim leerzeichen() As Char = {" "}
+        Dim fehlercode As Integer
 
-        intOptionen = 0
+        fehlercode = 0
         ' Example: Zaehlwerk 2000 and Zaehlscheibe 500 give 2000.5.
         zaehlwerkScheibe = CDbl(Me.Zaehlwerk) + CDbl(Me.Zaehlscheibe) / 1000
 
         zeit = "00:00:00"
-        Dim puls As Integer
+        Dim stunde As Integer
 
         Dim indexFeedb As Integer
         ' Each row of objHt.ht holds space-separated columns: dial value, table value, factor.
         ' Rows must be in ascending order of the first column. The loop keeps the last row whose
         ' first column is not above the reading and stops at the first larger one.
         For iEbenen = 0 To objHt.ht.Count - 1
-            ht = objHt.ht(iEbenen).split(arru, StringSplitOptions.RemoveEmptyEntries)
+            ht = objHt.ht(iEbenen).split(leerzeichen, StringSplitOptions.RemoveEmptyEntries)
             If zaehlwerkScheibe < ht(0) Then Exit For
-            zwz = Val(ht(0))
-            zud = Val(ht(1))
-            faktfeedhor = Val(ht(2))
+            sollHT = Val(ht(0))
+            istHT = Val(ht(1))
+            faktorHT = Val(ht(2))
         Next
-        ' A reading below the first row or above the last row leaves faktfeedhor at 0.
+        ' A reading below the first row or above the last row leaves faktorHT at 0.
         ' KorrekturFeedback then adds an error and returns 1.
-        ht = objHt.ht(0).split(arru, StringSplitOptions.RemoveEmptyEntries)
+        ht = objHt.ht(0).split(leerzeichen, StringSplitOptions.RemoveEmptyEntries)
         If zaehlwerkScheibe < ht(0) Then
-            faktfeedhor = 0
+            faktorHT = 0
         End If
 
-        ht = objHt.ht(objHt.ht.Count - 1).split(arru, StringSplitOptions.RemoveEmptyEntries)
+        ht = objHt.ht(objHt.ht.Count - 1).split(leerzeichen, StringSplitOptions.RemoveEmptyEntries)
         If zaehlwerkScheibe > ht(0) Then
-            faktfeedhor = 0
+            faktorHT = 0
         End If
 
         uhrzeit = Me.UhrzeitHMS.Split(":")
         ' Only the hour is shifted by the trip's zeitbezug and zeitoffset. Minutes and seconds
         ' pass through unchanged, and no wrap at 24 is applied.
-        puls = CInt(uhrzeit(0) + objFah.zeitbezug + objFah.zeitoffset)
+        stunde = CInt(uhrzeit(0) + objFah.zeitbezug + objFah.zeitoffset)
 
         ' A reading without seconds is passed to the tide programs with ":00".
         If uhrzeit.Count > 2 Then
-            zeit = Format(puls, "00") & ":" & uhrzeit(1) & ":" & uhrzeit(2)
+            zeit = Format(stunde, "00") & ":" & uhrzeit(1) & ":" & uhrzeit(2)
         Else
-            zeit = Format(puls, "00") & ":" & uhrzeit(1) & ":" & "00"
+            zeit = Format(stunde, "00") & ":" & uhrzeit(1) & ":" & "00"
         End If
         ' KorrekturFeedback receives zaehlwerkScheibe ByRef as korr. On success zaehlwerkScheibe
         ' is therefore replaced by the table-corrected reading, and the tide, pressure and height
         ' terms below are added to that value, not to the raw dial reading.
-        intOptionen = KorrekturFeedback(colFehler, zaehlwerkScheibe, Val(Me.Zaehlwerk), Val(Me.Zaehlscheibe), Val(Me.Feedback), zwz, zud, Val(faktfeedhor), Val(objHt.mf), Val(objHt.mg))
-        If intOptionen = 0 Then ' kein Fehler aufgetreten
+        fehlercode = KorrekturFeedback(colFehler, zaehlwerkScheibe, Val(Me.Zaehlwerk), Val(Me.Zaehlscheibe), Val(Me.Feedback), sollHT, istHT, Val(faktorHT), Val(objHt.mf), Val(objHt.mg))
+        If fehlercode = 0 Then ' kein Fehler aufgetreten
             zaehlwerkScheibe = zaehlwerkScheibe
         Else
-            Return intOptionen
+            Return fehlercode
         End If
 
         If gezeitenreduktion Then
-            intOptionen = KorrekturGezeiten(colFehler, Me.korrGez, gezeitenkorrart, _
+            fehlercode = KorrekturGezeiten(colFehler, Me.korrGez, gezeitenkorrart, _
                                            Val(objPkt.laenge), Val(objPkt.breite), _
                                            Val(objPkt.hoehe), objFah.datum, zeit, gFaktor)
-            If intOptionen = 0 Then ' kein Fehler aufgetreten
+            If fehlercode = 0 Then ' kein Fehler aufgetreten
                 zaehlwerkScheibe = zaehlwerkScheibe + Me.korrGez
-            Else : Return intOptionen
+            Else : Return fehlercode
             End If
         End If
 
         ' Korrektur fuer Luftdruck (Geraetecharakteristik)
-        intOptionen = KorrekturDruck(colFehler, Me.korrDruck, Val(objPkt.hoehe), Val(objMes.luftdruck), luftdruckfaktor)
-        If intOptionen = 0 Then ' kein Fehler aufgetreten
+        fehlercode = KorrekturDruck(colFehler, Me.korrDruck, Val(objPkt.hoehe), Val(objMes.luftdruck), luftdruckfaktor)
+        If fehlercode = 0 Then ' kein Fehler aufgetreten
             zaehlwerkScheibe = zaehlwerkScheibe + Me.korrDruck
-        Else : Return intOptionen
+        Else : Return fehlercode
         End If
 
         ' Korrektur km die Gradiente 
-        intOptionen = KorrekturHoehe(colFehler, Me.korrHoehe, Val(objMes.hoehe), Val(objHt.dh), gradiente)
-        If intOptionen = 0 Then ' kein Fehler aufgetreten
+        fehlercode = KorrekturHoehe(colFehler, Me.korrHoehe, Val(objMes.hoehe), Val(objHt.dh), gradiente)
+        If fehlercode = 0 Then ' kein Fehler aufgetreten
             zaehlwerkScheibe = zaehlwerkScheibe + Me.korrHoehe
-        Else : Return intOptionen
+        Else : Return fehlercode
         End If
 
         ' korrWert holds the fully corrected value only after this point.
@@ -321,7 +321,7 @@ Public Class ClsGravAblesung
         ' Initialzeit festlegen: Jahr, Mo, Tag, Std, 
         ' Delta t konstant 600 s
 
-        Dim intOptionen As Integer
+        Dim fehlercode As Integer
 
         ' überprüft die Art: DLL, EXE, KEIN
         If Not (art = "ETERNAEXE" Or art = "ETGTABEXE" Or art = "DLL") Then
@@ -367,13 +367,13 @@ Public Class ClsGravAblesung
                     If Not IO.File.Exists(PfadETGTABstandard & "\libquadmath-0.dll") Then
                         IO.File.Copy(PfadEtgtab & "\libquadmath-0.dll", PfadETGTABstandard & "\libquadmath-0.dll")
                     End If
-                    intOptionen = GezeitenEXE(colFehler, PfadETGTABstandard, korr, geoL, geoB, hoehe, datum, uhrzeit, gFaktor)
+                    fehlercode = GezeitenEXE(colFehler, PfadETGTABstandard, korr, geoL, geoB, hoehe, datum, uhrzeit, gFaktor)
                 Else
 
-                    intOptionen = GezeitenEXE(colFehler, PfadEtgtab, korr, geoL, geoB, hoehe, datum, uhrzeit, gFaktor)
+                    fehlercode = GezeitenEXE(colFehler, PfadEtgtab, korr, geoL, geoB, hoehe, datum, uhrzeit, gFaktor)
                 End If
 
-                Return intOptionen
+                Return fehlercode
             End If
 
             If art = "ETERNAEXE" Then
@@ -399,8 +399,8 @@ Public Class ClsGravAblesung
 
                 PfadETERNADateien = FrmOptionen.txtExeETERNADateien.Text
 
-                intOptionen = GezeitenETERNA(colFehler, PfadETERNA, PfadETERNADateien, korr, geoL, geoB, hoehe, datum, uhrzeit, gFaktor)
-                Return intOptionen
+                fehlercode = GezeitenETERNA(colFehler, PfadETERNA, PfadETERNADateien, korr, geoL, geoB, hoehe, datum, uhrzeit, gFaktor)
+                Return fehlercode
             Else
                 ' "DLL" returns 0 and leaves korr at its previous value, which Korrektur still
                 ' adds.
@@ -415,7 +415,7 @@ Public Class ClsGravAblesung
     Function GezeitenEXE(ByRef colFehler As Collection, ByVal pfad As String, ByRef korr As Double, _
                          ByVal geoL As Double, ByVal geoB As Double, ByVal hoehe As Double, _
                          ByVal datum As String, ByVal uhrzeit As String, ByVal gFaktor As Double) As Integer
-        Dim intOpdionen As Integer
+        Dim fehlercode As Integer
         Dim pathProgram As String
         Dim objProc As System.Diagnostics.Process
         Dim arrCommands() As Char = {" "}
@@ -648,7 +648,7 @@ Public Class ClsGravAblesung
                          ByVal geoL As Double, ByVal geoB As Double, ByVal hoehe As Double, ByVal datum As String, _
                          ByVal uhrzeit As String, ByVal gFaktor As Double) As Integer
 
-        Dim intOpdionen As Integer
+        Dim fehlercode As Integer
         Dim pathProgram As String
         Dim objProc As System.Diagnostics.Process
 
@@ -790,29 +790,29 @@ Public Class ClsGravAblesung
         ' added.
         Dim lines As List(Of String) = System.IO.File.ReadAllLines(pathcommands).ToList()
 
-        Dim i1 As Integer
-        For i1 = 0 To lines.Count - 1
+        Dim iZeile As Integer
+        For iZeile = 0 To lines.Count - 1
 
-            If lines(i1).StartsWith("SAMPLERATE=") Then
+            If lines(iZeile).StartsWith("SAMPLERATE=") Then
                 ' SAMPLERATE 600 matches the ETGTAB time interval, so both outputs are read by the
                 ' same row logic.
-                lines(i1) = "SAMPLERATE= 600"
-            ElseIf lines(i1).StartsWith("PREDICSPAN=") Then
-                lines(i1) = "PREDICSPAN=  144"
-            ElseIf lines(i1).StartsWith("ET34ANAVMN=") Then
-                lines(i1) = "ET34ANAVMN=  2"
-            ElseIf lines(i1).StartsWith("STATLATITU=") Then
+                lines(iZeile) = "SAMPLERATE= 600"
+            ElseIf lines(iZeile).StartsWith("PREDICSPAN=") Then
+                lines(iZeile) = "PREDICSPAN=  144"
+            ElseIf lines(iZeile).StartsWith("ET34ANAVMN=") Then
+                lines(iZeile) = "ET34ANAVMN=  2"
+            ElseIf lines(iZeile).StartsWith("STATLATITU=") Then
                 Dim wert = Replace(Format(geoB, "  0.000000"), ",", ".", 1)
-                lines(i1) = "STATLATITU= " & wert
-            ElseIf lines(i1).StartsWith("STATLONITU=") Then
+                lines(iZeile) = "STATLATITU= " & wert
+            ElseIf lines(iZeile).StartsWith("STATLONITU=") Then
                 Dim wert = Replace(Format(geoL, "  0.000000"), ",", ".", 1)
-                lines(i1) = "STATLONITU= " & wert
+                lines(iZeile) = "STATLONITU= " & wert
 
-            ElseIf lines(i1).StartsWith("STATELEVAT=") Then
+            ElseIf lines(iZeile).StartsWith("STATELEVAT=") Then
                 Dim wert = Replace(Format(hoehe, "   0.00000"), ",", ".", 1)
-                lines(i1) = "STATELEVAT= " & wert
-            ElseIf lines(i1).StartsWith("INITIALEPO=") Then
-                lines(i1) = "INITIALEPO= " & datum.Substring(6, 4) & "   " & datum.Substring(3, 2) & "   " & datum.Substring(0, 2)
+                lines(iZeile) = "STATELEVAT= " & wert
+            ElseIf lines(iZeile).StartsWith("INITIALEPO=") Then
+                lines(iZeile) = "INITIALEPO= " & datum.Substring(6, 4) & "   " & datum.Substring(3, 2) & "   " & datum.Substring(0, 2)
             End If
 
         Next
