@@ -26,25 +26,25 @@ Public Class ClsGravPunktdatei
         For pos = 0 To zeile.Length - 1
             If zeile.Substring(pos, 1) = """" Then inAnf = Not inAnf 'Hochkommata werden erst einmal übernommen.
             If zeile.Substring(pos, 1) = "," And Not inAnf Then
-                Dim tmp As String
-                tmp = zeile.Substring(lastPos, pos - lastPos)
-                If tmp.Length > 1 Then
-                    If tmp.Substring(0, 1) = """" Then
-                        tmp = tmp.Substring(1, tmp.Length - 2) 'Hochkommata entfernen
+                Dim feld As String
+                feld = zeile.Substring(lastPos, pos - lastPos)
+                If feld.Length > 1 Then
+                    If feld.Substring(0, 1) = """" Then
+                        feld = feld.Substring(1, feld.Length - 2) 'Hochkommata entfernen
                     End If
                 End If
                 anzFelder = anzFelder + 1
-                felder.Add(tmp)
+                felder.Add(feld)
                 lastPos = pos + 1
             End If
         Next
         'Letztes Feld speichern
-        Dim t1 As String
+        Dim letztesFeld As String
         ' After the loop pos equals zeile.Length, so this is the text after the last separating
         ' comma.
-        t1 = zeile.Substring(lastPos, pos - lastPos)
-        If t1.Length > 0 Then
-            felder.Add(t1)
+        letztesFeld = zeile.Substring(lastPos, pos - lastPos)
+        If letztesFeld.Length > 0 Then
+            felder.Add(letztesFeld)
         End If
         Return anzFelder
     End Function
@@ -56,7 +56,7 @@ Public Class ClsGravPunktdatei
     ''' </summary>
     Public Function Punktliste(ByRef colFehler As Collection, datei As String)
         Dim pkt As clsGravPunkt
-        Dim colTmp As New ArrayList
+        Dim colPkz As New ArrayList
         Dim pos As Integer
         Dim rc As Integer = 0
 
@@ -71,16 +71,16 @@ Public Class ClsGravPunktdatei
                 rc = 2
             Else
                 'Punkt einfügen, sofern er noch nicht in der Collection existiert
-                If Not colTmp.Contains(pkt.pkz) Then
-                    colTmp.Add(pkt.pkz)
+                If Not colPkz.Contains(pkt.pkz) Then
+                    colPkz.Add(pkt.pkz)
                 End If
             End If
         Next
 
         ' An existing file is overwritten.
         Using sw As New StreamWriter(datei)
-            For pos = 0 To colTmp.Count - 1
-                sw.WriteLine(colTmp(pos))
+            For pos = 0 To colPkz.Count - 1
+                sw.WriteLine(colPkz(pos))
             Next
             sw.Close()
         End Using

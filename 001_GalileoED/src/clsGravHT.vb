@@ -106,8 +106,8 @@ Public Class clsGravHT
         End Set
     End Property
 
-    Sub Init(ByVal s As String)
-        typ = s
+    Sub Init(ByVal strTyp As String)
+        typ = strTyp
         'Legt fest, für welches gerät der Benutzer einen
         'Block anlegen möchte
     End Sub

@@ -86,7 +86,7 @@ Public Class clsGravMessung
     ''' example, "12.30.15" gives "12:30:15". Nothing is returned unchanged.
     ''' </summary>
     Public Function KommaToDoppelPunkt(txt As String) As String
-        Dim tmp As String = ""
+        Dim txtOut As String = ""
         Dim pos As Integer
         Dim zeichen As String
 
@@ -95,17 +95,17 @@ Public Class clsGravMessung
         Else
             For pos = 0 To txt.Length - 1
                 zeichen = txt.Substring(pos, 1)
-                If zeichen > "+" And zeichen < "0" Then tmp = tmp & ":" Else tmp = tmp & zeichen
+                If zeichen > "+" And zeichen < "0" Then txtOut = txtOut & ":" Else txtOut = txtOut & zeichen
             Next
         End If
-        Return tmp
+        Return txtOut
     End Function
 
     ''' <summary>
     ''' Only commas are replaced. Nothing is returned unchanged.
     ''' </summary>
     Public Function KommaToPunkt(txt As String) As String
-        Dim tmp As String = ""
+        Dim txtOut As String = ""
         Dim pos As Integer
         Dim zeichen As String
 
@@ -114,10 +114,10 @@ Public Class clsGravMessung
         Else
             For pos = 0 To txt.Length - 1
                 zeichen = txt.Substring(pos, 1)
-                If zeichen = "," Then tmp = tmp & "." Else tmp = tmp & zeichen
+                If zeichen = "," Then txtOut = txtOut & "." Else txtOut = txtOut & zeichen
             Next
         End If
-        Return tmp
+        Return txtOut
     End Function
 
     ''' <summary>
@@ -161,9 +161,9 @@ Public Class clsGravMessung
     ''' The new reading takes the current bezeichnung and zaehlwerk.
     ''' </summary>
     Public Sub AddAbl()
-        Dim tmp As New ClsGravAblesung
-        tmp.Init(bezeichnung, zaehlwerk)
-        colAblesungen.Add(tmp)
+        Dim objAblesung As New ClsGravAblesung
+        objAblesung.Init(bezeichnung, zaehlwerk)
+        colAblesungen.Add(objAblesung)
     End Sub
 
     ''' <summary>
