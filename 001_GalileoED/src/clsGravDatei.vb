@@ -48,7 +48,7 @@ Public Class clsGravdatei
     ''' only a missing file or a wrong first line stop the check.
     ''' </summary>
     Sub TestDatei(ByVal datei As String, ByRef fehler As Collection)
-        Dim Meldung As String
+        Dim zeile As String
         Dim count As Integer
         Dim felder As Array
         If IO.File.Exists(datei) = False Then
@@ -58,26 +58,26 @@ Public Class clsGravdatei
         count = 0
         Using reader As StreamReader = IO.File.OpenText(datei)
             Do
-                Meldung = reader.ReadLine
-                If Meldung Is Nothing OrElse Meldung Is "" Then
+                zeile = reader.ReadLine
+                If zeile Is Nothing OrElse zeile Is "" Then
                     Continue Do
                 End If
                 count += 1
                 If count = 1 Then
                     ' The first non-blank line must be exactly [5]; leaving here also closes the
                     ' reader.
-                    If Meldung <> "[5]" Then
+                    If zeile <> "[5]" Then
                         fehler.Add("Zeile: " & CStr(count) & ". Formatfehler. Es wird nur das Datenformat mit der Kennung [5] unterstützt")
                         Exit Sub
                     End If
                 End If
                 ' A line too short for a tag is reported like Read does.
-                If Meldung.Length < 3 Then
+                If zeile.Length < 3 Then
                     fehler.Add("Zeile: " & CStr(count) & ". Formatfehler. Es werden mindestens 3 Zeichen erwartet")
                     Continue Do
                 End If
-                If Meldung.Substring(0, 3) = "[F]" Then
-                    felder = Meldung.Split(","c)
+                If zeile.Substring(0, 3) = "[F]" Then
+                    felder = zeile.Split(","c)
                     ' Counts include the tag, so [F] carries 6 values, [G] 3 and [M] 13, matching
                     ' what Save writes.
                     If felder.Length <> 7 Then
@@ -95,8 +95,8 @@ Public Class clsGravdatei
                     End If
                 End If
                 'Gerät
-                If Meldung.Substring(0, 3) = "[G]" Then
-                    felder = Meldung.Split(","c)
+                If zeile.Substring(0, 3) = "[G]" Then
+                    felder = zeile.Split(","c)
                     If felder.Length <> 4 Then
                         fehler.Add("Zeile: " & CStr(count) & ". Formatfehler. Es werden 4 Elemente erwartet")
                     Else
@@ -106,11 +106,11 @@ Public Class clsGravdatei
                     End If
                 End If
                 'Messung
-                If Meldung.Substring(0, 3) = "[M]" Then
+                If zeile.Substring(0, 3) = "[M]" Then
                     ' Split outside quotes as in Read, so a comma in the quoted name or remark stays
                     ' in it.
-                    felder = New String(Meldung.Length) {}
-                    If Kommatext(Meldung & ",", felder) <> 13 Then
+                    felder = New String(zeile.Length) {}
+                    If Kommatext(zeile & ",", felder) <> 13 Then
                         fehler.Add("Zeile: " & CStr(count) & ". Formatfehler. Es werden 14 Elemente erwartet")
                     Else
                         If felder(1) = "" Then felder(1) = "0" 'Index P kann leer sein, dann wird 0 angenommen
@@ -136,8 +136,8 @@ Public Class clsGravdatei
                     End If
                 End If
                 'Ablesung
-                If Meldung.Substring(0, 3) = "[A]" Then
-                    felder = Meldung.Split(","c)
+                If zeile.Substring(0, 3) = "[A]" Then
+                    felder = zeile.Split(","c)
                     ' The same element counts as in Read: 5 or 6, or 4 in the dotted form; a time
                     ' of other than 5 or 8 characters is reported as Read does.
                     If felder.Length < 4 OrElse felder.Length > 6 OrElse (felder.Length = 4 AndAlso Not felder(2).ToString.Contains(".")) Then
@@ -182,7 +182,7 @@ Public Class clsGravdatei
                         End If
                     End If
                 End If
-            Loop Until Meldung Is Nothing
+            Loop Until zeile Is Nothing
         End Using
     End Sub
     ''' <summary>
@@ -269,7 +269,7 @@ Public Class clsGravdatei
         Dim oMsg As New clsGravMessung
         Dim oAbl As New ClsGravAblesung
         Dim felder As Array 'Inhalt der Textdatei
-        Dim Meldung As String 'Gelesene Zeile der Textdatei
+        Dim zeile As String 'Gelesene Zeile der Textdatei
         Dim count As Integer 'Aktuelle Zeilennummer
         Dim M As Integer 'Aktuelle Messungsnummer
 
@@ -284,27 +284,27 @@ Public Class clsGravdatei
         ' appended to those already held.
         Using reader As StreamReader = IO.File.OpenText(datei)
             Do
-                Meldung = reader.ReadLine
+                zeile = reader.ReadLine
                 ' Continue Do in a Do...Loop Until jumps to the Until test, so a blank line just
                 ' restarts the loop and Nothing at end of file ends it; blank lines are not
                 ' counted, so the line numbers in messages count non-blank lines only.
-                If Meldung Is Nothing OrElse Meldung Is "" Then
+                If zeile Is Nothing OrElse zeile Is "" Then
                     Continue Do
                 End If
                 count += 1
                 If count = 1 Then
-                    If Meldung <> "[5]" Then
+                    If zeile <> "[5]" Then
                         fehler.Add("Zeile: " & CStr(count) & ". Formatfehler. Es wird nur das Datenformat mit der Kennung [5] unterstützt")
                         Exit Sub
                     End If
                 End If
                 ' A line too short for a tag is reported and skipped.
-                If Meldung.Length < 3 Then
+                If zeile.Length < 3 Then
                     fehler.Add("Zeile: " & CStr(count) & ". Formatfehler. Es werden mindestens 3 Zeichen erwartet")
                     Continue Do
                 End If
-                If Meldung.Substring(0, 3) = "[F]" Then
-                    felder = Meldung.Split(","c)
+                If zeile.Substring(0, 3) = "[F]" Then
+                    felder = zeile.Split(","c)
                     If felder.Length <> 7 Then
                         fehler.Add("Zeile: " & CStr(count) & ". Formatfehler. Es werden 7 Elemente erwartet")
                     Else
@@ -321,8 +321,8 @@ Public Class clsGravdatei
                     End If
                 End If
                 'Gerät
-                If Meldung.Substring(0, 3) = "[G]" Then
-                    felder = Meldung.Split(","c)
+                If zeile.Substring(0, 3) = "[G]" Then
+                    felder = zeile.Split(","c)
                     If felder.Length <> 4 Then
                         fehler.Add("Zeile: " & CStr(count) & ". Formatfehler. Es werden 4 Elemente erwartet")
                     Else
@@ -337,12 +337,12 @@ Public Class clsGravdatei
                     End If
                 End If
                 'Messung
-                If Meldung.Substring(0, 3) = "[M]" Then
+                If zeile.Substring(0, 3) = "[M]" Then
                     ' Kommatext splits outside quotes only, so a comma inside the quoted name or
                     ' remark written by Save stays in its field; the comma appended makes it store
                     ' the last field too.
-                    felder = New String(Meldung.Length) {}
-                    If Kommatext(Meldung & ",", felder) <> 13 Then
+                    felder = New String(zeile.Length) {}
+                    If Kommatext(zeile & ",", felder) <> 13 Then
                         fehler.Add("Zeile: " & CStr(count) & ". Formatfehler. Es werden 14 Elemente erwartet")
                     Else
                         oMsg = New clsGravMessung
@@ -369,8 +369,8 @@ Public Class clsGravdatei
                     End If
                 End If
                 'Ablesung
-                If Meldung.Substring(0, 3) = "[A]" Then
-                    felder = Meldung.Split(","c)
+                If zeile.Substring(0, 3) = "[A]" Then
+                    felder = zeile.Split(","c)
                     ' 5 or 6 elements, or 4 in the dotted form "[A],08:15:30,5.0,12".
                     If felder.Length < 4 OrElse felder.Length > 6 OrElse (felder.Length = 4 AndAlso Not felder(2).ToString.Contains(".")) Then
                         fehler.Add("Zeile: " & CStr(count) & ". Formatfehler. Es werden 5 oder 6 Elemente erwartet")
@@ -405,7 +405,7 @@ Public Class clsGravdatei
                         End If
                     End If
                 End If
-            Loop Until Meldung Is Nothing
+            Loop Until zeile Is Nothing
         End Using
     End Sub
     Public Sub Init(ByVal n As Integer)
