@@ -86,15 +86,15 @@ Public Class clsGravFahrt
     End Sub
 
     'Erzeugt ein Gravimeter und fügt es in die Collection ein   
-    Public Sub AddGms(ByVal txt As String)
+    Public Sub AddGms(ByVal strBezeichnung As String)
 
-        Dim objFahrt As New clsGravGerät
+        Dim objGerät As New clsGravGerät
 
-        ' The new gravimeter starts with txt as both index and name, and with type LCR.
-        objFahrt.Init(txt, colGeräte.Count)
-        colGeräte.Add(objFahrt)
+        ' The new gravimeter starts with strBezeichnung as both index and name, and with type LCR.
+        objGerät.Init(strBezeichnung, colGeräte.Count)
+        colGeräte.Add(objGerät)
 
-        objFahrt = Nothing
+        objGerät = Nothing
 
     End Sub
 
@@ -117,10 +117,10 @@ Public Class clsGravFahrt
     End Sub
 
     ''' <summary>
-    ''' Walks the trips of GravMessung, not this instance; an empty txt selects every trip. The
+    ''' Walks the trips of GravMessung, not this instance; an empty strFahrt selects every trip. The
     ''' gradiente argument is overwritten for every measurement before use.
     ''' </summary>
-    Public Sub Korrektur(ByRef colFehler As Collection, ByVal txt As String, _
+    Public Sub Korrektur(ByRef colFehler As Collection, ByVal strFahrt As String, _
                         ByVal gradiente As Double, _
                         ByVal luftdruckfaktor As Double, _
                         ByVal gezeitenreduktion As Boolean, _
@@ -132,20 +132,20 @@ Public Class clsGravFahrt
 
         Dim objGFahrt As clsGravFahrt
         Dim objGGerät As clsGravGerät
-        Dim objGMessdatei As clsGravMessung
+        Dim objGMessung As clsGravMessung
         Dim objGAblesung As ClsGravAblesung
 
         For Each objGFahrt In GravMessung.colFah
-            If objGFahrt.bezeichnung = txt Or txt = "" Then
+            If objGFahrt.bezeichnung = strFahrt Or strFahrt = "" Then
                 For Each objGGerät In objGFahrt.colGeräte
-                    For Each objGMessdatei In objGGerät.colMessungen
+                    For Each objGMessung In objGGerät.colMessungen
 
                         ' New objects for each measurement, so values found for one station or
                         ' block do not carry over into the next.
                         Dim objGPunkt As New clsGravPunkt
                         Dim objGHT As New clsGravHT
 
-                        objGPunkt.pkz = objGMessdatei.indexP
+                        objGPunkt.pkz = objGMessung.indexP
                         GravPunkte.GetPunkt(objGPunkt)
                         ' A station without its own gradient falls back to the free-air gradient
                         ' from the options form. Commas become dots because Val only reads a dot
@@ -163,14 +163,14 @@ Public Class clsGravFahrt
                         objGHT.datum = objGFahrt.datum
                         GravHT.GetBlock(objGHT)
 
-                        For Each objGAblesung In objGMessdatei.colAblesungen
+                        For Each objGAblesung In objGMessung.colAblesungen
                             objGAblesung.Korrektur(colFehler, gradiente, _
                                                     luftdruckfaktor, gFaktor, _
                                                     gezeitenreduktion, gezeitenkorrart, _
                                                     objGAblesung.korrWert, _
                                                     objGFahrt, _
                                                     objGGerät, _
-                                                    objGMessdatei, _
+                                                    objGMessung, _
                                                     objGPunkt, _
                                                     objGHT)
                         Next
@@ -200,10 +200,10 @@ Public Class clsGravFahrt
                                     ByVal pkz As Boolean _
                                     ) As Integer
 
-        Dim maxll As Double = 6
+        Dim anzStunden As Double = 6
         Dim min, max, minzeit, maxzeit, dif As Double
-        Dim min1, max1, min2, max2 As Double
-        Dim zeit As Double = 0
+        Dim wert1, zeit1, wert2, zeit2 As Double
+        Dim versatz As Double = 0
         Dim indexp As String = ""
         Dim i, px, py, ppx, ppy As Integer
         Dim text As String
@@ -261,10 +261,10 @@ Public Class clsGravFahrt
         Next
 
         ' One hour of margin before and two after, cut to whole hours. Example: readings from 8.3
-        ' h to 15.7 h give minzeit 7, maxzeit 17 and maxll 10 hourly columns.
+        ' h to 15.7 h give minzeit 7, maxzeit 17 and anzStunden 10 hourly columns.
         minzeit = Int(minzeit - 1)
         maxzeit = Int(maxzeit + 2)
-        maxll = maxzeit - minzeit
+        anzStunden = maxzeit - minzeit
 
         g.Clear(Color.White)
         g.SmoothingMode = SmoothingMode.HighQuality
@@ -275,44 +275,44 @@ Public Class clsGravFahrt
         g.DrawString("GalileoED Gravimeterdriftdifferenzen " & _
         objGGerät1.bezeichnung & " und " & objGGerät2.bezeichnung & " bei Messfahrt " & objFah.bezeichnung _
         , New Font("Verdana", 14), New SolidBrush(Color.Black), 4, 54)
-        Dim s1 As New Pen(Color.Silver)
-        s1.Width = 1
-        s1.DashStyle = Drawing2D.DashStyle.Dash
-        Dim f1 As New Font("MS Sans Serif", 8)
+        Dim gitterStift As New Pen(Color.Silver)
+        gitterStift.Width = 1
+        gitterStift.DashStyle = Drawing2D.DashStyle.Dash
+        Dim gitterSchrift As New Font("MS Sans Serif", 8)
         ' 21 dashed lines run from +maxv/2 at the top to -maxv/2 at the bottom in steps of
         ' maxv/20. For maxv 0.2 that is 0.100 down to -0.100 mGal in 0.010 steps. Integer division
         ' keeps the pixel rows whole.
         For i = 0 To 20
-            g.DrawLine(s1, 0, 80 + i * py0 \ 20, px0, 80 + i * py0 \ 20)
+            g.DrawLine(gitterStift, 0, 80 + i * py0 \ 20, px0, 80 + i * py0 \ 20)
             text = Format(maxv / 2 - maxv / 20 * i, "0.000 mGal")
-            g.DrawString(text, f1, New SolidBrush(Color.Black), 4, 80 + i * py0 \ 20)
+            g.DrawString(text, gitterSchrift, New SolidBrush(Color.Black), 4, 80 + i * py0 \ 20)
         Next
         ' One line per hour, labelled with the full hour it marks.
-        For i = 1 To CInt(maxll)
-            g.DrawLine(s1, i * px0 \ maxll, 80, i * px0 \ maxll, 80 + py0)
+        For i = 1 To CInt(anzStunden)
+            g.DrawLine(gitterStift, i * px0 \ anzStunden, 80, i * px0 \ anzStunden, 80 + py0)
             text = Format(minzeit + i, "00") & ":00"
-            g.DrawString(text, f1, New SolidBrush(Color.Black), i * px0 \ maxll, 80)
+            g.DrawString(text, gitterSchrift, New SolidBrush(Color.Black), i * px0 \ anzStunden, 80)
         Next
 
         ' Offset between the two instruments at the first station; subtracting it from every pair
         ' starts the curve on the middle line. The first output of GetWertZeit is used as the
         ' value, the second as the time in hours.
         objGMessung = CType(objGGerät1.colMessungen(1), clsGravMessung)
-        objGMessung.GetWertZeit(min1, max1)
+        objGMessung.GetWertZeit(wert1, zeit1)
         objGMessung = CType(objGGerät2.colMessungen(1), clsGravMessung)
-        objGMessung.GetWertZeit(min2, max2)
-        zeit = min1 - min2
+        objGMessung.GetWertZeit(wert2, zeit2)
+        versatz = wert1 - wert2
 
         For i = 1 To objGGerät1.colMessungen.Count
             objGMessung = CType(objGGerät1.colMessungen(i), clsGravMessung)
-            objGMessung.GetWertZeit(min1, max1)
+            objGMessung.GetWertZeit(wert1, zeit1)
             objGMessung = CType(objGGerät2.colMessungen(i), clsGravMessung)
-            objGMessung.GetWertZeit(min2, max2)
+            objGMessung.GetWertZeit(wert2, zeit2)
             ' x is the mean of both reading times. y moves py0 pixels for a difference of maxv
             ' mGal, upwards for a positive difference. The points are drawn at 50 + py and the grid
             ' starts at 80, so 30 more puts a difference of 0 on the grid's 0.000 line.
-            px = CInt(((max1 + max2) / 2 - minzeit) / maxll * px0)
-            py = CInt(30 + py0 / 2 - py0 * (min1 - min2 - zeit) / maxv)
+            px = CInt(((zeit1 + zeit2) / 2 - minzeit) / anzStunden * px0)
+            py = CInt(30 + py0 / 2 - py0 * (wert1 - wert2 - versatz) / maxv)
 
             ' The first pair only sets the start point. Each later pair draws the segment from the
             ' previous point, then that point's marker and labels, so the marker covers the line
@@ -320,7 +320,7 @@ Public Class clsGravFahrt
             If i = 1 Then
                 ppx = px
                 ppy = py
-                dif = min1 - min2 - zeit
+                dif = wert1 - wert2 - versatz
                 indexp = objGMessung.indexP
             Else
                 g.DrawLine(New Pen(Color.Blue, 2), ppx, 50 + ppy, px, 50 + py)
@@ -353,7 +353,7 @@ Public Class clsGravFahrt
 
             ppx = px
             ppy = py
-            dif = min1 - min2 - zeit
+            dif = wert1 - wert2 - versatz
             ' Taken from the second gravimeter's measurement, since objGMessung was last set to
             ' it.
             indexp = objGMessung.indexP
@@ -408,9 +408,9 @@ Public Class clsGravFahrt
                                     ByVal pkz As Boolean _
                                     ) As Integer
 
-        Dim maxll As Double = 6
+        Dim anzStunden As Double = 6
         Dim min, max, minzeit, maxzeit, dif As Double
-        Dim min1, max1, min2, max2 As Double
+        Dim wert1, zeit1, wert2, zeit2 As Double
         Dim zeit As Double = 0
         Dim objGMessung As New clsGravMessung
         Dim objGGerät As New clsGravGerät
@@ -418,10 +418,10 @@ Public Class clsGravFahrt
         Dim ppy As Integer
         Dim i As Integer
         Dim j As Integer
-        Dim chla As New Collection
+        Dim colLagen As New Collection
         Dim text As String
-        Dim dwerte, dzeit As Double
-        Dim schrittgravzeit, px, py As Integer
+        Dim dwerte, driftrate As Double
+        Dim nutzhoehe, px, py As Integer
         Dim objGPunkt As New clsGravPunkt
         Dim objGHT As New clsGravHT
 
@@ -446,7 +446,7 @@ Public Class clsGravFahrt
 
         minzeit = Int(minzeit - 1)
         maxzeit = Int(maxzeit + 2)
-        maxll = maxzeit - minzeit
+        anzStunden = maxzeit - minzeit
 
         g.Clear(Color.White)
         g.SmoothingMode = SmoothingMode.HighQuality
@@ -456,57 +456,57 @@ Public Class clsGravFahrt
         g.DrawString("GalileoED Driftverhalten des Gravimeters " & _
         objGGerät.bezeichnung & " bei Messfahrt " & objFah.bezeichnung _
         , New Font("Verdana", 14), New SolidBrush(Color.Black), 4, 54)
-        Dim s1 As New Pen(Color.Silver)
-        s1.Width = 1
-        s1.DashStyle = Drawing2D.DashStyle.Dash
-        Dim f1 As New Font("MS Sans Serif", 8)
+        Dim gitterStift As New Pen(Color.Silver)
+        gitterStift.Width = 1
+        gitterStift.DashStyle = Drawing2D.DashStyle.Dash
+        Dim gitterSchrift As New Font("MS Sans Serif", 8)
 
-        ' rand is a percentage margin at top and bottom, and schrittgravzeit is the height left
+        ' rand is a percentage margin at top and bottom, and nutzhoehe is the height left
         ' between them. Example: py0 500 and rand 10 give a 50 pixel margin, 400 pixels for the
         ' rows and grid lines every 40 pixels.
-        schrittgravzeit = CInt(py0 / 100 * (100 - (2 * rand)))
+        nutzhoehe = CInt(py0 / 100 * (100 - (2 * rand)))
         For i = 0 To 10
             j = CInt(py0 / 100 * rand)
-            j = CInt(j + schrittgravzeit * i / 10)
-            g.DrawLine(s1, 0, 50 + j, px0, 50 + j)
-            ' The points move py0 pixels per maxv mGal, so a line step of schrittgravzeit / 10
-            ' pixels is worth maxv * schrittgravzeit / py0 / 10 mGal, whatever the border.
-            text = Format(maxv * schrittgravzeit / py0 / 10 * (10 - i), "0.000 mGal")
-            g.DrawString(text, f1, New SolidBrush(Color.Black), 4, 50 + j)
+            j = CInt(j + nutzhoehe * i / 10)
+            g.DrawLine(gitterStift, 0, 50 + j, px0, 50 + j)
+            ' The points move py0 pixels per maxv mGal, so a line step of nutzhoehe / 10
+            ' pixels is worth maxv * nutzhoehe / py0 / 10 mGal, whatever the border.
+            text = Format(maxv * nutzhoehe / py0 / 10 * (10 - i), "0.000 mGal")
+            g.DrawString(text, gitterSchrift, New SolidBrush(Color.Black), 4, 50 + j)
         Next
-        For i = 1 To CInt(maxll)
-            g.DrawLine(s1, i * px0 \ maxll, 85, i * px0 \ maxll, 50 + py0)
+        For i = 1 To CInt(anzStunden)
+            g.DrawLine(gitterStift, i * px0 \ anzStunden, 85, i * px0 \ anzStunden, 50 + py0)
             text = Format(minzeit + i, "00") & ":00"
-            g.DrawString(text, f1, New SolidBrush(Color.Black), i * px0 \ maxll, 85)
+            g.DrawString(text, gitterSchrift, New SolidBrush(Color.Black), i * px0 \ anzStunden, 85)
         Next
 
         'Schritt 1: Liste mit den vorkommenden Lagen anlegen
         For Each objGMessung In objGGerät.colMessungen
             ' Keyed by indexP so Contains can find it. The order of first appearance sets the row
             ' order.
-            If Not chla.Contains(objGMessung.indexP) Then chla.Add(objGMessung.indexP, objGMessung.indexP)
+            If Not colLagen.Contains(objGMessung.indexP) Then colLagen.Add(objGMessung.indexP, objGMessung.indexP)
         Next
 
         ' The first pass draws only lines, so the markers of the second pass lie on top of them.
-        For i = 1 To chla.Count
+        For i = 1 To colLagen.Count
             j = 0
             For Each objGMessung In objGGerät.colMessungen
-                If objGMessung.indexP = chla(i) Then
+                If objGMessung.indexP = colLagen(i) Then
                     j += 1
-                    objGMessung.GetWertZeit(min1, max1)
+                    objGMessung.GetWertZeit(wert1, zeit1)
                     ' min holds the first reading at this station; later readings are placed
                     ' relative to it.
                     If j = 1 Then
-                        min = min1
+                        min = wert1
                     End If
 
-                    px = CInt((max1 - minzeit) / maxll * px0)
+                    px = CInt((zeit1 - minzeit) / anzStunden * px0)
                     py = CInt(py0 / 100 * rand)
                     ' Row i of n sits (i-1)/(n-1) of the usable height below the top margin. With
                     ' three stations and 400 pixels the rows lie 0, 200 and 400 pixels down; a
                     ' single station lies at the top margin.
-                    py = CInt(py + (schrittgravzeit / Math.Max(chla.Count - 1, 1) * (i - 1)))
-                    py = CInt(py - (py0 / maxv * (min1 - min)))
+                    py = CInt(py + (nutzhoehe / Math.Max(colLagen.Count - 1, 1) * (i - 1)))
+                    py = CInt(py - (py0 / maxv * (wert1 - min)))
 
                     ' Segments only join readings of the same station, never readings across rows.
                     If j > 1 Then
@@ -520,26 +520,26 @@ Public Class clsGravFahrt
 
         Next
 
-        For i = 1 To chla.Count
+        For i = 1 To colLagen.Count
             j = 0
             For Each objGMessung In objGGerät.colMessungen
-                If objGMessung.indexP = chla(i) Then
+                If objGMessung.indexP = colLagen(i) Then
                     j += 1
-                    objGMessung.GetWertZeit(min1, max1)
+                    objGMessung.GetWertZeit(wert1, zeit1)
                     If j = 1 Then
-                        min = min1
+                        min = wert1
                     End If
 
-                    px = CInt((max1 - minzeit) / maxll * px0)
+                    px = CInt((zeit1 - minzeit) / anzStunden * px0)
                     py = CInt(py0 / 100 * rand)
-                    py = CInt(py + (schrittgravzeit / Math.Max(chla.Count - 1, 1) * (i - 1)))
-                    py = CInt(py - (py0 / maxv * (min1 - min)))
+                    py = CInt(py + (nutzhoehe / Math.Max(colLagen.Count - 1, 1) * (i - 1)))
+                    py = CInt(py - (py0 / maxv * (wert1 - min)))
 
                     ' dif and zeit hold value and time of the previously labelled reading and
                     ' start at 0. Example: 0.500 at 9.0 h followed by 0.530 at 10.5 h gives 0.030
                     ' and 0.030 / 1.5 = 0.020 mGal/h.
-                    dwerte = min1 - dif
-                    dzeit = dwerte / Math.Abs(max1 - zeit)
+                    dwerte = wert1 - dif
+                    driftrate = dwerte / Math.Abs(zeit1 - zeit)
 
                     g.FillEllipse(New SolidBrush(Color.White), px - 4, 50 + py - 4, 8, 8)
                     g.DrawEllipse(New Pen(Color.Blue, 2), px - 4, 50 + py - 4, 8, 8)
@@ -551,21 +551,21 @@ Public Class clsGravFahrt
                             g.DrawString(objGMessung.indexP, _
                                         New Font("MS Sans Serif", 8), _
                                         Brushes.Blue, px - 60, 50 + py - 28)
-                            g.DrawString(Format(Val(min1), "0.000"), _
+                            g.DrawString(Format(Val(wert1), "0.000"), _
                                         New Font("MS Sans Serif", 8), _
                                         Brushes.Blue, px - 60, 50 + py - 16)
                         ElseIf py < ppy Then
                             g.DrawString(Format(Val(dwerte), "0.000") & " absolut", _
                                         New Font("MS Sans Serif", 8), _
                                         Brushes.Blue, px + 4, 50 + py - 28)
-                            g.DrawString(Format(Val(dzeit), "0.000") & " mGal/h", _
+                            g.DrawString(Format(Val(driftrate), "0.000") & " mGal/h", _
                                         New Font("MS Sans Serif", 8), _
                                         Brushes.Blue, px + 4, 50 + py - 16)
                         Else
                             g.DrawString(Format(Val(dwerte), "0.000") & " absolut", _
                                         New Font("MS Sans Serif", 8), _
                                         Brushes.Blue, px + 4, 50 + py + 4)
-                            g.DrawString(Format(Val(dzeit), "0.000") & " mGal/h", _
+                            g.DrawString(Format(Val(driftrate), "0.000") & " mGal/h", _
                                         New Font("MS Sans Serif", 8), _
                                         Brushes.Blue, px + 4, 50 + py + 16)
                         End If
@@ -576,8 +576,8 @@ Public Class clsGravFahrt
                         ' Updated only while labelling. The first reading of each station resets
                         ' them, so the rate of a station's second reading refers to that station's
                         ' first.
-                        dif = min1
-                        zeit = max1
+                        dif = wert1
+                        zeit = zeit1
                     End If
                 End If
             Next
