@@ -230,12 +230,12 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub GravimeterHinzufügenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles cmdGmsAdd.Click, GravimeterHinzufügenToolStripMenuItem.Click
-        Dim strEvent As String
-        strEvent = InputBox("Gerätebezeichnung", "Neues Gerät zur Messfahrt hinzufügen")
+        Dim strBezeichnung As String
+        strBezeichnung = InputBox("Gerätebezeichnung", "Neues Gerät zur Messfahrt hinzufügen")
         ' InputBox returns an empty string on Cancel as well, so cancelling and entering nothing
         ' both add no device.
-        If strEvent = "" Then Exit Sub
-        glbFah.AddGms(strEvent)
+        If strBezeichnung = "" Then Exit Sub
+        glbFah.AddGms(strBezeichnung)
         glbGms = glbFah.colGeräte(glbFah.colGeräte.Count)
         cmbGms.Items.Add(glbGms.bezeichnung)
         cmbGms.SelectedIndex = glbFah.colGeräte.Count - 1
@@ -261,15 +261,15 @@ Partial Public Class FrmMain
 
     Private Sub MessfahrtHinzufügenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles cmdFahAdd.Click, MessfahrtHinzufügenToolStripMenuItem.Click
         Dim strDatum As String
-        Dim strEvent As String
+        Dim strBezeichnung As String
         strDatum = Now
         ' Now converted to text starts with the short date. Taking 10 characters assumes that date
         ' is exactly 10 characters long, as in the pattern dd.MM.yyyy.
         strDatum = strDatum.Substring(0, 10)
-        strEvent = InputBox("Messfahrtbezeichnung", "Neue Messfahrt hinzufügen", strDatum)
+        strBezeichnung = InputBox("Messfahrtbezeichnung", "Neue Messfahrt hinzufügen", strDatum)
         ' An empty string means Cancel or a cleared box, so no trip is added.
-        If strEvent = "" Then Exit Sub
-        GravMessung.AddFah(strEvent, strDatum)
+        If strBezeichnung = "" Then Exit Sub
+        GravMessung.AddFah(strBezeichnung, strDatum)
         glbFah = GravMessung.colFah(GravMessung.colFah.Count)
         cmbFah.Items.Add(glbFah.bezeichnung)
         cmbFah.SelectedIndex = GravMessung.colFah.Count - 1

@@ -148,7 +148,7 @@ Partial Public Class FrmMain
         grdFah.Dock = DockStyle.Fill
         grdGms.Dock = DockStyle.Fill
 
-        Dim convstrKommando As String() = Environment.GetCommandLineArgs
+        Dim strArgumente As String() = Environment.GetCommandLineArgs
 
         Dim colF As New Collection
         Dim sAntwort As String
@@ -157,8 +157,8 @@ Partial Public Class FrmMain
 
         ' Element 0 of GetCommandLineArgs is the program path, so a count above 1 means a file was
         ' passed; only the first argument is used.
-        If convstrKommando.Count > 1 Then
-            GravMessung.dateiname = convstrKommando(1)
+        If strArgumente.Count > 1 Then
+            GravMessung.dateiname = strArgumente(1)
 
             ' The file is tested before the layout changes or the data is cleared, so a file that
             ' fails the test leaves the current state untouched.
@@ -192,8 +192,8 @@ Partial Public Class FrmMain
             End If
 
             cmbFah.Items.Clear()
-            For Each work As Object In GravMessung.colFah
-                cmbFah.Items.Add(work.bezeichnung)
+            For Each fah As Object In GravMessung.colFah
+                cmbFah.Items.Add(fah.bezeichnung)
             Next
 
             StatusStrip1.Items.Item(0).Text = "" 'Punktkennzeichen
@@ -395,8 +395,8 @@ Partial Public Class FrmMain
         End If
 
         cmbFah.Items.Clear()
-        For Each work As Object In GravMessung.colFah
-            cmbFah.Items.Add(work.bezeichnung)
+        For Each fah As Object In GravMessung.colFah
+            cmbFah.Items.Add(fah.bezeichnung)
         Next
 
         StatusStrip1.Items.Item(0).Text = "" 'Punktkennzeichen

@@ -8,40 +8,40 @@ Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
 
     Public Function KommaToDoppelPunkt(txt As String) As String
-        Dim x As Integer, txtOut As String
+        Dim pos As Integer, txtOut As String
 
         txtOut = ""
         ' Nothing is passed back as Nothing, not as an empty string. An empty input returns "".
         If txt Is Nothing Then Return txt
-        For x = 0 To txt.Length - 1
+        For pos = 0 To txt.Length - 1
             ' With binary string comparison, only the characters strictly between "+" and "0"
             ' match here: ",", "-", "." and "/". "+" and "0" themselves are kept, so "12.30"
             ' becomes "12:30" and "1-2" becomes "1:2".
-            If txt.Substring(x, 1) > "+" And _
-               txt.Substring(x, 1) < "0" _
+            If txt.Substring(pos, 1) > "+" And _
+               txt.Substring(pos, 1) < "0" _
             Then
                 txtOut = txtOut & ":"
             Else
-                txtOut = txtOut & txt.Substring(x, 1)
+                txtOut = txtOut & txt.Substring(pos, 1)
             End If
-        Next x
+        Next pos
         Return txtOut
     End Function
 
     Public Function KommaToPunkt(txt As String) As String
-        Dim x As Integer, txtOut As String
+        Dim pos As Integer, txtOut As String
 
         txtOut = ""
         If txt Is Nothing Then Return txt
-        For x = 0 To txt.Length - 1
+        For pos = 0 To txt.Length - 1
             ' Only commas are replaced. All other characters, including other separators, are
             ' copied unchanged, so "9,81" becomes "9.81".
-            If txt.Substring(x, 1) = "," Then
+            If txt.Substring(pos, 1) = "," Then
                 txtOut = txtOut & "."
             Else
-                txtOut = txtOut & txt.Substring(x, 1)
+                txtOut = txtOut & txt.Substring(pos, 1)
             End If
-        Next x
+        Next pos
         Return txtOut
     End Function
 
@@ -50,8 +50,8 @@ Partial Public Class FrmMain
     ''' first status strip item shows the flag as "True" or "False". Requires GravMessung to be set
     ''' and StatusStrip1 to hold at least one item.
     ''' </summary>
-    Private Sub Statusanzeige(b As Boolean)
-        GravMessung.veraendert = b
+    Private Sub Statusanzeige(veraendert As Boolean)
+        GravMessung.veraendert = veraendert
         SpeichernToolStripMenuItem.Enabled = GravMessung.veraendert
         SpeichernAlsToolStripMenuItem.Enabled = GravMessung.veraendert
         cmdSave.Enabled = GravMessung.veraendert
@@ -75,22 +75,22 @@ Partial Public Class FrmMain
         strMes = Ini.Read("Optionen", "Aktuell Mes", "", "")
     End Sub
     ''' <summary>
-    ''' all needs at least five characters, otherwise Substring throws. Positions 0 to 4 are Weiter,
+    ''' datei needs at least five characters, otherwise Substring throws. Positions 0 to 4 are Weiter,
     ''' Neu, Öffnen, Speichern and Speichern als. "1" enables and "0" disables an item, and any
     ''' other character leaves that item's state unchanged. For example, "01100" enables only Neu
     ''' and Öffnen.
     ''' </summary>
-    Private Sub DisplayForm(all As String, fah As String, gms As String, mes As String, abl As String)
-        If all.Substring(0, 1) = "0" Then WeiterToolStripMenuItem.Enabled = False
-        If all.Substring(0, 1) = "1" Then WeiterToolStripMenuItem.Enabled = True
-        If all.Substring(1, 1) = "0" Then NeuToolStripMenuItem.Enabled = False
-        If all.Substring(1, 1) = "1" Then NeuToolStripMenuItem.Enabled = True
-        If all.Substring(2, 1) = "0" Then ÖffnenToolStripMenuItem.Enabled = False
-        If all.Substring(2, 1) = "1" Then ÖffnenToolStripMenuItem.Enabled = True
-        If all.Substring(3, 1) = "0" Then SpeichernToolStripMenuItem.Enabled = False
-        If all.Substring(3, 1) = "1" Then SpeichernToolStripMenuItem.Enabled = True
-        If all.Substring(4, 1) = "0" Then SpeichernAlsToolStripMenuItem.Enabled = False
-        If all.Substring(4, 1) = "1" Then SpeichernAlsToolStripMenuItem.Enabled = True
+    Private Sub DisplayForm(datei As String, fah As String, gms As String, mes As String, abl As String)
+        If datei.Substring(0, 1) = "0" Then WeiterToolStripMenuItem.Enabled = False
+        If datei.Substring(0, 1) = "1" Then WeiterToolStripMenuItem.Enabled = True
+        If datei.Substring(1, 1) = "0" Then NeuToolStripMenuItem.Enabled = False
+        If datei.Substring(1, 1) = "1" Then NeuToolStripMenuItem.Enabled = True
+        If datei.Substring(2, 1) = "0" Then ÖffnenToolStripMenuItem.Enabled = False
+        If datei.Substring(2, 1) = "1" Then ÖffnenToolStripMenuItem.Enabled = True
+        If datei.Substring(3, 1) = "0" Then SpeichernToolStripMenuItem.Enabled = False
+        If datei.Substring(3, 1) = "1" Then SpeichernToolStripMenuItem.Enabled = True
+        If datei.Substring(4, 1) = "0" Then SpeichernAlsToolStripMenuItem.Enabled = False
+        If datei.Substring(4, 1) = "1" Then SpeichernAlsToolStripMenuItem.Enabled = True
 
         DisplayFormFah(fah)
         DisplayFormGms(gms)

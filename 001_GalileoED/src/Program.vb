@@ -20,7 +20,7 @@ Partial Public Class FrmMain
         Dim gravPkt As New clsGravPunkt
         Dim HT As New clsGravHT
         Dim Abl As New ClsGravAblesung
-        Dim g1 As Double = 0
+        Dim gradiente As Double = 0
         Dim meldung As String
         Dim kolFehler As New Collection
         Dim i As Integer
@@ -81,9 +81,9 @@ Partial Public Class FrmMain
         ' comma is replaced because Val only accepts a dot as decimal separator: Val("0,3086")
         ' gives 0, while Val("0.3086") gives 0.3086.
         If gravPkt.gradiente = "" Then
-            g1 = Val(FrmOptionen.txtFreiluftgradiente.Text.Replace(",", "."))
+            gradiente = Val(FrmOptionen.txtFreiluftgradiente.Text.Replace(",", "."))
         Else
-            g1 = Val(gravPkt.gradiente.Replace(",", "."))
+            gradiente = Val(gravPkt.gradiente.Replace(",", "."))
         End If
 
         ' HT carries the instrument type, designation and run date into GetBlock.
@@ -96,7 +96,7 @@ Partial Public Class FrmMain
         For Each Abl In glbMes.colAblesungen
             ' CDbl parses these fields using the current culture, unlike the Val calls above. Text
             ' that is not numeric throws an InvalidCastException.
-            Abl.Korrektur(colFehler, g1, CDbl(FrmOptionen.txtLuftdruckfaktor.Text), CDbl(FrmOptionen.txtGravimeterfaktor.Text),
+            Abl.Korrektur(colFehler, gradiente, CDbl(FrmOptionen.txtLuftdruckfaktor.Text), CDbl(FrmOptionen.txtGravimeterfaktor.Text),
                                 FrmOptionen.chkGezeitenreduktion.Checked, method, Abl.korrWert, glbFah, glbGms, glbMes, gravPkt, HT)
         Next
 
@@ -297,18 +297,18 @@ Partial Public Class FrmMain
             Exit Sub
         End If
 
-        Dim proc1 As System.Diagnostics.Process
-        proc1 = New System.Diagnostics.Process()
+        Dim proc As System.Diagnostics.Process
+        proc = New System.Diagnostics.Process()
 
-        proc1.StartInfo.FileName = application
-        proc1.StartInfo.WindowStyle = ProcessWindowStyle.Normal
+        proc.StartInfo.FileName = application
+        proc.StartInfo.WindowStyle = ProcessWindowStyle.Normal
         ' The menu this was chosen from lets the mouse go only once its closing is handled, so that
         ' is done before the wait; else no window could be clicked until the converter ends.
         System.Windows.Forms.Application.DoEvents()
-        proc1.Start()
+        proc.Start()
         ' WaitForExit blocks this handler, and with it the form, until cg5.exe has ended.
-        proc1.WaitForExit()
-        proc1.Close()
+        proc.WaitForExit()
+        proc.Close()
     End Sub
 
 End Class
