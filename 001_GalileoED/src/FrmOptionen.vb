@@ -70,8 +70,8 @@ Public Class FrmOptionen
     ''' </summary>
     Private Sub txtFreiluftgradiente_Leave(sender As Object, e As EventArgs) Handles txtFreiluftgradiente.Leave
         'Überprüfung ob Eingabe sauber
-        Dim a As Double = 0
-        If Double.TryParse(txtFreiluftgradiente.Text, a) = False Then
+        Dim wert As Double = 0
+        If Double.TryParse(txtFreiluftgradiente.Text, wert) = False Then
             MessageBox.Show("Der angegebene Wert ist nicht nummerisch.")
             ' The Integer 0 is converted to the string "0" on assignment.
             txtFreiluftgradiente.Text = 0
@@ -80,8 +80,8 @@ Public Class FrmOptionen
 
     Private Sub txtLuftdruckfaktor_Leave(sender As Object, e As EventArgs) Handles txtLuftdruckfaktor.Leave
         'Überprüfung ob Eingabe sauber
-        Dim a As Double = 0
-        If Double.TryParse(txtLuftdruckfaktor.Text, a) = False Then
+        Dim wert As Double = 0
+        If Double.TryParse(txtLuftdruckfaktor.Text, wert) = False Then
             MessageBox.Show("Der angegebene Wert ist nicht nummerisch.")
             txtLuftdruckfaktor.Text = 0
         End If
@@ -89,8 +89,8 @@ Public Class FrmOptionen
 
     Private Sub txtGravimeterfaktor_Leave(sender As Object, e As EventArgs) Handles txtGravimeterfaktor.Leave
         'Überprüfung ob Eingabe sauber
-        Dim a As Double = 0
-        If Double.TryParse(txtGravimeterfaktor.Text, a) = False Then
+        Dim wert As Double = 0
+        If Double.TryParse(txtGravimeterfaktor.Text, wert) = False Then
             MessageBox.Show("Der angegebene Wert ist nicht nummerisch.")
             txtGravimeterfaktor.Text = 0
         End If
@@ -203,33 +203,33 @@ Public Class FrmOptionen
         'Einstellungsdatei der ETERNA
         folOpen.SelectedPath = "C:\"
         If folOpen.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Dim selDircektory As String = folOpen.SelectedPath
+            Dim selDirectory As String = folOpen.SelectedPath
             Dim pfad As String = ""
 
             'Standardverzeichnis der ETERNA
-            If IO.Directory.Exists(selDircektory) = False Then
-                IO.Directory.CreateDirectory(selDircektory)
+            If IO.Directory.Exists(selDirectory) = False Then
+                IO.Directory.CreateDirectory(selDirectory)
             End If
 
             ' The file name joins all path segments after the drive with "-". Example:
             ' "D:\data\tides\run1" splits to D:, data, tides, run1; the loop gives "tides\run1\",
-            ' which becomes "-tides-run1", and Pfad2 is
+            ' which becomes "-tides-run1", and iniPfad is
             ' "D:\data\tides\run1\data-tides-run1.INI". A folder one level below the drive, such as
             ' "D:\data", leaves pfad empty and gives "D:\data\data.INI".
-            Dim splitPfad() As String = selDircektory.Split("\"c, "/"c)
-            Dim Pfad2 As String
+            Dim splitPfad() As String = selDirectory.Split("\"c, "/"c)
+            Dim iniPfad As String
             For i As Integer = 2 To splitPfad.Length - 1
                 pfad &= splitPfad(i) & "\"
             Next
             If pfad <> "" Then pfad = "-" & pfad.Replace("\", "-").Substring(0, pfad.Length - 1)
 
-            Pfad2 = selDircektory & "\" & splitPfad(1) & pfad & ".INI"
+            iniPfad = selDirectory & "\" & splitPfad(1) & pfad & ".INI"
 
             ' txtExeETERNADateien is updated even if writing failed, because
             ' EternaStandardeinstellungen shows its own error and does not rethrow.
-            EternaStandardeinstellungen(Pfad2)
+            EternaStandardeinstellungen(iniPfad)
 
-            txtExeETERNADateien.Text = selDircektory
+            txtExeETERNADateien.Text = selDirectory
         End If
     End Sub
 

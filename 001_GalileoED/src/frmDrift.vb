@@ -31,16 +31,16 @@ Public Class frmDrift
     Public grav2 As String
 
     Private Sub Anzeigen()
-        Dim grafics As Graphics
-        grafics = Me.CreateGraphics
+        Dim grafik As Graphics
+        grafik = Me.CreateGraphics
         ' Any art value other than 1 or 2 draws nothing.
         If art = 1 Then
-            fah.Messfahrtdrift(colFehler, grafics, frmOptionen.chkGezeitenreduktion.Checked, Me.Width, Me.Height, fah, grav1, mes, pkt, ht, maxv, rand, PKZ)
+            fah.Messfahrtdrift(colFehler, grafik, frmOptionen.chkGezeitenreduktion.Checked, Me.Width, Me.Height, fah, grav1, mes, pkt, ht, maxv, rand, PKZ)
         End If
         ' Only the measurement-run chart (art 1) receives rand, so the margin setting has no
         ' effect on the gravimeter comparison.
         If art = 2 Then
-            fah.Gravimeterdrift(colFehler, grafics, Me.Width, Me.Height, fah, grav1, grav2, mes, pkt, ht, maxv, PKZ)
+            fah.Gravimeterdrift(colFehler, grafik, Me.Width, Me.Height, fah, grav1, grav2, mes, pkt, ht, maxv, PKZ)
         End If
     End Sub
 
@@ -68,23 +68,23 @@ Public Class frmDrift
     End Sub
 
     Private Sub mKontextSkala_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mKontextSkala.Click
-        Dim st As String
-        st = InputBox("Wert in Milligal (z.B.: 0,5)", "Skalenbereich der Gragifausgabe", maxv, 50, 50)
-        If IsNumeric(st) Then
+        Dim eingabe As String
+        eingabe = InputBox("Wert in Milligal (z.B.: 0,5)", "Skalenbereich der Gragifausgabe", maxv, 50, 50)
+        If IsNumeric(eingabe) Then
             ' The string converts with the current culture, so the decimal separator follows the
             ' system setting, as in the prompt's "0,5". Empty input, as on Cancel, and text that
             ' is no number keep the old value.
-            maxv = st
+            maxv = eingabe
         End If
         Anzeigen()
 
     End Sub
 
     Private Sub RandbereichInToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RandbereichInToolStripMenuItem.Click
-        Dim st As String
-        st = InputBox("Wert in Prozent (z.B.: 25)", "Randbereich der Gragifausgabe", rand, 50, 50)
-        If IsNumeric(st) Then
-            rand = st
+        Dim eingabe As String
+        eingabe = InputBox("Wert in Prozent (z.B.: 25)", "Randbereich der Gragifausgabe", rand, 50, 50)
+        If IsNumeric(eingabe) Then
+            rand = eingabe
         End If
         Anzeigen()
 
@@ -100,13 +100,13 @@ Public Class frmDrift
     ''' it keeps the window's layout.
     ''' </summary>
     Private Sub PrintDocument_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument.PrintPage
-        Dim grafics As Graphics
-        grafics = e.Graphics
+        Dim grafik As Graphics
+        grafik = e.Graphics
         If art = 1 Then
-            fah.Messfahrtdrift(colFehler, grafics, frmOptionen.chkGezeitenreduktion.Checked, Me.Width, Me.Height, fah, grav1, mes, pkt, ht, maxv, rand, PKZ)
+            fah.Messfahrtdrift(colFehler, grafik, frmOptionen.chkGezeitenreduktion.Checked, Me.Width, Me.Height, fah, grav1, mes, pkt, ht, maxv, rand, PKZ)
         End If
         If art = 2 Then
-            fah.Gravimeterdrift(colFehler, grafics, Me.Width, Me.Height, fah, grav1, grav2, mes, pkt, ht, maxv, PKZ)
+            fah.Gravimeterdrift(colFehler, grafik, Me.Width, Me.Height, fah, grav1, grav2, mes, pkt, ht, maxv, PKZ)
         End If
     End Sub
 
