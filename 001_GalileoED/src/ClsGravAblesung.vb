@@ -399,8 +399,7 @@ Public Class ClsGravAblesung
 
                 PfadETERNADateien = FrmOptionen.txtExeETERNADateien.Text
 
-                fehlercode = GezeitenETERNA(colFehler, PfadETERNA, PfadETERNADateien, korr, geoL, geoB, hoehe, datum, uhrzeit, gFaktor)
-                Return fehlercode
+                Return GezeitenETERNA(colFehler, PfadETERNA, PfadETERNADateien, korr, geoL, geoB, hoehe, datum, uhrzeit, gFaktor)
             Else
                 ' "DLL" returns 0 and leaves korr at its previous value, which Korrektur still
                 ' adds.

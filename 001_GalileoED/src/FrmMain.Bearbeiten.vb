@@ -195,10 +195,8 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub AblesungLöschenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles cmdAblDel.Click, AblesungLöschenToolStripMenuItem.Click
-        Dim i As Integer
-        i = grdAbl.CurrentCellAddress.Y
         ' Grid rows count from 0 and model positions from 1, hence the +1.
-        glbMes.DelAbl(i + 1)
+        glbMes.DelAbl(grdAbl.CurrentCellAddress.Y + 1)
         glbMes.ShowAbl(grdAbl)
         Statusanzeige(True)
     End Sub

@@ -315,8 +315,7 @@ Public Class clsGravdatei
                         oFrt.zeitoffset = felder(4)
                         oFrt.beobachter = felder(5)
                         oFrt.gAnzahl = felder(6)
-                        Dim colMsg As New Collection
-                        oFrt.colGeräte = colMsg
+                        oFrt.colGeräte = New Collection
                         colFah.Add(oFrt)
                     End If
                 End If
@@ -331,8 +330,7 @@ Public Class clsGravdatei
                         oGrt.typ = felder(1)
                         oGrt.bezeichnung = felder(2)
                         oGrt.polynom = felder(3)
-                        Dim colMsg As New Collection
-                        oGrt.colMessungen = colMsg
+                        oGrt.colMessungen = New Collection
                         oFrt.colGeräte.Add(oGrt)
                     End If
                 End If
@@ -363,8 +361,7 @@ Public Class clsGravdatei
                         oMsg.verkehr = felder(11)
                         oMsg.mf = felder(12)
                         oMsg.zaehlwerk = felder(13)
-                        Dim colMsg As New Collection
-                        oMsg.colAblesungen = colMsg
+                        oMsg.colAblesungen = New Collection
                         oGrt.colMessungen.Add(oMsg)
                     End If
                 End If
