@@ -1,6 +1,6 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-''' <summary>Jobs E1-E9 through the editor's own forms, as started from the program folder.</summary>
+''' <summary>The editor used through its own forms, as started from the program folder.</summary>
 Public Class FrmMainTests
     Implements IDisposable
 
@@ -92,7 +92,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E1_StartOeffnetDieDateiDerKommandozeile()
+    Public Sub StartOeffnetDieDateiDerKommandozeile()
         Starten(Programmordner, ms)
         Using dialoge As New Dialoge, f = Starte()
             Assert.Empty(dialoge.Texte)
@@ -105,7 +105,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E2_OeffnenUndSpeichernAlsBehaltenDenInhalt()
+    Public Sub OeffnenUndSpeichernAlsBehaltenDenInhalt()
         Dim kopie = Path.Combine(ordner, "kopie.ms")
         Using dialoge As New Dialoge, f = Starte()
             Oeffnen(f, dialoge, ms)
@@ -118,7 +118,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E2_WeiterStelltLetzteDateiUndAuswahlWiederHer()
+    Public Sub WeiterStelltLetzteDateiUndAuswahlWiederHer()
         Using dialoge As New Dialoge, f = Starte()
             Oeffnen(f, dialoge, ms)
             Waehle(f, "Fahrt2", "G-123", "Messung Nr.4")
@@ -134,7 +134,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E2_BeendenFragtUndSpeichert()
+    Public Sub BeendenFragtUndSpeichert()
         Dim vorher = Inhalt(ms)
         Using dialoge As New Dialoge, f = Starte()
             Oeffnen(f, dialoge, ms)
@@ -153,7 +153,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E2_E3_NeuMitFahrtGeraetMessungUndAblesung()
+    Public Sub NeuMitFahrtGeraetMessungUndAblesung()
         Dim neu = Path.Combine(ordner, "neu.ms")
         Using dialoge As New Dialoge, f = Starte()
             dialoge.Dateinamen.Enqueue(neu)
@@ -197,7 +197,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E2_AbbrechenUndAbgelehnteDateiBehaltenDenDateinamen()
+    Public Sub AbbrechenUndAbgelehnteDateiBehaltenDenDateinamen()
         Dim kaputt = Path.Combine(ordner, "kaputt.ms")
         File.WriteAllLines(kaputt, {"[5]", "[F],Fahrt1"})
         Dim kopie = Path.Combine(ordner, "kopie.ms")
@@ -229,7 +229,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E3_WerteBearbeitenUndSpeichern()
+    Public Sub WerteBearbeitenUndSpeichern()
         Dim vorher = Inhalt(ms)
         Using dialoge As New Dialoge, f = Starte()
             Oeffnen(f, dialoge, ms)
@@ -255,7 +255,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E3_FahrtHinzufuegenNachKlickInAblesung()
+    Public Sub FahrtHinzufuegenNachKlickInAblesung()
         Using dialoge As New Dialoge, f = Starte()
             Oeffnen(f, dialoge, ms)
             Waehle(f, "Fahrt1", "G-123", "Messung Nr.2")
@@ -271,7 +271,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E3_FahrtMessungUndAblesungLoeschen()
+    Public Sub FahrtMessungUndAblesungLoeschen()
         Dim vorher = Inhalt(ms).ToList()
         Using dialoge As New Dialoge, f = Starte()
             Oeffnen(f, dialoge, ms)
@@ -297,7 +297,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E3_OeffnenMeldetFehlerhafteZeilen()
+    Public Sub OeffnenMeldetFehlerhafteZeilen()
         Dim kaputt = Path.Combine(ordner, "kaputt.ms")
         File.WriteAllLines(kaputt, Inhalt(ms).Select(Function(z) If(z.StartsWith("[G]"), "[G],LCR,G-123", z)))
         Using dialoge As New Dialoge, f = Starte()
@@ -309,7 +309,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E3_LoeschenBisZuFahrtOhneGeraetUndGeraetOhneMessung()
+    Public Sub LoeschenBisZuFahrtOhneGeraetUndGeraetOhneMessung()
         ' An empty run first, and in run 1 a device without measurements before G-123.
         Dim zeilen = Inhalt(ms).ToList()
         zeilen.Insert(1, "[F],Leer,14.03.2021,-1,0,Mustermann,0")
@@ -332,7 +332,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E3_MessdateiZeilenMitKommaPunktformUndFehlern()
+    Public Sub MessdateiZeilenMitKommaPunktformUndFehlern()
         ' A name and a remark with a comma are saved and read back.
         Using dialoge As New Dialoge, f = Starte()
             Oeffnen(f, dialoge, ms)
@@ -378,7 +378,7 @@ Public Class FrmMainTests
         End Using
     End Sub
 
-    ''' <summary>A copy of the program folder's tide stand-ins, so each test writes its own files.</summary>
+    ''' <summary>A copy of the program folder's tide programs (from stubs/), so each test writes its own files.</summary>
     Private Function Programmkopie() As String
         Dim ziel = Path.Combine(ordner, "programm")
         For Each datei In Directory.GetFiles(Programmordner, "*", SearchOption.AllDirectories)
@@ -396,7 +396,7 @@ Public Class FrmMainTests
     End Function
 
     <Fact>
-    Public Sub E4_MessungTestenMitGezeitenNachEtgtabUndEterna()
+    Public Sub MessungTestenMitGezeitenNachEtgtabUndEterna()
         Starten(Programmkopie())
         File.WriteAllText(ini, "[Optionen]" & vbLf & "Gezeitenreduktion=1" & vbLf & "Gezeitenberechnung=ETGTAB" & vbLf)
         Using dialoge As New Dialoge, f = Starte()
@@ -430,7 +430,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E4_MessungTestenMitPunktUndEichdateiInRandformen()
+    Public Sub MessungTestenMitPunktUndEichdateiInRandformen()
         Dim erwartet As Double()
         Using dialoge As New Dialoge, f = Starte()
             Oeffnen(f, dialoge, ms)
@@ -459,7 +459,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E4_EtgtabKompatibilitaetNachListeneintrag()
+    Public Sub EtgtabKompatibilitaetNachListeneintrag()
         Dim programm = Programmkopie()
         Starten(programm)
         File.WriteAllText(ini, "[Optionen]" & vbLf & "Gezeitenreduktion=1" & vbLf & "Gezeitenberechnung=ETGTAB" & vbLf &
@@ -486,7 +486,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E5_MessfahrtdriftZeichnen()
+    Public Sub MessfahrtdriftZeichnen()
         Using dialoge As New Dialoge, f = Starte()
             Oeffnen(f, dialoge, ms)
             Waehle(f, "Fahrt1", "G-123")
@@ -507,7 +507,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E5_GravimeterdriftZweierGeraete()
+    Public Sub GravimeterdriftZweierGeraeteZeichnen()
         ' Run 1 measured with two gravimeters in the same order of stations.
         File.AppendAllLines(gs, File.ReadAllLines(gs).Skip(1).Select(Function(z) z.Replace("G-123", "G-124")))
         Using dialoge As New Dialoge, f = Starte()
@@ -530,7 +530,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E5_GravimeterdriftBrauchtZweiGeraete()
+    Public Sub GravimeterdriftBrauchtZweiGeraete()
         Using dialoge As New Dialoge, f = Starte()
             Oeffnen(f, dialoge, ms)
             Waehle(f, "Fahrt1", "G-123")
@@ -541,7 +541,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E5_DriftMitUnbekanntemGeraetEinerStationUndFalscherEingabe()
+    Public Sub DriftMitUnbekanntemGeraetEinerStationUndFalscherEingabe()
         File.AppendAllLines(gs, File.ReadAllLines(gs).Skip(1).Select(Function(z) z.Replace("G-123", "G-124")))
         Using dialoge As New Dialoge, f = Starte(), bild As New Bitmap(600, 400), g = Graphics.FromImage(bild)
             ' A gravimeter the run does not have is reported, not replaced by another.
@@ -600,7 +600,7 @@ Public Class FrmMainTests
     End Function
 
     <Fact>
-    Public Sub E6_OptionenWerdenGespeichertUndBeimStartGelesen()
+    Public Sub OptionenWerdenGespeichertUndBeimStartGelesen()
         Dim programm = Programmkopie()
         Dim steuerdatei = Path.Combine(programm, "et34-x-v80-gnusim", "et34-ana-v80-gnusim", "projects", "Auswertung", "PRED", "600", "etm", "Auswertung-PRED-600-etm.INI")
         File.Delete(steuerdatei)
@@ -661,7 +661,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E6_EternaDateienInOrdnerDirektUnterDemLaufwerk()
+    Public Sub EternaDateienInOrdnerDirektUnterDemLaufwerk()
         ' The top folder of the temporary folder, one level below the drive.
         Dim oben = Path.Combine(Path.GetPathRoot(ordner), ordner.Substring(Path.GetPathRoot(ordner).Length).Split(Path.DirectorySeparatorChar)(0))
         Dim steuerdatei = Path.Combine(oben, Path.GetFileName(oben) & ".INI")
@@ -707,7 +707,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E7_Cg5ImportStartetDenUmsetzerUndWartet()
+    Public Sub Cg5ImportStartetDenUmsetzerUndWartet()
         ' Chosen from the menu with the mouse: the converter of the program folder opens its window
         ' and the program waits, leaving the mouse to other windows; the test closes the converter
         ' after a while. One that cannot start ends at once.
@@ -780,7 +780,7 @@ Public Class FrmMainTests
     End Function
 
     <Fact>
-    Public Sub E8_Cg6ImportErzeugtMessdateiDieSichOeffnenLaesst()
+    Public Sub Cg6ImportErzeugtMessdateiDieSichOeffnenLaesst()
         Dim ziel = Path.Combine(ordner, "cg6_beispiel.ms")
         Using dialoge As New Dialoge, f = Starte()
             f.ImportCG6.PerformClick()
@@ -819,7 +819,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E8_Cg6ImportErgaenztVorhandeneDatei()
+    Public Sub Cg6ImportErgaenztVorhandeneDatei()
         Dim vorher = Inhalt(ms)
         Using dialoge As New Dialoge, f = Starte()
             f.ImportCG6.PerformClick()
@@ -837,7 +837,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub E9_Info()
+    Public Sub InfoZeigtFrmInfo()
         Using dialoge As New Dialoge, f = Starte()
             Dim info As String = Nothing
             dialoge.Bei("FrmInfo") = Sub(o)

@@ -30,7 +30,7 @@ Public Module Programm
         End Get
     End Property
 
-    ''' <summary>The program folder that the build fills (out/), with the stand-ins of stubs/.</summary>
+    ''' <summary>The program folder that the build fills (out/), with the programs and libraries of stubs/.</summary>
     Public ReadOnly Property Programmordner As String
         Get
             Return Path.GetFullPath(Path.Combine(Testordner, "..", "..", "..", "..", "out"))
