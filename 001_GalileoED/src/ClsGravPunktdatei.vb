@@ -92,7 +92,7 @@ Public Class ClsGravPunktdatei
         Dim line As String
         Dim lineNr As Integer
         Dim colDaten As New ArrayList
-        Dim systm_in, ellifs, projekt As Long
+        Dim systm_in, ellipsoid, abbildung As Long
         Dim fehlerk As Integer
         Dim pkt As clsGravPunkt
 
@@ -102,9 +102,9 @@ Public Class ClsGravPunktdatei
         End If
 
         systm_in = 1 'Punkte sind in Gauss Krüger Koordinaten
-        ellifs = 4
-        projekt = 2
-        DefSystem(systm_in, ellifs, projekt, fehlerk)
+        ellipsoid = 4
+        abbildung = 2
+        DefSystem(systm_in, ellipsoid, abbildung, fehlerk)
 
         lineNr = 0
         Using fp As StreamReader = File.OpenText(datei)
