@@ -22,10 +22,10 @@ Partial Public Class frmMain
         Dim Zeilen As Integer
         Dim Zeilenzaehler As Integer
         Dim Seitenzaehler As Integer
-        Dim ABNr, FahrtNr, GeräteNr As Integer
+        Dim PunktNr, FahrtNr, GeräteNr As Integer
         Dim i As Integer
         Dim FahrtApNr As Integer
-        Dim stText1, stText2, stText3, stText4 As String
+        Dim stTitel, stUntertitel, stDoppellinie, stLinie As String
 
         'Variablen belegen
         strZeit = Format(Now(), "dd.MM.yyyy HH:mm:ss")
@@ -38,30 +38,30 @@ Partial Public Class frmMain
         ' overwrites it. All problems still go to the log, and 0 means none was found.
         hDatentest = 0
 
-        stText1 = ""
+        stTitel = ""
         ' 57 spaces center the 7 characters of "Galileo" in a 120-column line: (120 - 7) / 2 =
         ' 56.5, rounded up.
         For i = 1 To 57
-            stText1 += " "
+            stTitel += " "
         Next
-        stText1 += "Galileo"
+        stTitel += "Galileo"
 
-        stText2 = ""
+        stUntertitel = ""
         ' 52 spaces center the 17 characters of "Ergebnisprotokoll": (120 - 17) / 2 = 51.5,
         ' rounded up.
         For i = 1 To 52
-            stText2 += " "
+            stUntertitel += " "
         Next
-        stText2 += "Ergebnisprotokoll"
+        stUntertitel += "Ergebnisprotokoll"
 
-        stText3 = ""
+        stDoppellinie = ""
         For i = 1 To 120
-            stText3 += "="
+            stDoppellinie += "="
         Next
 
-        stText4 = ""
+        stLinie = ""
         For i = 1 To 120
-            stText4 += "-"
+            stLinie += "-"
         Next
 
         ' The heading block is written only for a new result file. An existing one only loses its
@@ -74,34 +74,34 @@ Partial Public Class frmMain
         Else
 
             'Angabe der Projektdateien den Protokoll voranhängen
-            DruckZeile(datei, strZeit, (stText4), Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
-            DruckZeile(datei, strZeit, "", Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
-            DruckZeile(datei, strZeit, stText4, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
-            DruckZeile(datei, strZeit, (stText3), Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
-            DruckZeile(datei, strZeit, "", Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
-            DruckZeile(datei, strZeit, (stText3), Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
-            DruckZeile(datei, strZeit, ("Datei:"), Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
-            DruckZeile(datei, strZeit, ("  " & txtErgebnisdatei.Text), Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
-            DruckZeile(datei, strZeit, ("  " & Now().ToString), Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
+            DruckZeile(datei, strZeit, (stLinie), Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
+            DruckZeile(datei, strZeit, "", Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
+            DruckZeile(datei, strZeit, stLinie, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
+            DruckZeile(datei, strZeit, (stDoppellinie), Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
+            DruckZeile(datei, strZeit, "", Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
+            DruckZeile(datei, strZeit, (stDoppellinie), Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
+            DruckZeile(datei, strZeit, ("Datei:"), Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
+            DruckZeile(datei, strZeit, ("  " & txtErgebnisdatei.Text), Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
+            DruckZeile(datei, strZeit, ("  " & Now().ToString), Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
 
         End If
-        DruckZeile(datei, strZeit, (stText4), Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
-        DruckZeile(datei, strZeit, "", Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
-        DruckZeile(datei, strZeit, "Test der Eingabedaten", Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
-        DruckZeile(datei, strZeit, "", Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
-        DruckZeile(datei, strZeit, stText4, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
+        DruckZeile(datei, strZeit, (stLinie), Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
+        DruckZeile(datei, strZeit, "", Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
+        DruckZeile(datei, strZeit, "Test der Eingabedaten", Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
+        DruckZeile(datei, strZeit, "", Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
+        DruckZeile(datei, strZeit, stLinie, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
         '-----------------------------------------------------------------------
         'Messungen testen
         If GravMessung.colFah.Count = 0 Then
             hDatentest = 1511
-            DruckZeile(datei, strZeit, ("Keine Messfahrten in der Messdatendatei"), Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
+            DruckZeile(datei, strZeit, ("Keine Messfahrten in der Messdatendatei"), Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
         Else
             For FahrtNr = 1 To GravMessung.colFah.Count
                 With GravMessung.colFah(FahrtNr)
                     If GravMessung.colFah(FahrtNr).gAnzahl = 0 Then
                         hDatentest = 1512
                         Fehlerpunkt = "Messfahrt: " & GravMessung.colFah(FahrtNr).bezeichnung & " Keine Messungen vorhanden"
-                        DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
+                        DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
                     End If
                     For GeräteNr = 1 To GravMessung.colFah(FahrtNr).gAnzahl
                         With GravMessung.colFah(FahrtNr).colGeräte(GeräteNr)
@@ -110,7 +110,7 @@ Partial Public Class frmMain
                                     If GravMessung.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(FahrtApNr).colAblesungen.Count = 0 Then
                                         hDatentest = 1513
                                         Fehlerpunkt = "Punkt: " & GravMessung.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(FahrtApNr).indexP & " ,Datum: " & GravMessung.colFah(FahrtNr).datum & " Keine Ablesungen vorhanden"
-                                        DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
+                                        DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
                                     End If
                                     For j = 1 To GravMessung.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(FahrtApNr).colAblesungen.Count
                                         With GravMessung.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(FahrtApNr).colAblesungen(j)
@@ -118,7 +118,7 @@ Partial Public Class frmMain
                                             If GravMessung.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(FahrtApNr).colAblesungen(j).UhrzeitDez = 0 Then
                                                 hDatentest = 1518
                                                 Fehlerpunkt = "Punkt: " & GravMessung.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(FahrtApNr).indexP & ", Datum: " & GravMessung.colFah(FahrtNr).datum & ", Gravimeter: " & GravMessung.colFah(FahrtNr).colGeräte(GeräteNr).bezeichnung & ", Ablesung: " & j & " Keine Zeit angegeben"
-                                                DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
+                                                DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
                                             End If
                                         End With
                                     Next j
@@ -138,7 +138,7 @@ Partial Public Class frmMain
         If GravHT.colGravHT.Count = 0 Then
             hDatentest = 1521
             Fehlerpunkt = "Keine Gravimeterdaten vorhanden"
-            DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
+            DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
 
         Else
             For i = 1 To GravHT.colGravHT.Count
@@ -148,12 +148,12 @@ Partial Public Class frmMain
                     If .typ = "" Then
                         hDatentest = 1522
                         Fehlerpunkt = "Gravimeter: " & .nummer & " Typ unbekannt"
-                        DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
+                        DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
                     End If
                     If .nummer = "" Then
                         hDatentest = 1523
                         Fehlerpunkt = "Gravimeter: Lfd.Nr." & i & " Bezeichnung fehlt"
-                        DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
+                        DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
                     End If
                 End With
             Next
@@ -163,7 +163,7 @@ Partial Public Class frmMain
         If GravPunkte.colGravPunkte.Count = 0 Then
             hDatentest = 1531
             Fehlerpunkt = "Keine Punktdaten vorhanden"
-            DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
+            DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
         Else
             For i = 1 To GravPunkte.colGravPunkte.Count
                 With GravPunkte.colGravPunkte(i)
@@ -171,24 +171,24 @@ Partial Public Class frmMain
                     If .pkz.Length <> ERG_UNBDRIFT Then
                         hDatentest = 1532
                         Fehlerpunkt = "Punkt: " & CStr(.pkz) & " hat kein passendes Punktkennzeichen"
-                        DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
+                        DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
                     End If
                     ' Zero counts as missing, so a point whose latitude, longitude or height
                     ' really is 0 is reported as well.
                     If .breite = 0 Then
                         hDatentest = 1536
                         Fehlerpunkt = "Punkt: " & CStr(.pkz) & ", Geog. Breite fehlt"
-                        DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
+                        DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
                     End If
                     If .laenge = 0 Then
                         hDatentest = 1537
                         Fehlerpunkt = "Punkt: " & CStr(.pkz) & ", Geog. Länge fehlt"
-                        DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
+                        DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
                     End If
                     If .hoehe = 0 Then
                         hDatentest = 1538
                         Fehlerpunkt = "Punkt: " & CStr(.pkz) & ", Höhe fehlt"
-                        DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
+                        DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
                     End If
                 End With
             Next
@@ -204,19 +204,19 @@ Partial Public Class frmMain
 
 
                                 'Punktindex in Messungen bestimmen
-                                ABNr = -1
-                                ' ABNr stays -1 when the point is not found. If the point file
+                                PunktNr = -1
+                                ' PunktNr stays -1 when the point is not found. If the point file
                                 ' holds duplicate codes, the last match wins. Unknown points reuse
                                 ' number 1531, the same as an empty point file.
                                 For i = 1 To GravPunkte.colGravPunkte.Count
                                     If GravMessung.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(FahrtApNr).indexP = GravPunkte.colGravPunkte(i).pkz Then
-                                        ABNr = i
+                                        PunktNr = i
                                     End If
                                 Next
-                                If ABNr < 0 Then
+                                If PunktNr < 0 Then
                                     hDatentest = 1531
                                     Fehlerpunkt = "Punkt: " & GravMessung.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(FahrtApNr).indexP & ", Keine Punktdaten vorhanden"
-                                    DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
+                                    DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
                                 End If
                             End With ' GravMessung.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(FahrtApNr)
                         Next FahrtApNr
@@ -224,11 +224,11 @@ Partial Public Class frmMain
                 Next GeräteNr
             End With ' GravMessung.colFah(FahrtNr)
         Next FahrtNr
-        DruckZeile(datei, strZeit, (stText4), Zeilenzaehler, Zeilen, 1, Seitenzaehler, stText4, stText3)
+        DruckZeile(datei, strZeit, (stLinie), Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
 
     End Function
 
-    Private Function PolynomdateiErstellenFahrten(ByVal fah As clsGravdatei) As Integer
+    Private Function PolynomdateiErstellenFahrten(ByVal messdatei As clsGravdatei) As Integer
         'Schreiben der Ergebnisdatei txp vor der Berechnung
         'Tabelle 3: Fahrtendrift-----------------------------------------------------------------------------------------------------
         Dim Fehler As Integer
@@ -238,7 +238,7 @@ Partial Public Class frmMain
         Dim txtobj As New List(Of String)
         ' With no runs nothing is written and 652 is returned, so the point sections are skipped
         ' unless the file already exists.
-        If fah.colFah.Count = 0 Then
+        If messdatei.colFah.Count = 0 Then
             Fehler = 652
             Return Fehler
         End If
@@ -252,36 +252,36 @@ Partial Public Class frmMain
                 txtobj.Add("Ausgleichung=ZWNG")
             End If
             txtobj.Add("[Messfahrten]")
-            For FahrtNr As Integer = 1 To fah.colFah.Count
-                With fah.colFah(FahrtNr)
-                    For GeräteNr As Integer = 1 To fah.colFah(FahrtNr).colGeräte.Count
-                        With fah.colFah(FahrtNr).colGeräte(GeräteNr)
+            For FahrtNr As Integer = 1 To messdatei.colFah.Count
+                With messdatei.colFah(FahrtNr)
+                    For GeräteNr As Integer = 1 To messdatei.colFah(FahrtNr).colGeräte.Count
+                        With messdatei.colFah(FahrtNr).colGeräte(GeräteNr)
                             'Bezeichnung
-                            strZeile = fah.colFah(FahrtNr).bezeichnung & ","
-                            strZeile += fah.colFah(FahrtNr).colGeräte(GeräteNr).bezeichnung & "="
+                            strZeile = messdatei.colFah(FahrtNr).bezeichnung & ","
+                            strZeile += messdatei.colFah(FahrtNr).colGeräte(GeräteNr).bezeichnung & "="
 
                             ' Line layout: run,gravimeter=mPolynom, then four coefficients, then
                             ' point,time,drift,verb for each active measurement. Every field is
                             ' followed by a comma, including the last.
-                            strZeile += fah.colFah(FahrtNr).colGeräte(GeräteNr).mPolynom.ToString & ","
+                            strZeile += messdatei.colFah(FahrtNr).colGeräte(GeräteNr).mPolynom.ToString & ","
 
                             ' Fixed format digits and the comma-to-point replace keep the numbers
                             ' independent of the culture's decimal separator. Each coefficient
                             ' takes 20 columns, so 0.5 becomes "0.5000000000" with 8 leading
                             ' spaces.
-                            d = CDbl(fah.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(1)).ToString("0.0000000000").PadLeft(ERG_TXTFEHLER).Replace(",", ".")
+                            d = CDbl(messdatei.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(1)).ToString("0.0000000000").PadLeft(ERG_TXTFEHLER).Replace(",", ".")
                             strZeile += d & ","
 
-                            d = CDbl(fah.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(2)).ToString("0.0000000000").PadLeft(ERG_TXTFEHLER).Replace(",", ".")
+                            d = CDbl(messdatei.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(2)).ToString("0.0000000000").PadLeft(ERG_TXTFEHLER).Replace(",", ".")
                             strZeile += d & ","
-                            d = CDbl(fah.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(3)).ToString("0.0000000000").PadLeft(ERG_TXTFEHLER).Replace(",", ".")
+                            d = CDbl(messdatei.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(3)).ToString("0.0000000000").PadLeft(ERG_TXTFEHLER).Replace(",", ".")
                             strZeile += d & ","
-                            d = CDbl(fah.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(4)).ToString("0.0000000000").PadLeft(ERG_TXTFEHLER).Replace(",", ".")
+                            d = CDbl(messdatei.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(4)).ToString("0.0000000000").PadLeft(ERG_TXTFEHLER).Replace(",", ".")
                             strZeile += d & ","
 
                             'Messungen der Fahrt abspeichern
-                            For ApNr As Integer = 1 To fah.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen.Count
-                                With fah.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(ApNr)
+                            For ApNr As Integer = 1 To messdatei.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen.Count
+                                With messdatei.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(ApNr)
                                     ' Measurements with status "0" are left out of the line
                                     ' entirely.
                                     If .status <> "0" Then
@@ -289,11 +289,11 @@ Partial Public Class frmMain
                                         ' PadLeft only widens and never cuts, so 9.5 becomes "
                                         ' 9.50" but a time of 100 or more takes more than 5
                                         ' columns.
-                                        d = CDbl(fah.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(ApNr).zeit).ToString("0.00").PadLeft(5).Replace(",", ".")
+                                        d = CDbl(messdatei.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(ApNr).zeit).ToString("0.00").PadLeft(5).Replace(",", ".")
                                         strZeile += d & ","
-                                        d = CDbl(fah.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(ApNr).drift).ToString("0.0000").PadLeft(7).Replace(",", ".")
+                                        d = CDbl(messdatei.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(ApNr).drift).ToString("0.0000").PadLeft(7).Replace(",", ".")
                                         strZeile += d & ","
-                                        d = CDbl(fah.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(ApNr).verb).ToString("0.0000").PadLeft(7).Replace(",", ".")
+                                        d = CDbl(messdatei.colFah(FahrtNr).colGeräte(GeräteNr).colMessungen(ApNr).verb).ToString("0.0000").PadLeft(7).Replace(",", ".")
                                         strZeile += d & ","
 
                                     End If
@@ -315,7 +315,7 @@ Partial Public Class frmMain
         Return Fehler
 
     End Function
-    Private Function PolynomdateiErstellenPunkte(ByVal pkt As ClsGravPunktdatei) As Integer
+    Private Function PolynomdateiErstellenPunkte(ByVal punktdatei As ClsGravPunktdatei) As Integer
 
         Dim Fehler As Integer
         Fehler = 0
@@ -324,7 +324,7 @@ Partial Public Class frmMain
 
         Dim txtobj As New List(Of String)
         ' An empty point list returns 651 and writes nothing.
-        If pkt.colGravPunkte.Count = 0 Then
+        If punktdatei.colGravPunkte.Count = 0 Then
             Fehler = 651
             Return Fehler
         End If
@@ -335,9 +335,8 @@ Partial Public Class frmMain
                 'Punkte der Datei anfügen:
                 txtobj.Add("[Punkte]")
                 Dim Punkt As clsGravPunkt
-                Dim i As Integer = pkt.colGravPunkte.Count
-                For x = 1 To i
-                    Punkt = pkt.colGravPunkte(x)
+                For PunktNr = 1 To punktdatei.colGravPunkte.Count
+                    Punkt = punktdatei.colGravPunkte(PunktNr)
                     ' Points with ap = "0" write the computed ergebnis, all others their schwere
                     ' value, each in 12 columns.
                     If Punkt.ap = "0" Then
@@ -358,12 +357,12 @@ Partial Public Class frmMain
         Return Fehler
     End Function
 
-    Private Function PolynomdateiErstellenKlaffungen(ByVal pkt As ClsGravPunktdatei) As Integer
+    Private Function PolynomdateiErstellenKlaffungen(ByVal punktdatei As ClsGravPunktdatei) As Integer
         Dim Fehler As Integer
         Fehler = 0
 
         Dim txtobj As New List(Of String)
-        If pkt.colGravPunkte.Count = 0 Then
+        If punktdatei.colGravPunkte.Count = 0 Then
             Fehler = 651
             Return Fehler
         End If
@@ -375,9 +374,8 @@ Partial Public Class frmMain
                 txtobj.Add("[Klaffungen]")
 
                 Dim Punkt As clsGravPunkt
-                Dim i As Integer = pkt.colGravPunkte.Count
-                For x = 1 To i
-                    Punkt = pkt.colGravPunkte(x)
+                For PunktNr = 1 To punktdatei.colGravPunkte.Count
+                    Punkt = punktdatei.colGravPunkte(PunktNr)
                     ' A decimal point, as in the other sections, whatever the culture.
                     txtobj.Add(Punkt.pkz & "=" & Punkt.klaffung.ToString("0.00000").PadLeft(ERG_MESSUNGEN).Replace(",", "."))
                 Next
@@ -444,7 +442,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub PrepareUebersichtskarte(Varainte As String)
+    Private Sub PrepareUebersichtskarte(Variante As String)
 
         'Initialisierung des Formulars frmUbersichtskarte für Verfahrensgrafik
         Dim artausgl As Integer = 0
@@ -461,7 +459,7 @@ Partial Public Class frmMain
         frmUebersichtskarte.Datei = GravMessung
         frmUebersichtskarte.Name = glbVerfahrensdatei
         frmUebersichtskarte.WmsAdresse = FrmOptionen.txtWMSDienst.Text
-        frmUebersichtskarte.InititialisierungVariante = Varainte
+        frmUebersichtskarte.InititialisierungVariante = Variante
         frmUebersichtskarte.artAusgl = artausgl
 
         ' Show is modeless, so the main form stays usable while the map is open.
@@ -492,16 +490,16 @@ Partial Public Class frmMain
 
     Private Sub cmdDateienEinlesen_Click(sender As Object, e As EventArgs) Handles cmdDateienEinlesen.Click
 
-        Dim t As String = ""
+        Dim strFehler As String = ""
         Dim datafiles As ArrayList
-        t = DateienEinlesen()
+        strFehler = DateienEinlesen()
 
 
         datafiles = New ArrayList
         ' The message appears only when loading filled colFehler. The button is then switched back
         ' to its load state.
         If colFehler.Count > 0 Then
-            MsgBox(t, MsgBoxStyle.Critical, "Auswertung")
+            MsgBox(strFehler, MsgBoxStyle.Critical, "Auswertung")
             DateienEinlesenSignal()
         End If
 
