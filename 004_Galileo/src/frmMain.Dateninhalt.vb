@@ -10,7 +10,7 @@ Partial Public Class frmMain
     Public Function DateienEinlesen() As String
 
         Dim strError As String = ""
-        Dim bLoesche As Boolean
+        Dim bBehalten As Boolean
         Dim strDateiname As String
         Dim bFehler As Boolean
         Dim i As Integer
@@ -73,21 +73,21 @@ Partial Public Class frmMain
 
         ' GravPunkte löschen, falls kein Messwert vorhanden ist
         For Each objPkt In Me.GravPunkte.colGravPunkte
-            ' bLoesche becomes True when at least one measurement references this point. Only
+            ' bBehalten becomes True when at least one measurement references this point. Only
             ' points left at False are removed, by their pkz key.
-            bLoesche = False
+            bBehalten = False
             For Each objFah In Me.GravMessung.colFah
                 For Each objGms In objFah.colGeräte
                     For Each objMes In objGms.colMessungen
                         ' Points are matched on the point identifier alone, across all runs and
                         ' instruments.
                         If objMes.indexP = objPkt.pkz Then
-                            bLoesche = True
+                            bBehalten = True
                         End If
                     Next
                 Next
             Next
-            If bLoesche = False Then
+            If bBehalten = False Then
                 Me.GravPunkte.colGravPunkte.Remove(objPkt.pkz)
             End If
         Next objPkt
@@ -98,30 +98,30 @@ Partial Public Class frmMain
             ' An instrument entry is kept only if some run has an instrument with the same
             ' bezeichnung as its nummer and a run date within its von..bis range. Entries for the
             ' same instrument with other validity ranges are checked on their own.
-            For Each htobjPkt As Object In Me.GravHT.colGravHT
-                bLoesche = False
+            For Each objHT As Object In Me.GravHT.colGravHT
+                bBehalten = False
                 For Each objFah In Me.GravMessung.colFah
                     For Each objGms In objFah.colGeräte
-                        If objGms.bezeichnung = htobjPkt.nummer Then
+                        If objGms.bezeichnung = objHT.nummer Then
                             ' Dates are read as dd.MM.yyyy and rearranged to yyyyMMdd so that
                             ' plain string comparison orders them by time, e.g. "03.11.2015"
                             ' becomes "20151103". Each date needs at least 10 characters, or
                             ' Substring throws.
                             strDatMes = objFah.datum.Substring(6, 4) + objFah.datum.Substring(3, 2) + objFah.datum.Substring(0, 2)
-                            strDatHtVon = htobjPkt.von.Substring(6, 4) & htobjPkt.von.Substring(3, 2) & htobjPkt.von.Substring(0, 2)
-                            strDatHtBis = htobjPkt.bis.Substring(6, 4) & htobjPkt.bis.Substring(3, 2) & htobjPkt.bis.Substring(0, 2)
+                            strDatHtVon = objHT.von.Substring(6, 4) & objHT.von.Substring(3, 2) & objHT.von.Substring(0, 2)
+                            strDatHtBis = objHT.bis.Substring(6, 4) & objHT.bis.Substring(3, 2) & objHT.bis.Substring(0, 2)
                             ' Both ends are inclusive: a run on exactly the von or bis date keeps
                             ' the instrument.
                             If strDatHtVon <= strDatMes And strDatMes <= strDatHtBis Then
-                                bLoesche = True
+                                bBehalten = True
                             End If
                         End If
                     Next
                 Next
-                If bLoesche = False Then
+                If bBehalten = False Then
                     ' The key is typ, nummer and von run together with no separator, so it has to
                     ' be built in this exact order.
-                    Me.GravHT.colGravHT.Remove(htobjPkt.typ & htobjPkt.nummer & htobjPkt.von) 'Schlüssel muss angeben werden!
+                    Me.GravHT.colGravHT.Remove(objHT.typ & objHT.nummer & objHT.von) 'Schlüssel muss angeben werden!
                 End If
             Next
         End If
