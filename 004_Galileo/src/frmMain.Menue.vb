@@ -247,14 +247,14 @@ Partial Public Class frmMain
         MessdatendateiToolStripMenuItem.Click
         ' The option value "GalileoED.exe" means the editor beside this program. Any other value
         ' is taken as a full path to an editor.
-        Dim diaExeDatei As String = FrmOptionen.txtExeMessdatendatei.Text
+        Dim strExeDatei As String = FrmOptionen.txtExeMessdatendatei.Text
         If FrmOptionen.txtExeMessdatendatei.Text = "GalileoED.exe" Then
-            diaExeDatei = System.IO.Path.GetDirectoryName _
+            strExeDatei = System.IO.Path.GetDirectoryName _
                           (Application.ExecutablePath)
-            diaExeDatei = System.IO.Path.Combine(diaExeDatei, "GalileoED.exe")
-            If System.IO.File.Exists(diaExeDatei) Then
+            strExeDatei = System.IO.Path.Combine(strExeDatei, "GalileoED.exe")
+            If System.IO.File.Exists(strExeDatei) Then
                 ' The file argument is quoted so that spaces in it reach the process intact.
-                Process.Start(diaExeDatei, """" & txtMessdatendatei.Text _
+                Process.Start(strExeDatei, """" & txtMessdatendatei.Text _
                               & """")
             Else
                 ' If the chosen editor is missing, the file opens in the default editor path

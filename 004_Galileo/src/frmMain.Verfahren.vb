@@ -28,8 +28,8 @@ Partial Public Class frmMain
 
 	Private Sub VerfahrenRead(ByVal verfahrensdatei As String)
 		'Auswertung Einlesen
-		Dim strauswertung As String
-		Dim strTokken As String = ""
+		Dim strZeile As String
+		Dim strWert As String = ""
 		Dim blnStart As Boolean = False
 		Dim strFehlerText As String
 		' If the file is missing, no control is touched and DateienEinlesen is not called.
@@ -40,64 +40,64 @@ Partial Public Class frmMain
 		' File.OpenText reads UTF-8, the same encoding the StreamWriter in VerfahrenSave uses by
 		' default. Keys such as "Aufstellhöhe" and "Maßstab" match only while both sides agree on
 		' the encoding.
-		Using tinfodatei As StreamReader = File.OpenText(verfahrensdatei)
+		Using leser As StreamReader = File.OpenText(verfahrensdatei)
 			Do
-				strauswertung = tinfodatei.ReadLine
-				If strauswertung IsNot Nothing = True Then
-					If strauswertung IsNot "" = True Then
+				strZeile = leser.ReadLine
+				If strZeile IsNot Nothing = True Then
+					If strZeile IsNot "" = True Then
 						' Keys are parsed only after the "[Galileo]" line. Once that line is seen,
 						' every following line is parsed, including lines under later sections.
-						If strauswertung.Length > 8 And strauswertung = "[Galileo]" Then blnStart = True
+						If strZeile.Length > 8 And strZeile = "[Galileo]" Then blnStart = True
 						If blnStart = True Then
 							' ">=" lets a key with an empty value, such as "Datei Messdaten=",
 							' match too, so the text box is emptied rather than keeping what it
 							' held before the file was read. The same holds for the text keys below.
-							If strauswertung.Length >= 16 AndAlso strauswertung.Substring(0, 16) = "Datei Messdaten=" Then txtMessdatendatei.Text = strauswertung.Substring(16, strauswertung.Length - 16)
-							If strauswertung.Length >= 17 AndAlso strauswertung.Substring(0, 17) = "Datei Punktdaten=" Then txtPunktdatendatei.Text = strauswertung.Substring(17, strauswertung.Length - 17)
-							If strauswertung.Length >= 22 AndAlso strauswertung.Substring(0, 22) = "Datei Gravimeterdaten=" Then txtGeraetedatendatei.Text = strauswertung.Substring(22, strauswertung.Length - 22)
-							If strauswertung.Length >= 16 AndAlso strauswertung.Substring(0, 16) = "Datei Protokoll=" Then txtErgebnisdatei.Text = strauswertung.Substring(16, strauswertung.Length - 16)
-							If strauswertung.Length >= 15 AndAlso strauswertung.Substring(0, 15) = "Datei Nachweis=" Then txtNachweisdatei.Text = strauswertung.Substring(15, strauswertung.Length - 15)
-							If strauswertung.Length >= 13 AndAlso strauswertung.Substring(0, 13) = "Datei Grafik=" Then txtGrafikdatei1.Text = strauswertung.Substring(13, strauswertung.Length - 13)
-							If strauswertung.Length >= 14 AndAlso strauswertung.Substring(0, 14) = "Arbeitsnummer=" Then txtArbeitsnummer.Text = strauswertung.Substring(14, strauswertung.Length - 14)
-							If strauswertung.Length >= 12 AndAlso strauswertung.Substring(0, 12) = "Arbeitsname=" Then txtArbeitsname.Text = strauswertung.Substring(12, strauswertung.Length - 12)
-							If strauswertung.Length >= 8 AndAlso strauswertung.Substring(0, 8) = "Ordnung=" Then txtOrdnung.Text = strauswertung.Substring(8, strauswertung.Length - 8)
-							If strauswertung.Length >= 4 AndAlso strauswertung.Substring(0, 4) = "SST=" Then txtSST.Text = strauswertung.Substring(4, strauswertung.Length - 4)
-							If strauswertung.Length >= 4 AndAlso strauswertung.Substring(0, 4) = "HST=" Then txtHST.Text = strauswertung.Substring(4, strauswertung.Length - 4)
-							If strauswertung.Length >= 18 AndAlso strauswertung.Substring(0, 18) = "Genauigkeitsstufe=" Then txtStufe.Text = strauswertung.Substring(18, strauswertung.Length - 18)
+							If strZeile.Length >= 16 AndAlso strZeile.Substring(0, 16) = "Datei Messdaten=" Then txtMessdatendatei.Text = strZeile.Substring(16, strZeile.Length - 16)
+							If strZeile.Length >= 17 AndAlso strZeile.Substring(0, 17) = "Datei Punktdaten=" Then txtPunktdatendatei.Text = strZeile.Substring(17, strZeile.Length - 17)
+							If strZeile.Length >= 22 AndAlso strZeile.Substring(0, 22) = "Datei Gravimeterdaten=" Then txtGeraetedatendatei.Text = strZeile.Substring(22, strZeile.Length - 22)
+							If strZeile.Length >= 16 AndAlso strZeile.Substring(0, 16) = "Datei Protokoll=" Then txtErgebnisdatei.Text = strZeile.Substring(16, strZeile.Length - 16)
+							If strZeile.Length >= 15 AndAlso strZeile.Substring(0, 15) = "Datei Nachweis=" Then txtNachweisdatei.Text = strZeile.Substring(15, strZeile.Length - 15)
+							If strZeile.Length >= 13 AndAlso strZeile.Substring(0, 13) = "Datei Grafik=" Then txtGrafikdatei1.Text = strZeile.Substring(13, strZeile.Length - 13)
+							If strZeile.Length >= 14 AndAlso strZeile.Substring(0, 14) = "Arbeitsnummer=" Then txtArbeitsnummer.Text = strZeile.Substring(14, strZeile.Length - 14)
+							If strZeile.Length >= 12 AndAlso strZeile.Substring(0, 12) = "Arbeitsname=" Then txtArbeitsname.Text = strZeile.Substring(12, strZeile.Length - 12)
+							If strZeile.Length >= 8 AndAlso strZeile.Substring(0, 8) = "Ordnung=" Then txtOrdnung.Text = strZeile.Substring(8, strZeile.Length - 8)
+							If strZeile.Length >= 4 AndAlso strZeile.Substring(0, 4) = "SST=" Then txtSST.Text = strZeile.Substring(4, strZeile.Length - 4)
+							If strZeile.Length >= 4 AndAlso strZeile.Substring(0, 4) = "HST=" Then txtHST.Text = strZeile.Substring(4, strZeile.Length - 4)
+							If strZeile.Length >= 18 AndAlso strZeile.Substring(0, 18) = "Genauigkeitsstufe=" Then txtStufe.Text = strZeile.Substring(18, strZeile.Length - 18)
 
-							If strauswertung.Length > 23 AndAlso strauswertung.Substring(0, 23) = "Korrektur Aufstellhöhe=" Then
-								strTokken = strauswertung.Substring(23, strauswertung.Length - 23)
+							If strZeile.Length > 23 AndAlso strZeile.Substring(0, 23) = "Korrektur Aufstellhöhe=" Then
+								strWert = strZeile.Substring(23, strZeile.Length - 23)
 								' Only "1" or "True" checks the box. "False", any other text or a
 								' different letter case unchecks it. VerfahrenSave writes Booleans
 								' with &, which gives "True" or "False".
-								If strTokken = "1" Or strTokken = "True" Then
+								If strWert = "1" Or strWert = "True" Then
 									chkKorrHoehe.Checked = True
 								Else
 									chkKorrHoehe.Checked = False
 								End If
 							End If
 
-							If strauswertung.Length > 20 AndAlso strauswertung.Substring(0, 20) = "Korrektur Luftdruck=" Then
-								strTokken = strauswertung.Substring(20, strauswertung.Length - 20)
-								If strTokken = "1" Or strTokken = "True" Then
+							If strZeile.Length > 20 AndAlso strZeile.Substring(0, 20) = "Korrektur Luftdruck=" Then
+								strWert = strZeile.Substring(20, strZeile.Length - 20)
+								If strWert = "1" Or strWert = "True" Then
 									chkKorrLuftdruck.Checked = True
 								Else
 									chkKorrLuftdruck.Checked = False
 								End If
 							End If
 
-							If strauswertung.Length > 19 AndAlso strauswertung.Substring(0, 19) = "Korrektur Gezeiten=" Then
-								strTokken = strauswertung.Substring(19, strauswertung.Length - 19)
-								If strTokken = "1" Or strTokken = "True" Then
+							If strZeile.Length > 19 AndAlso strZeile.Substring(0, 19) = "Korrektur Gezeiten=" Then
+								strWert = strZeile.Substring(19, strZeile.Length - 19)
+								If strWert = "1" Or strWert = "True" Then
 									chkKorrGezeiten.Checked = True
 								Else
 									chkKorrGezeiten.Checked = False
 								End If
 							End If
 
-							If strauswertung.Length > 24 AndAlso strauswertung.Substring(0, 24) = "Auswertung Ausgleichung=" Then
-								strTokken = strauswertung.Substring(24, strauswertung.Length - 24)
-								If strTokken = "1" Or strTokken = "True" Then
+							If strZeile.Length > 24 AndAlso strZeile.Substring(0, 24) = "Auswertung Ausgleichung=" Then
+								strWert = strZeile.Substring(24, strZeile.Length - 24)
+								If strWert = "1" Or strWert = "True" Then
 									chkAusgleichung.Checked = True
 								Else
 									chkAusgleichung.Checked = False
@@ -107,11 +107,11 @@ Partial Public Class frmMain
 							' Fest and Frei each set both radio buttons, so whichever key comes
 							' later in the file wins. VerfahrenSave writes Fest before Frei, so in
 							' saved files the Frei line decides.
-							If strauswertung.Length > 29 Then
-								strauswertung.Substring(0, 29)
-								If strauswertung.Substring(0, 29) = "Auswertung Ausgleichung Fest=" Then
-									strTokken = strauswertung.Substring(29, strauswertung.Length - 29)
-									If strTokken = "1" Or strTokken = "True" Then
+							If strZeile.Length > 29 Then
+								strZeile.Substring(0, 29)
+								If strZeile.Substring(0, 29) = "Auswertung Ausgleichung Fest=" Then
+									strWert = strZeile.Substring(29, strZeile.Length - 29)
+									If strWert = "1" Or strWert = "True" Then
 										optAusgleichungFest.Checked = True
 										optAusgleichungFrei.Checked = False
 									Else
@@ -120,9 +120,9 @@ Partial Public Class frmMain
 									End If
 								End If
 							End If
-							If strauswertung.Length > 29 AndAlso strauswertung.Substring(0, 29) = "Auswertung Ausgleichung Frei=" Then
-								strTokken = strauswertung.Substring(29, strauswertung.Length - 29)
-								If strTokken = "1" Or strTokken = "True" Then
+							If strZeile.Length > 29 AndAlso strZeile.Substring(0, 29) = "Auswertung Ausgleichung Frei=" Then
+								strWert = strZeile.Substring(29, strZeile.Length - 29)
+								If strWert = "1" Or strWert = "True" Then
 									optAusgleichungFrei.Checked = True
 									optAusgleichungFest.Checked = False
 								Else
@@ -131,13 +131,13 @@ Partial Public Class frmMain
 								End If
 							End If
 
-							If strauswertung.Length >= 18 AndAlso strauswertung.Substring(0, 18) = "Auswertung mf vdA=" Then
-								txtmfvdA.Text = strauswertung.Substring(18, strauswertung.Length - 18)
+							If strZeile.Length >= 18 AndAlso strZeile.Substring(0, 18) = "Auswertung mf vdA=" Then
+								txtmfvdA.Text = strZeile.Substring(18, strZeile.Length - 18)
 							End If
 
-							If strauswertung.Length > 17 AndAlso strauswertung.Substring(0, 17) = "Auswertung Drift=" Then
-								strTokken = strauswertung.Substring(17, strauswertung.Length - 17)
-								If strTokken = "1" Or strTokken = "True" Then
+							If strZeile.Length > 17 AndAlso strZeile.Substring(0, 17) = "Auswertung Drift=" Then
+								strWert = strZeile.Substring(17, strZeile.Length - 17)
+								If strWert = "1" Or strWert = "True" Then
 									chkKorrDrift.Checked = True
 								Else
 									chkKorrDrift.Checked = False
@@ -146,9 +146,9 @@ Partial Public Class frmMain
 
 							' This key and "Auswertung Drift=" both drive chkKorrDrift, and the
 							' later line in the file wins. VerfahrenSave writes only this key.
-							If strauswertung.Length > 30 AndAlso strauswertung.Substring(0, 30) = "Auswertung Ausgleichung Drift=" Then
-								strTokken = strauswertung.Substring(30, strauswertung.Length - 30)
-								If strTokken = "1" Or strTokken = "True" Then
+							If strZeile.Length > 30 AndAlso strZeile.Substring(0, 30) = "Auswertung Ausgleichung Drift=" Then
+								strWert = strZeile.Substring(30, strZeile.Length - 30)
+								If strWert = "1" Or strWert = "True" Then
 									chkKorrDrift.Checked = True
 								Else
 									chkKorrDrift.Checked = False
@@ -158,9 +158,9 @@ Partial Public Class frmMain
 							' The 32-character prefix ends in "=". The constant lines "Maßstab
 							' Arbeit=" and "Maßstab Gravimeter=" have a space at that position and
 							' are not picked up here.
-							If strauswertung.Length > 32 AndAlso strauswertung.Substring(0, 32) = "Auswertung Ausgleichung Maßstab=" Then
-								strTokken = strauswertung.Substring(32, strauswertung.Length - 32)
-								If strTokken = "1" Or strTokken = "True" Then
+							If strZeile.Length > 32 AndAlso strZeile.Substring(0, 32) = "Auswertung Ausgleichung Maßstab=" Then
+								strWert = strZeile.Substring(32, strZeile.Length - 32)
+								If strWert = "1" Or strWert = "True" Then
 									chkKorrMassstab.Checked = True
 								Else
 									chkKorrMassstab.Checked = False
@@ -169,7 +169,7 @@ Partial Public Class frmMain
 						End If
 					End If
 				End If
-			Loop Until strauswertung Is Nothing
+			Loop Until strZeile Is Nothing
 		End Using
 
 		' The message appears only if colFehler holds entries once DateienEinlesen has run.
@@ -182,32 +182,32 @@ Partial Public Class frmMain
 
 	Private Sub VerfahrenSave(ByVal verfahrensdatei As String)
 		'Verfahren speichern
-		Using strPunkte As StreamWriter = New StreamWriter(verfahrensdatei)
-			strPunkte.WriteLine("[Galileo]")
-			strPunkte.WriteLine("Datum=" & Now)
-			strPunkte.WriteLine("Datei Messdaten=" & txtMessdatendatei.Text)
-			strPunkte.WriteLine("Datei Punktdaten=" & txtPunktdatendatei.Text)
-			strPunkte.WriteLine("Datei Gravimeterdaten=" & txtGeraetedatendatei.Text)
-			strPunkte.WriteLine("Datei Protokoll=" & txtErgebnisdatei.Text)
-			strPunkte.WriteLine("Datei Nachweis=" & txtNachweisdatei.Text)
-			strPunkte.WriteLine("Datei Grafik=" & txtGrafikdatei1.Text)
-			strPunkte.WriteLine("Arbeitsnummer=" & txtArbeitsnummer.Text)
-			strPunkte.WriteLine("Arbeitsname=" & txtArbeitsname.Text)
-			strPunkte.WriteLine("Ordnung=" & txtOrdnung.Text)
-			strPunkte.WriteLine("SST=" & txtSST.Text)
-			strPunkte.WriteLine("HST=" & txtHST.Text)
-			strPunkte.WriteLine("Genauigkeitsstufe=" & txtStufe.Text)
-			strPunkte.WriteLine("Korrektur Aufstellhöhe=" & chkKorrHoehe.Checked)
-			strPunkte.WriteLine("Korrektur Luftdruck=" & chkKorrLuftdruck.Checked)
-			strPunkte.WriteLine("Korrektur Gezeiten=" & chkKorrGezeiten.Checked)
-			strPunkte.WriteLine("Auswertung Ausgleichung=" & chkAusgleichung.Checked)
-			strPunkte.WriteLine("Auswertung Ausgleichung Fest=" & optAusgleichungFest.Checked)
-			strPunkte.WriteLine("Auswertung Ausgleichung Frei=" & optAusgleichungFrei.Checked)
-			strPunkte.WriteLine("Auswertung mf vdA=" & txtmfvdA.Text)
-			strPunkte.WriteLine("Auswertung Ausgleichung Drift=" & chkKorrDrift.Checked)
-			strPunkte.WriteLine("Auswertung Ausgleichung Maßstab=" & chkKorrMassstab.Checked)
-			strPunkte.WriteLine("Auswertung Ausgleichung Maßstab Arbeit=True")
-			strPunkte.WriteLine("Auswertung Ausgleichung Maßstab Gravimeter=False")
+		Using schreiber As StreamWriter = New StreamWriter(verfahrensdatei)
+			schreiber.WriteLine("[Galileo]")
+			schreiber.WriteLine("Datum=" & Now)
+			schreiber.WriteLine("Datei Messdaten=" & txtMessdatendatei.Text)
+			schreiber.WriteLine("Datei Punktdaten=" & txtPunktdatendatei.Text)
+			schreiber.WriteLine("Datei Gravimeterdaten=" & txtGeraetedatendatei.Text)
+			schreiber.WriteLine("Datei Protokoll=" & txtErgebnisdatei.Text)
+			schreiber.WriteLine("Datei Nachweis=" & txtNachweisdatei.Text)
+			schreiber.WriteLine("Datei Grafik=" & txtGrafikdatei1.Text)
+			schreiber.WriteLine("Arbeitsnummer=" & txtArbeitsnummer.Text)
+			schreiber.WriteLine("Arbeitsname=" & txtArbeitsname.Text)
+			schreiber.WriteLine("Ordnung=" & txtOrdnung.Text)
+			schreiber.WriteLine("SST=" & txtSST.Text)
+			schreiber.WriteLine("HST=" & txtHST.Text)
+			schreiber.WriteLine("Genauigkeitsstufe=" & txtStufe.Text)
+			schreiber.WriteLine("Korrektur Aufstellhöhe=" & chkKorrHoehe.Checked)
+			schreiber.WriteLine("Korrektur Luftdruck=" & chkKorrLuftdruck.Checked)
+			schreiber.WriteLine("Korrektur Gezeiten=" & chkKorrGezeiten.Checked)
+			schreiber.WriteLine("Auswertung Ausgleichung=" & chkAusgleichung.Checked)
+			schreiber.WriteLine("Auswertung Ausgleichung Fest=" & optAusgleichungFest.Checked)
+			schreiber.WriteLine("Auswertung Ausgleichung Frei=" & optAusgleichungFrei.Checked)
+			schreiber.WriteLine("Auswertung mf vdA=" & txtmfvdA.Text)
+			schreiber.WriteLine("Auswertung Ausgleichung Drift=" & chkKorrDrift.Checked)
+			schreiber.WriteLine("Auswertung Ausgleichung Maßstab=" & chkKorrMassstab.Checked)
+			schreiber.WriteLine("Auswertung Ausgleichung Maßstab Arbeit=True")
+			schreiber.WriteLine("Auswertung Ausgleichung Maßstab Gravimeter=False")
 		End Using
 	End Sub
 
