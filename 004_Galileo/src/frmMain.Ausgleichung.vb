@@ -16,10 +16,10 @@ Partial Public Class frmMain
     ''' </summary>
     ''' <returns>Fehler</returns>
     Private Function Ausgleichung() As Integer
-        Dim schwereP As Double, nLoe1 As Integer, nLoe2 As Integer, eg As Double, mfak As Double, ueberw As Double
-        Dim Faktor As Double
+        Dim schwereP As Double, nLoe1 As Integer, nLoe2 As Integer, einfluss As Double, drift As Double, normVerb As Double
+        Dim grobFehler As Double
         Dim irank As Integer, kf As Integer, [Error] As Integer, dpvv As Double, M0 As Double, q As Double
-        Dim marw As Double, wehler As Double
+        Dim verb As Double, redundanz As Double
         Dim NP As New clsGravPunkt, NH As New clsGravHT
         Dim F As New clsGravFahrt, NG As New clsGravGerät, NM As New clsGravMessung, NA As New ClsGravAblesung
         Dim y(300) As Double, mfy(300) As Double, A(302) As Double, NameP(300) As Integer, NameF(302) As Integer
@@ -28,7 +28,7 @@ Partial Public Class frmMain
         Dim IP As Long
         Dim m As Integer, m1 As Integer, m2 As Integer, m3 As Integer, m4 As Integer
         Dim dt As Double, z As Integer, n As Integer, nn As Integer
-        Dim x As Integer, TEXT As String
+        Dim nQinv As Integer, strWerteZeile As String
         Dim mIndex As Integer, pIndex As Integer, baarda As Integer, mPol As Integer, nAp As Integer, iMess As Integer
         Dim wert As Double, gewicht As Double
         Dim irk As Integer, iPol As Integer, zPol As Integer
@@ -76,12 +76,12 @@ Partial Public Class frmMain
         ' Qinv holds the normal matrix as a packed triangle with m + m4 rows. For example, m = 10
         ' gives 12 * 13 / 2 = 78 cells. At the limit m = 300 it gives 302 * 303 / 2 = 45753 cells,
         ' which is exactly the upper bound of Qinv.
-        x = (m + m4) * (m + m4 + 1) \ 2
+        nQinv = (m + m4) * (m + m4 + 1) \ 2
         nn = 0
         Do
             nn = nn + 1
             ' N u l l p u n k t  Initialisieren
-            SWEINI(IP, n, m1, m2, m3, x, NameP(1), y(1), mfy(1), Qinv(1), [Error])
+            SWEINI(IP, n, m1, m2, m3, nQinv, NameP(1), y(1), mfy(1), Qinv(1), [Error])
             If [Error] Then
                 Ausgleichung = 3500 + [Error]
                 Exit Function ' EndFunktion disaster  Error=3500+Error SWEINI   invalides Flag
@@ -136,19 +136,19 @@ Partial Public Class frmMain
                         ' The column order is fixed. Field 1 is pIndex, field 2 is mIndex and
                         ' field 4 is z. The failure search below matches these positions, so
                         ' columns must not be inserted before them.
-                        TEXT = Format(WerteArray.Count + 1, "0").PadLeft(3, " ") 'Lfd.Nr.
-                        TEXT = TEXT & Format(pIndex, "0").PadLeft(3, " ")  'punktindex
-                        TEXT = TEXT & Format(mIndex, "0").PadLeft(3, " ")  'unbekannten Index
-                        TEXT = TEXT & Format(baarda, "0").PadLeft(3, " ") 'art 1 Nivau 2zu bestimmender Kalibrierfaktor
-                        TEXT = TEXT & Format(z, "0").PadLeft(3, " ")
-                        TEXT = TEXT & Format(mPol, "0").PadLeft(3, " ")  ' laufindex des driftpolynomes
-                        TEXT = TEXT & Format(schwereP, "0.0000").PadLeft(ERG_RESTRIKTIONEN, " ")  'gerundeter Punktschwerewert
-                        TEXT = TEXT & Format(dt, "0.0000").PadLeft(8, " ") ' laufzeit in Tagen
-                        TEXT = TEXT & Format(wert, "0.0000").PadLeft(ERG_UNBSCHWERE, " ")  ' schweredifferenz
-                        TEXT = TEXT & Format(gewicht, "0.00").PadLeft(6, " ")                   'gewicht
-                        TEXT = TEXT & F.datum.PadLeft(ERG_MESSUNGEN, " ") 'datum
-                        TEXT = TEXT & NM.zeitHMS.PadLeft(ERG_UNBDRIFT, " ")
-                        WerteArray.Add(TEXT)
+                        strWerteZeile = Format(WerteArray.Count + 1, "0").PadLeft(3, " ") 'Lfd.Nr.
+                        strWerteZeile = strWerteZeile & Format(pIndex, "0").PadLeft(3, " ")  'punktindex
+                        strWerteZeile = strWerteZeile & Format(mIndex, "0").PadLeft(3, " ")  'unbekannten Index
+                        strWerteZeile = strWerteZeile & Format(baarda, "0").PadLeft(3, " ") 'art 1 Nivau 2zu bestimmender Kalibrierfaktor
+                        strWerteZeile = strWerteZeile & Format(z, "0").PadLeft(3, " ")
+                        strWerteZeile = strWerteZeile & Format(mPol, "0").PadLeft(3, " ")  ' laufindex des driftpolynomes
+                        strWerteZeile = strWerteZeile & Format(schwereP, "0.0000").PadLeft(ERG_RESTRIKTIONEN, " ")  'gerundeter Punktschwerewert
+                        strWerteZeile = strWerteZeile & Format(dt, "0.0000").PadLeft(8, " ") ' laufzeit in Tagen
+                        strWerteZeile = strWerteZeile & Format(wert, "0.0000").PadLeft(ERG_UNBSCHWERE, " ")  ' schweredifferenz
+                        strWerteZeile = strWerteZeile & Format(gewicht, "0.00").PadLeft(6, " ")                   'gewicht
+                        strWerteZeile = strWerteZeile & F.datum.PadLeft(ERG_MESSUNGEN, " ") 'datum
+                        strWerteZeile = strWerteZeile & NM.zeitHMS.PadLeft(ERG_UNBDRIFT, " ")
+                        WerteArray.Add(strWerteZeile)
                         If [Error] <> 0 Then Ausgleichung = 3600 + [Error] : Exit Function ' EndFunktion disaster
                     Next NM
                     z = z + mPol
@@ -171,36 +171,36 @@ Partial Public Class frmMain
             If [Error] <> 0 Then ' Kontrollserie
                 ' This text stays in place when no logged row matches kf.
                 Dim Fehler As String = "Fehler konnte nicht lokalisiert werden."
-                Dim x0 As Integer = 0, x1 As String
+                Dim unbIndex As Integer = 0, strZeile As String
                 Dim Felder(20) As String
                 ' kf is the unknown at which SWELOE failed. The ranges are 1..n for a point,
                 ' n+1..n+m1 for a level, n+m1+m2 for the scale factor (if any), and above that for drift.
                 ' Each range is mapped back to a logged observation.
                 If kf <= n Then
-                    x0 = kf
+                    unbIndex = kf
                     For irk = 0 To WerteArray.Count - 1
-                        x1 = WerteArray(irk)
-                        Kommatext(x1, Felder)
-                        If Felder(1) = CStr(x0) Then Fehler = "Schwerewertberechnung fehlgeschlagen bei Messung " & Felder(ERG_UNBDRIFT) & "  " & Felder(ERG_UNBSCHWERE)
+                        strZeile = WerteArray(irk)
+                        Kommatext(strZeile, Felder)
+                        If Felder(1) = CStr(unbIndex) Then Fehler = "Schwerewertberechnung fehlgeschlagen bei Messung " & Felder(ERG_UNBDRIFT) & "  " & Felder(ERG_UNBSCHWERE)
                     Next
                 End If
                 If kf > n And kf <= (n + m1) Then
-                    x0 = kf - n
+                    unbIndex = kf - n
                     For irk = 0 To WerteArray.Count - 1
-                        x1 = WerteArray(irk)
-                        Kommatext(x1, Felder)
-                        If Felder(2) = CStr(x0) Then Fehler = "Niveauberechnung fehlgeschlagen bei Messung " & Felder(ERG_UNBDRIFT) & "  " & Felder(ERG_UNBSCHWERE)
+                        strZeile = WerteArray(irk)
+                        Kommatext(strZeile, Felder)
+                        If Felder(2) = CStr(unbIndex) Then Fehler = "Niveauberechnung fehlgeschlagen bei Messung " & Felder(ERG_UNBDRIFT) & "  " & Felder(ERG_UNBSCHWERE)
                     Next
                 End If
                 If m2 > 0 And kf = (n + m1 + m2) Then Fehler = "Maßstansberechnung fehlgeschlagen."
                 If kf > (n + m1 + m2) Then
-                    x0 = kf - n - m1 - m2
+                    unbIndex = kf - n - m1 - m2
                     ' The search runs backwards and stops at the first hit, so the latest trip
-                    ' whose drift offset z equals x0 is reported.
+                    ' whose drift offset z equals unbIndex is reported.
                     For irk = WerteArray.Count - 1 To 0 Step -1
-                        x1 = WerteArray(irk)
-                        Kommatext(x1, Felder)
-                        If Felder(4) = CStr(x0) Then
+                        strZeile = WerteArray(irk)
+                        Kommatext(strZeile, Felder)
+                        If Felder(4) = CStr(unbIndex) Then
                             Fehler = "Driftberechnung fehlgeschlagen bei Messungfahrt " & Felder(ERG_UNBDRIFT)
                             Exit For
                         End If
@@ -232,15 +232,15 @@ Partial Public Class frmMain
                             Next NP
                             dt = (NM.zeit - NG.anfZeit) / 24.0
                             baarda = 0 : If (erg(3) = 1) Then : baarda = 1 : Else : baarda = 0 : End If ' Option nach Baarda (driftberinigt) berechnung
-                            SWEEDU(pIndex, mIndex, baarda, z, mPol, schwereP, dt, y(1), B(1), eg, [Error])
+                            SWEEDU(pIndex, mIndex, baarda, z, mPol, schwereP, dt, y(1), B(1), einfluss, [Error])
                             If [Error] <> 0 Then Ausgleichung = 3800 + [Error] : Exit Function ' EndFunktion disaster  berechnung fehlgeschlagen
-                            ' q is the largest absolute eg of this pass. iter keeps the worst
+                            ' q is the largest absolute einfluss of this pass. iter keeps the worst
                             ' measurement per iteration: its trip, its position in the instrument
                             ' and its point.
-                            If Math.Abs(eg) > q Then ' Integritätsuntersuchung
-                                q = Math.Abs(eg)
+                            If Math.Abs(einfluss) > q Then ' Integritätsuntersuchung
+                                q = Math.Abs(einfluss)
                                 erg(ERG_NITERATION) = nn       ' Kontrolle der maximalen verbesserung bei der Integritätsuntersuchung
-                                iter(nn, 1) = Format(eg, "0.0000")
+                                iter(nn, 1) = Format(einfluss, "0.0000")
                                 iter(nn, 2) = F.bezeichnung
                                 iter(nn, 3) = iMess  'Kontrolle der maximalen verbesserung
                                 iter(nn, 4) = NM.indexP
@@ -280,7 +280,7 @@ Partial Public Class frmMain
                             wert = NM.wert
                             gewicht = NM.gewicht
                             If (erg(3) = 1) Then : baarda = 1 : Else : baarda = 0 : End If             ' Option nach Baarda
-                            SWEANA(pIndex, mIndex, baarda, z, mPol, schwereP, dt, wert, gewicht, NameP(1), y(1), Qinv(1), mfak, marw, wehler, ueberw, Faktor, eg, [Error])
+                            SWEANA(pIndex, mIndex, baarda, z, mPol, schwereP, dt, wert, gewicht, NameP(1), y(1), Qinv(1), drift, verb, redundanz, normVerb, grobFehler, einfluss, [Error])
                             ' ak(t1,t2)  ' dt(t1,t2) Problem der cross-correlation
                             ' Ausgleichsschritt
                             ' einfuehrung der beobachtungs equ. update parameter etc.und Qyy geliefert
@@ -288,16 +288,16 @@ Partial Public Class frmMain
                             For Each NP In GravPunkte.colGravPunkte
                                 ' Each point collects its weighted squared residuals and its
                                 ' redundancy numbers for the mean position error below.
-                                If NP.npIndex = pIndex Then NP.summepvv = NP.summepvv + marw * marw * gewicht : NP.summered = NP.summered + wehler
+                                If NP.npIndex = pIndex Then NP.summepvv = NP.summepvv + verb * verb * gewicht : NP.summered = NP.summered + redundanz
                             Next NP
-                            NM.drift = mfak
-                            NM.verb = marw
-                            NM.redundanz = wehler
-                            NM.normVerb = ueberw
-                            NM.grobFehler = Faktor
-                            NM.einfluss = eg
+                            NM.drift = drift
+                            NM.verb = verb
+                            NM.redundanz = redundanz
+                            NM.normVerb = normVerb
+                            NM.grobFehler = grobFehler
+                            NM.einfluss = einfluss
                             ' The adjusted observation is the observed value plus its residual.
-                            NM.wertAusg = wert + marw
+                            NM.wertAusg = wert + verb
                         End If
                     Next NM
                     z = z + mPol
@@ -433,7 +433,7 @@ Partial Public Class frmMain
 
     ''' <summary>Punktliste erstellen</summary>
     Private Sub PunktlisteErstellenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PunktlisteErstellenToolStripMenuItem.Click
-        Dim x As String = "", i As Integer
+        Dim strFehler As String = "", i As Integer
         colFehler.Clear()
         ' The point collection is emptied first so that the file contents replace any earlier
         ' points.
@@ -446,15 +446,15 @@ Partial Public Class frmMain
                 MsgBox("Punktliste """ & FrmOptionen.txtAfisdatei.Text & """ wurde erstellt.", MsgBoxStyle.Information, "Punktliste erstellen")
             Else
                 For i = 1 To colFehler.Count
-                    x &= colFehler.Item(i).ToString & vbNewLine
+                    strFehler &= colFehler.Item(i).ToString & vbNewLine
                 Next i
-                MsgBox(x, MsgBoxStyle.Information, "Punktliste erstellen")
+                MsgBox(strFehler, MsgBoxStyle.Information, "Punktliste erstellen")
             End If
         Else
             For i = 1 To colFehler.Count
-                x &= colFehler.Item(i).ToString & vbNewLine
+                strFehler &= colFehler.Item(i).ToString & vbNewLine
             Next i
-            MsgBox(x, MsgBoxStyle.Information, "Punktliste erstellen")
+            MsgBox(strFehler, MsgBoxStyle.Information, "Punktliste erstellen")
         End If
     End Sub
 
