@@ -17,9 +17,9 @@ Partial Public Class frmMain
     Private Sub AuswertungToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AuswertungToolStripMenuItem.Click, ToolStripButton10.Click
         ' Taken once, so every page header of the report carries the same time.
         Dim Uhrzeit As String = Format(Now, "dd.MM.yyyy HH:mm:ss")
-        ' NextLine and Zeilen carry the page bookkeeping through every DruckKopf and DruckZeile
+        ' Seitennummer and Zeilen carry the page bookkeeping through every DruckKopf and DruckZeile
         ' call. New report lines must pass the same variables.
-        Dim NextLine As Integer = 0
+        Dim Seitennummer As Integer = 0
         Dim Zeilen As Integer = 0
         ' Lines per sheet come from the options text and are converted implicitly. Non-numeric
         ' text throws before any file is checked.
@@ -27,8 +27,8 @@ Partial Public Class frmMain
         ' Also reused as the loop counter for the error list and for every file write.
         Dim iFehler As Integer = 0
         ' Scratch value: it holds day numbers in the point statistics and the mean error in the
-        ' result table, despite its name.
-        Dim dSchweredifferenz As Double = 0
+        ' result table.
+        Dim dZwischenwert As Double = 0
         Dim tStr As String = ""
         ' This default is overwritten from the options before its first use in a computation.
         Dim dfreiluftg As Double = -0.3087
@@ -100,7 +100,7 @@ Partial Public Class frmMain
             DruckKopf(arrProtokoll,
                       Uhrzeit,
                       Zeilen,
-                      NextLine,
+                      Seitennummer,
                       UNTERTRENNZEILE,
                       TRENNZEILE)
 
@@ -110,7 +110,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
             DruckZeile(arrProtokoll,
@@ -119,7 +119,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
 
@@ -129,7 +129,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
             DruckZeile(arrProtokoll,
@@ -138,7 +138,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
             DruckZeile(arrProtokoll,
@@ -147,7 +147,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
 
@@ -157,7 +157,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
 
@@ -167,7 +167,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
 
@@ -177,7 +177,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
 
@@ -187,7 +187,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
 
@@ -199,7 +199,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            1,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
             Else
@@ -209,7 +209,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            1,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
             End If
@@ -220,7 +220,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
 
@@ -232,7 +232,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            1,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -241,7 +241,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            1,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
             Else
@@ -251,7 +251,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            1,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
             End If
@@ -262,7 +262,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
 
@@ -272,7 +272,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
             DruckZeile(arrProtokoll,
@@ -281,7 +281,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
             DruckZeile(arrProtokoll,
@@ -290,7 +290,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
             DruckZeile(arrProtokoll,
@@ -299,7 +299,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
 
@@ -309,7 +309,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
             DruckZeile(arrProtokoll,
@@ -318,48 +318,48 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
             ' GravHT entries are late bound as Object. typ, nummer, von, bis, dh and mg are
             ' resolved only at run time.
-            For Each obj As Object In GravHT.colGravHT
+            For Each objHT As Object In GravHT.colGravHT
                 DruckZeile(arrProtokoll,
                            Uhrzeit,
-                           "  Gravimeterdaten für....................: " & obj.typ & "/" & obj.nummer,
+                           "  Gravimeterdaten für....................: " & objHT.typ & "/" & objHT.nummer,
                            Zeilen,
                            NBlatt,
                            5,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
 
                 DruckZeile(arrProtokoll,
                            Uhrzeit,
-                           "    Gültigkeitszeitraum..................: " & obj.von & " bis " & obj.bis,
+                           "    Gültigkeitszeitraum..................: " & objHT.von & " bis " & objHT.bis,
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
 
                 DruckZeile(arrProtokoll,
                            Uhrzeit,
-                           "    Höhenbezugspunkt.....................: " & obj.dh & " m",
+                           "    Höhenbezugspunkt.....................: " & objHT.dh & " m",
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
                            Uhrzeit,
-                           "    Gravimetermassstab...................: " & obj.mg,
+                           "    Gravimetermassstab...................: " & objHT.mg,
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
             Next
@@ -374,7 +374,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
 
@@ -389,7 +389,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
 
@@ -404,7 +404,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
 
@@ -414,7 +414,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
 
@@ -424,7 +424,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
             If chkKorrDrift.Checked = True Then
@@ -438,7 +438,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
             If chkKorrMassstab.Checked = True Then
@@ -452,7 +452,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
             If (optAusgleichungFest.Checked = True) Then DruckZeile(arrProtokoll,
@@ -461,7 +461,7 @@ Partial Public Class frmMain
                                                                     Zeilen,
                                                                     NBlatt,
                                                                     1,
-                                                                    NextLine,
+                                                                    Seitennummer,
                                                                     UNTERTRENNZEILE,
                                                                     TRENNZEILE)
             If (optAusgleichungFrei.Checked = True) Then DruckZeile(arrProtokoll,
@@ -470,7 +470,7 @@ Partial Public Class frmMain
                                                                     Zeilen,
                                                                     NBlatt,
                                                                     1,
-                                                                    NextLine,
+                                                                    Seitennummer,
                                                                     UNTERTRENNZEILE,
                                                                     TRENNZEILE)
 
@@ -480,12 +480,12 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
 
             AppendProtokollPunktdaten(arrProtokoll,
-                                      NextLine,
+                                      Seitennummer,
                                       Zeilen,
                                       NBlatt)
 
@@ -523,10 +523,10 @@ Partial Public Class frmMain
                                     ' This is the day count from the OLE Automation epoch, the
                                     ' same scale Date.FromOADate uses when the month is printed.
                                     ' dt ends up as the latest run date on which the point was
-                                    ' observed. dSchweredifferenz is only scratch here.
-                                    dSchweredifferenz = DateDiff(DateInterval.Day, CDate("30.12.1899"), CDate(objFah.datum))
+                                    ' observed. dZwischenwert is only scratch here.
+                                    dZwischenwert = DateDiff(DateInterval.Day, CDate("30.12.1899"), CDate(objFah.datum))
 
-                                    If (dt < dSchweredifferenz) Then dt = dSchweredifferenz
+                                    If (dt < dZwischenwert) Then dt = dZwischenwert
 
                                     ' n counts measurements with status "1" and an active reading.
                                     ' dAnzahl and the height sum include every measurement of the
@@ -540,12 +540,12 @@ Partial Public Class frmMain
                                     ' and whose validity period includes the run date (both ends
                                     ' inclusive), is used. A measurement without such a record
                                     ' adds nothing to the mean height.
-                                    For Each obj As Object In GravHT.colGravHT
+                                    For Each objHT As Object In GravHT.colGravHT
 
-                                        If (obj.typ = objGms.typ And
-                                            obj.nummer = objGms.bezeichnung And
-                                            CDate(objFah.datum) >= CDate(obj.von) And
-                                            CDate(objFah.datum) <= CDate(obj.bis)) Then
+                                        If (objHT.typ = objGms.typ And
+                                            objHT.nummer = objGms.bezeichnung And
+                                            CDate(objFah.datum) >= CDate(objHT.von) And
+                                            CDate(objFah.datum) <= CDate(objHT.bis)) Then
 
                                             dAnzahl = dAnzahl + 1
                                             ' Mean instrument height above the mark: measured
@@ -554,7 +554,7 @@ Partial Public Class frmMain
                                             ' Val accepts only a dot as decimal separator and
                                             ' stops at the first other character.
                                             dMesshoehe = dMesshoehe + Val(objMes.hoehe)
-                                            dMesshoehe = dMesshoehe - Val(obj.dh)
+                                            dMesshoehe = dMesshoehe - Val(objHT.dh)
 
                                             Exit For
                                         End If
@@ -604,9 +604,9 @@ Partial Public Class frmMain
 
                                 If (objMes.indexP = objPkt.pkz) Then
 
-                                    dSchweredifferenz = DateDiff(DateInterval.Day, CDate("30.12.1899"), CDate(objFah.datum))
+                                    dZwischenwert = DateDiff(DateInterval.Day, CDate("30.12.1899"), CDate(objFah.datum))
 
-                                    If (dt < dSchweredifferenz) Then dt = dSchweredifferenz
+                                    If (dt < dZwischenwert) Then dt = dZwischenwert
 
                                     If (objMes.status = "1" And
                                         PruefenObMindestensEineAblesungEinerMessungAktivIst(objMes)) Then
@@ -640,7 +640,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        1,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
 
@@ -661,7 +661,7 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    1,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
                     Next
@@ -691,7 +691,7 @@ Partial Public Class frmMain
             DruckKopf(arrProtokoll,
                       Uhrzeit,
                       Zeilen,
-                      NextLine,
+                      Seitennummer,
                       UNTERTRENNZEILE,
                       TRENNZEILE)
 
@@ -707,7 +707,7 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    8 + objMes.nIndex,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
 
@@ -722,7 +722,7 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    0,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
 
@@ -732,7 +732,7 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    0,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
                         ' Time reference label: 0 is UT, -1 is MEZ, -2 is MESZ. Any other
@@ -748,7 +748,7 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    0,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
                         DruckZeile(arrProtokoll,
@@ -757,7 +757,7 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    0,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
 
@@ -784,7 +784,7 @@ Partial Public Class frmMain
                                        Zeilen,
                                        NBlatt,
                                        0,
-                                       NextLine,
+                                       Seitennummer,
                                        UNTERTRENNZEILE,
                                        TRENNZEILE)
 
@@ -795,7 +795,7 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    0,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
 
@@ -809,7 +809,7 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    0,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
                         DruckZeile(arrProtokoll,
@@ -818,7 +818,7 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    0,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
                     Next
@@ -832,7 +832,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        0,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
             DruckZeile(arrProtokoll,
@@ -841,7 +841,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        0,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
 
@@ -851,7 +851,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        0,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
             DruckZeile(arrProtokoll,
@@ -860,7 +860,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        0,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
             DruckZeile(arrProtokoll,
@@ -869,7 +869,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        0,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
             DruckZeile(arrProtokoll,
@@ -878,7 +878,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        0,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
             DruckZeile(arrProtokoll,
@@ -887,7 +887,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        0,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
             DruckZeile(arrProtokoll,
@@ -896,7 +896,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        0,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
 
@@ -906,7 +906,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        0,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
 
@@ -916,7 +916,7 @@ Partial Public Class frmMain
                        Zeilen,
                        NBlatt,
                        0,
-                       NextLine,
+                       Seitennummer,
                        UNTERTRENNZEILE,
                        TRENNZEILE)
 
@@ -1044,12 +1044,12 @@ Partial Public Class frmMain
 
 
             'Polynomdatei erstellen---------------------------------------------------------
-            Dim firstPoint As Boolean = 0
+            Dim festpunktGewaehlt As Boolean = 0
             ' Without chkAusgleichung neither adjustment runs and no adjustment table appears. The
             ' report then ends after the correction table, and the Nachweis and GIS files use the
             ' point values as they stand.
             If chkAusgleichung.Checked = True Then
-                firstPoint = False
+                festpunktGewaehlt = False
                 For Each objPkt In GravPunkte.colGravPunkte
                     ' Each point's real ap is saved in tag, and only the first point in collection
                     ' order is marked fixed ("1") for the drift adjustment. tag is copied back
@@ -1057,9 +1057,9 @@ Partial Public Class frmMain
                     ' and the second adjustment, because both run on the real ap values.
                     objPkt.tag = objPkt.ap
                     objPkt.ap = "0"
-                    If firstPoint = 0 Then
+                    If festpunktGewaehlt = 0 Then
                         objPkt.ap = "1"               ' Festpunkt
-                        firstPoint = 1
+                        festpunktGewaehlt = 1
                     End If
                 Next
                 ' The first (drift) adjustment always runs as a free adjustment with the single
@@ -1071,7 +1071,7 @@ Partial Public Class frmMain
                 DruckKopf(arrProtokoll,
                           Uhrzeit,
                           Zeilen,
-                          NextLine,
+                          Seitennummer,
                           UNTERTRENNZEILE,
                           TRENNZEILE)
 
@@ -1079,7 +1079,7 @@ Partial Public Class frmMain
                 For Each objFah In GravMessung.colFah
                     For Each objGms In objFah.colGeräte
                         DruckZeile(arrProtokoll,
-                                   Uhrzeit, "", Zeilen, NBlatt, 8 + objGms.nMessungen, NextLine, UNTERTRENNZEILE, TRENNZEILE)
+                                   Uhrzeit, "", Zeilen, NBlatt, 8 + objGms.nMessungen, Seitennummer, UNTERTRENNZEILE, TRENNZEILE)
                         tStr = "Messfahrt: " & objFah.bezeichnung
                         tStr = tStr & ", Gravimeter: " & objGms.typ & "/" & objGms.bezeichnung
                         tStr = tStr & ", Typ: " & objGms.typ
@@ -1089,7 +1089,7 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    0,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
                         DruckZeile(arrProtokoll,
@@ -1098,7 +1098,7 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    0,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
                         ' Niveau, mF and the degree shown here are results of the first
@@ -1112,7 +1112,7 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    0,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
                         DruckZeile(arrProtokoll,
@@ -1121,19 +1121,19 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    0,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
                         DruckZeile(arrProtokoll,
                                    Uhrzeit,
-                                   "                        g(kor.)     V       Drift     g+Drift", Zeilen, NBlatt, 0, NextLine, UNTERTRENNZEILE, TRENNZEILE)
+                                   "                        g(kor.)     V       Drift     g+Drift", Zeilen, NBlatt, 0, Seitennummer, UNTERTRENNZEILE, TRENNZEILE)
                         DruckZeile(arrProtokoll,
                                    Uhrzeit,
                                    "       PKZ    Zeit       [mGal]   [mGal]   [mGal]      [mGal]",
                                    Zeilen,
                                    NBlatt,
                                    0,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
                         DruckZeile(arrProtokoll,
@@ -1142,7 +1142,7 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    0,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
 
@@ -1162,7 +1162,7 @@ Partial Public Class frmMain
                                            Zeilen,
                                            NBlatt,
                                            0,
-                                           NextLine,
+                                           Seitennummer,
                                            UNTERTRENNZEILE,
                                            TRENNZEILE)
                             End If
@@ -1173,20 +1173,20 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    0,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
                     Next
                 Next
                 DruckZeile(arrProtokoll,
-                           Uhrzeit, "", Zeilen, NBlatt, 0, NextLine, UNTERTRENNZEILE, TRENNZEILE)
+                           Uhrzeit, "", Zeilen, NBlatt, 0, Seitennummer, UNTERTRENNZEILE, TRENNZEILE)
                 DruckZeile(arrProtokoll,
                            Uhrzeit,
                            "Abkürzungen:",
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1195,7 +1195,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1204,7 +1204,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1213,7 +1213,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1222,7 +1222,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
 
@@ -1233,7 +1233,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
 
@@ -1292,7 +1292,7 @@ Partial Public Class frmMain
                 DruckKopf(arrProtokoll,
                           Uhrzeit,
                           Zeilen,
-                          NextLine,
+                          Seitennummer,
                           UNTERTRENNZEILE,
                           TRENNZEILE)
 
@@ -1306,7 +1306,7 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    9 + objGms.nMessungen,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
 
@@ -1319,7 +1319,7 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    0,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
                         DruckZeile(arrProtokoll,
@@ -1328,7 +1328,7 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    0,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
                         tStr = "Niveau: " & Format(objGms.niveau, "0.0000").PadLeft(ERG_UNBSCHWERE) & " mGal"
@@ -1339,7 +1339,7 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    0,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
 
@@ -1349,7 +1349,7 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    0,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
                         DruckZeile(arrProtokoll,
@@ -1358,7 +1358,7 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    0,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
                         DruckZeile(arrProtokoll,
@@ -1367,7 +1367,7 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    0,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
                         DruckZeile(arrProtokoll,
@@ -1376,7 +1376,7 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    0,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
 
@@ -1396,13 +1396,13 @@ Partial Public Class frmMain
                                 Else
                                     tStr = tStr & Format(objMes.wertAusg, "0.0000").PadLeft(ERG_UNBSCHWERE)
                                 End If
-                                ' dSchweredifferenz is reused here for the mean error before
+                                ' dZwischenwert is reused here for the mean error before
                                 ' adjustment: mf times the same factor used for the weight. A
                                 ' value of 100 or more is shown as "> 99" to keep the column nine
                                 ' characters wide.
-                                dSchweredifferenz = Convert.ToDouble(objMes.mf.Replace(".", ",")) * erg(2)
-                                If dSchweredifferenz < 100 Then
-                                    tStr = tStr & Format(dSchweredifferenz, "0.000").PadLeft(9)
+                                dZwischenwert = Convert.ToDouble(objMes.mf.Replace(".", ",")) * erg(2)
+                                If dZwischenwert < 100 Then
+                                    tStr = tStr & Format(dZwischenwert, "0.000").PadLeft(9)
                                 Else
                                     tStr = tStr & "     > 99"
                                 End If
@@ -1458,7 +1458,7 @@ Partial Public Class frmMain
                                            Zeilen,
                                            NBlatt,
                                            0,
-                                           NextLine,
+                                           Seitennummer,
                                            UNTERTRENNZEILE,
                                            TRENNZEILE)
                             End If
@@ -1470,7 +1470,7 @@ Partial Public Class frmMain
                                    Zeilen,
                                    NBlatt,
                                    0,
-                                   NextLine,
+                                   Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
 
@@ -1483,7 +1483,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            ERG_MESSUNGEN,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1492,7 +1492,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1501,7 +1501,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1510,7 +1510,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1519,7 +1519,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1528,7 +1528,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1537,7 +1537,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1546,7 +1546,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1555,7 +1555,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1564,7 +1564,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1573,7 +1573,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
 
@@ -1583,7 +1583,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
 
@@ -1595,7 +1595,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            5,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 ' erg(8) is "1" only when Maßstabskorrektur is checked.
@@ -1606,7 +1606,7 @@ Partial Public Class frmMain
                                Zeilen,
                                NBlatt,
                                0,
-                               NextLine,
+                               Seitennummer,
                                UNTERTRENNZEILE,
                                TRENNZEILE)
                 Else
@@ -1621,27 +1621,27 @@ Partial Public Class frmMain
                                Zeilen,
                                NBlatt,
                                0,
-                               NextLine,
+                               Seitennummer,
                                UNTERTRENNZEILE,
                                TRENNZEILE)
                 End If
                 DruckZeile(arrProtokoll,
                            Uhrzeit,
-                           "", Zeilen, NBlatt, 0, NextLine, UNTERTRENNZEILE, TRENNZEILE)
+                           "", Zeilen, NBlatt, 0, Seitennummer, UNTERTRENNZEILE, TRENNZEILE)
                 DruckZeile(arrProtokoll,
                            Uhrzeit,
                            TRENNZEILE,
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
 
                 DruckKopf(arrProtokoll,
                           Uhrzeit,
                           Zeilen,
-                          NextLine,
+                          Seitennummer,
                           UNTERTRENNZEILE,
                           TRENNZEILE)
                 tStr = "                                                                                                 Aufstell-  relative"
@@ -1652,7 +1652,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            3,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
 
@@ -1666,7 +1666,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
 
@@ -1677,7 +1677,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1686,7 +1686,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
 
@@ -1802,7 +1802,7 @@ Partial Public Class frmMain
                                Zeilen,
                                NBlatt,
                                1,
-                               NextLine,
+                               Seitennummer,
                                UNTERTRENNZEILE,
                                TRENNZEILE)
 
@@ -1815,7 +1815,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            1,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1824,7 +1824,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            16,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1833,7 +1833,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1842,7 +1842,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1851,7 +1851,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1860,7 +1860,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1869,7 +1869,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1878,7 +1878,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1887,7 +1887,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1896,7 +1896,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1905,7 +1905,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1914,7 +1914,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1923,7 +1923,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1932,7 +1932,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1941,7 +1941,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 DruckZeile(arrProtokoll,
@@ -1950,7 +1950,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
 
@@ -1960,7 +1960,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
 
@@ -1968,7 +1968,7 @@ Partial Public Class frmMain
                 DruckKopf(arrProtokoll,
                           Uhrzeit,
                           Zeilen,
-                          NextLine,
+                          Seitennummer,
                           UNTERTRENNZEILE,
                           TRENNZEILE)
 
@@ -1978,7 +1978,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            ERG_TXTFEHLER,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
 
@@ -1989,7 +1989,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
 
@@ -1999,7 +1999,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
 
@@ -2026,7 +2026,7 @@ Partial Public Class frmMain
                                Zeilen,
                                NBlatt,
                                0,
-                               NextLine,
+                               Seitennummer,
                                UNTERTRENNZEILE,
                                TRENNZEILE)
                 Next
@@ -2037,7 +2037,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 tStr = "Anzahl der Maßstabsunbekannten  :" & erg(8).PadLeft(5)
@@ -2047,7 +2047,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            1,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 tStr = "Anzahl der Niveauunbekannten    :" & erg(9).PadLeft(5)
@@ -2057,7 +2057,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            1,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 tStr = "Anzahl der Schwereunbekannten   :" & erg(ERG_UNBSCHWERE).PadLeft(5)
@@ -2067,7 +2067,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            1,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
 
@@ -2077,7 +2077,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            1,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 tStr = "Anzahl der Restriktionen        :" & erg(ERG_RESTRIKTIONEN).PadLeft(5)
@@ -2087,7 +2087,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            1,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 tStr = "Anzahl der Beobachtungen        :" & erg(ERG_MESSUNGEN).PadLeft(5)
@@ -2097,7 +2097,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            1,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
 
@@ -2108,7 +2108,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            1,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 ' The redundancy check, both PVV sums and s0 are multiplied by 1000 before
@@ -2120,7 +2120,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            1,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
 
@@ -2130,7 +2130,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            1,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 tStr = "Summe PVV aus Fehlergleichungen :" & Format(Val(erg(16) * 1000), "0,000").PadLeft(9).Replace(".", ",")
@@ -2140,7 +2140,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            1,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 tStr = "Summe PVV aus Normalgleichungen :" & Format(Val(erg(ERG_SUMMEPVVNORM) * 1000), "0,000").PadLeft(9).Replace(".", ",")
@@ -2150,7 +2150,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            1,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
 
@@ -2160,7 +2160,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            0,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
                 tStr = "Gewichtseinheitsfehler (s0)     :" & Format(Val(erg(ERG_M0) * 1000), "0,000").PadLeft(9).Replace(".", ",")
@@ -2170,7 +2170,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            1,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
 
@@ -2180,7 +2180,7 @@ Partial Public Class frmMain
                            Zeilen,
                            NBlatt,
                            1,
-                           NextLine,
+                           Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
 
@@ -2193,7 +2193,7 @@ Partial Public Class frmMain
                                Zeilen,
                                NBlatt,
                                1,
-                               NextLine,
+                               Seitennummer,
                                UNTERTRENNZEILE,
                                TRENNZEILE)
 
@@ -2204,7 +2204,7 @@ Partial Public Class frmMain
                                Zeilen,
                                NBlatt,
                                1,
-                               NextLine,
+                               Seitennummer,
                                UNTERTRENNZEILE,
                                TRENNZEILE)
                 End If
