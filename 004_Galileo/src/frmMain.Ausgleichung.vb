@@ -38,12 +38,12 @@ Partial Public Class frmMain
         ' Anzahl der zufuhrenden Punkte
         n = 0
         ' Only points that are adjusted get consecutive indices 1..n. These are all points when
-        ' erg(1) = 1, otherwise only those with ap = "0". Index 0 marks a fixed point.
+        ' erg(ERG_ARTAUSGL) = 1, otherwise only those with ap = "0". Index 0 marks a fixed point.
         For Each NP In GravPunkte.colGravPunkte
             NP.summepvv = 0.0
             NP.summered = 0.0
             ' The sums are cleared here because they are accumulated during the final pass.
-            If (erg(1) = 1 Or NP.ap = "0") Then
+            If (erg(ERG_ARTAUSGL) = 1 Or NP.ap = "0") Then
                 n = n + 1
                 NP.npIndex = n
             Else
@@ -51,10 +51,10 @@ Partial Public Class frmMain
             End If
         Next
         IP = 0
-        m1 = erg(9)
-        m2 = erg(8)
-        ' Drift unknowns are counted only when the drift option erg(5) is set.
-        If erg(5) > 0 Then
+        m1 = erg(ERG_UNBNIVEAU)
+        m2 = erg(ERG_UNBMASSSTAB)
+        ' Drift unknowns are counted only when the drift option erg(ERG_ARTDRIFT) is set.
+        If erg(ERG_ARTDRIFT) > 0 Then
             m3 = m3 + erg(ERG_UNBDRIFT) ' Anzahl der Driften und Maszstasbfaktoren
         Else
             m3 = 0
@@ -99,12 +99,12 @@ Partial Public Class frmMain
             mIndex = 0
             ' z is the running start offset of each instrument's drift coefficients. It starts at
             ' 1 and grows by mPol per instrument, and it stays 0 when drift is off.
-            If erg(5) = 0 Then : z = 0 : Else : z = 1 : End If
+            If erg(ERG_ARTDRIFT) = 0 Then : z = 0 : Else : z = 1 : End If
             For Each F In GravMessung.colFah
                 For Each NG In F.colGeräte
                     ' With no level unknowns (m1 = 0), mIndex stays 0 for every instrument.
                     If m1 > 0 Then mIndex = mIndex + 1
-                    If erg(5) = 0 Then : mPol = 0 : Else : mPol = NG.mPolynom : End If
+                    If erg(ERG_ARTDRIFT) = 0 Then : mPol = 0 : Else : mPol = NG.mPolynom : End If
                     For Each NM In NG.colMessungen
                         ' Measurements with status "0", or with no active reading, give no
                         ' observation equation.
@@ -123,7 +123,7 @@ Partial Public Class frmMain
                         dt = (NM.zeit - NG.anfZeit) / 24.0
                         wert = NM.wert
                         gewicht = NM.gewicht
-                        baarda = 0 : If (erg(3) = 1) Then baarda = 1 ' Option nach Baarda , driftbereinigt
+                        baarda = 0 : If (erg(ERG_ARTMASSSTAB) = 1) Then baarda = 1 ' Option nach Baarda , driftbereinigt
                         ' This runs only on the first pass, for a reading taken at the instrument
                         ' start (dt below 0.0001 days, which is 8.64 s). It seeds the instrument
                         ' level as point gravity minus reading.
@@ -156,7 +156,7 @@ Partial Public Class frmMain
             Next F
             ' When every point is an unknown, the network has no datum. Points with ap = "1" are
             ' passed to SWERES as the datum, and without any of them the system is rank deficient.
-            If erg(1) = 1 Then
+            If erg(ERG_ARTAUSGL) = 1 Then
                 nAp = 0
                 For Each NP In GravPunkte.colGravPunkte
                     If NP.ap = "1" Then
@@ -214,11 +214,11 @@ Partial Public Class frmMain
             ' Startwerte
             q = 0
             mIndex = 0
-            If erg(5) = 0 Then : z = 0 : Else : z = 1 : End If
+            If erg(ERG_ARTDRIFT) = 0 Then : z = 0 : Else : z = 1 : End If
             For Each F In GravMessung.colFah
                 For Each NG In F.colGeräte
                     If m1 > 0 Then mIndex = mIndex + 1
-                    If erg(5) = 0 Then : mPol = 0 : Else : mPol = NG.mPolynom : End If ' bei variantin ist der polynomialgrad eine unbekannte
+                    If erg(ERG_ARTDRIFT) = 0 Then : mPol = 0 : Else : mPol = NG.mPolynom : End If ' bei variantin ist der polynomialgrad eine unbekannte
                     iMess = -1
                     For Each NM In NG.colMessungen
                         iMess = iMess + 1
@@ -231,7 +231,7 @@ Partial Public Class frmMain
                                 End If
                             Next NP
                             dt = (NM.zeit - NG.anfZeit) / 24.0
-                            baarda = 0 : If (erg(3) = 1) Then : baarda = 1 : Else : baarda = 0 : End If ' Option nach Baarda (driftberinigt) berechnung
+                            baarda = 0 : If (erg(ERG_ARTMASSSTAB) = 1) Then : baarda = 1 : Else : baarda = 0 : End If ' Option nach Baarda (driftberinigt) berechnung
                             SWEEDU(pIndex, mIndex, baarda, z, mPol, schwereP, dt, y(1), B(1), einfluss, [Error])
                             If [Error] <> 0 Then Ausgleichung = 3800 + [Error] : Exit Function ' EndFunktion disaster  berechnung fehlgeschlagen
                             ' q is the largest absolute einfluss of this pass. iter keeps the worst
@@ -240,10 +240,10 @@ Partial Public Class frmMain
                             If Math.Abs(einfluss) > q Then ' Integritätsuntersuchung
                                 q = Math.Abs(einfluss)
                                 erg(ERG_NITERATION) = nn       ' Kontrolle der maximalen verbesserung bei der Integritätsuntersuchung
-                                iter(nn, 1) = Format(einfluss, "0.0000")
-                                iter(nn, 2) = F.bezeichnung
-                                iter(nn, 3) = iMess  'Kontrolle der maximalen verbesserung
-                                iter(nn, 4) = NM.indexP
+                                iter(nn, ITER_MAXWERT) = Format(einfluss, "0.0000")
+                                iter(nn, ITER_BEIFAH) = F.bezeichnung
+                                iter(nn, ITER_BEIGMS) = iMess  'Kontrolle der maximalen verbesserung
+                                iter(nn, ITER_BEIMES) = NM.indexP
                             End If
                         End If ' zu eliminierende Punkte auslassen
                     Next NM
@@ -262,11 +262,11 @@ Partial Public Class frmMain
             '* Ausgleichung der Beobachtungen
             '* Vorbereitung der Ausgleichung
             mIndex = 0
-            If erg(5) = 0 Then : z = 0 : Else : z = 1 : End If
+            If erg(ERG_ARTDRIFT) = 0 Then : z = 0 : Else : z = 1 : End If
             For Each F In GravMessung.colFah
                 For Each NG In F.colGeräte
                     If m1 > 0 Then mIndex = mIndex + 1
-                    If erg(5) = 0 Then : mPol = 0 : Else : mPol = NG.mPolynom : End If
+                    If erg(ERG_ARTDRIFT) = 0 Then : mPol = 0 : Else : mPol = NG.mPolynom : End If
                     For Each NM In NG.colMessungen
                         If NM.status = "1" And PruefenObMindestensEineAblesungEinerMessungAktivIst(NM) Then
                             pIndex = 0
@@ -279,7 +279,7 @@ Partial Public Class frmMain
                             dt = (NM.zeit - NG.anfZeit) / 24.0
                             wert = NM.wert
                             gewicht = NM.gewicht
-                            If (erg(3) = 1) Then : baarda = 1 : Else : baarda = 0 : End If             ' Option nach Baarda
+                            If (erg(ERG_ARTMASSSTAB) = 1) Then : baarda = 1 : Else : baarda = 0 : End If             ' Option nach Baarda
                             SWEANA(pIndex, mIndex, baarda, z, mPol, schwereP, dt, wert, gewicht, NameP(1), y(1), Qinv(1), drift, verb, redundanz, normVerb, grobFehler, einfluss, [Error])
                             ' ak(t1,t2)  ' dt(t1,t2) Problem der cross-correlation
                             ' Ausgleichsschritt
@@ -324,7 +324,7 @@ Partial Public Class frmMain
                 End If
             Next NP
             ' The calibration factor is the first unknown after the levels.
-            If (erg(3) = 1) Then erg(6) = y(n + m1 + 1) : erg(7) = mfB(n + m1 + 1)            ' Kalibrierfaktor der Geräte
+            If (erg(ERG_ARTMASSSTAB) = 1) Then erg(ERG_MASSSTAB) = y(n + m1 + 1) : erg(ERG_MFMASSSTAB) = mfB(n + m1 + 1)            ' Kalibrierfaktor der Geräte
             ' Übertragen der mü Werte für alle Geräte
             irk = 0 : zPol = 0
             ' Levels are read in the same trip and instrument order used to build mIndex.
@@ -346,16 +346,16 @@ Partial Public Class frmMain
             ' Ermittlung der zahl der verwendeten Messungen u.ä.
             erg(ERG_MESSUNGEN) = 0
             erg(ERG_REDKONT) = 0
-            erg(16) = 0
+            erg(ERG_SUMMEPVVFEHL) = 0
             For Each F In GravMessung.colFah
                 For Each NG In F.colGeräte
                     For Each NM In NG.colMessungen
                         If NM.status = "1" And PruefenObMindestensEineAblesungEinerMessungAktivIst(NM) Then
                             erg(ERG_MESSUNGEN) = erg(ERG_MESSUNGEN) + 1                              'n**Messungen
                             erg(ERG_REDKONT) = erg(ERG_REDKONT) + NM.redundanz                   ' redundanzkontrolle dU=Span(AP)
-                            ' erg(16) is the weighted sum of squared residuals over the active
+                            ' erg(ERG_SUMMEPVVFEHL) is the weighted sum of squared residuals over the active
                             ' measurements.
-                            erg(16) = erg(16) + (NM.verb * NM.verb * NM.gewicht)
+                            erg(ERG_SUMMEPVVFEHL) = erg(ERG_SUMMEPVVFEHL) + (NM.verb * NM.verb * NM.gewicht)
                         End If
                     Next NM
                 Next NG
@@ -364,7 +364,7 @@ Partial Public Class frmMain
             erg(ERG_RESTRIKTIONEN) = irank
             ' Example: 40 measurements, 10 points, 4 levels, 1 scale factor and rank 1 give 40 -
             ' 10 - 4 - 1 + 1 = 26.
-            erg(ERG_REDUNDANZ) = erg(ERG_MESSUNGEN) - erg(ERG_UNBSCHWERE) - erg(9) - erg(8) + erg(ERG_RESTRIKTIONEN)  ' redundanzkontrolle
+            erg(ERG_REDUNDANZ) = erg(ERG_MESSUNGEN) - erg(ERG_UNBSCHWERE) - erg(ERG_UNBNIVEAU) - erg(ERG_UNBMASSSTAB) + erg(ERG_RESTRIKTIONEN)  ' redundanzkontrolle
             erg(ERG_SUMMEPVVNORM) = dpvv ' Varianzfaktor vor der Ausgleichung
             erg(ERG_M0) = M0             ' Varianzfaktor der Iteration nach Ausgleichung
             Ausgleichung = 0

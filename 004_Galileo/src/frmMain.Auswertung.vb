@@ -923,29 +923,29 @@ Partial Public Class frmMain
             ' Vorbesetzungen
             staLabel1.Text = "1. Ausgleichung (Driftberechnung)..."
             ' erg holds strings. Counters and switches stored here are used as numbers through
-            ' implicit conversion: erg(9) + 1 turns "0" into 1 and stores it back as "1". In this
-            ' method erg(5) is only tested for being greater than 0. Unchecking drift sets it to
+            ' implicit conversion: erg(ERG_UNBNIVEAU) + 1 turns "0" into 1 and stores it back as "1". In this
+            ' method erg(ERG_ARTDRIFT) is only tested for being greater than 0. Unchecking drift sets it to
             ' 0.
             erg(ERG_TXTFEHLER) = "OK"            ' Fehlertext normal:ok
-            erg(3) = CStr(0)
-            erg(8) = CStr(0)
-            erg(5) = CStr(2)
+            erg(ERG_ARTMASSSTAB) = CStr(0)
+            erg(ERG_UNBMASSSTAB) = CStr(0)
+            erg(ERG_ARTDRIFT) = CStr(2)
             ' ERG_UNBDRIFT is an index into erg and, further down, also a PadLeft width and a
             ' Substring length. Changing the constant shifts report columns and the length of the
             ' Nachweis timestamp.
             erg(ERG_UNBDRIFT) = CStr(0)          ' Anzahl der Drift-Parameter
-            erg(9) = CStr(0)
+            erg(ERG_UNBNIVEAU) = CStr(0)
 
             For Each objFah In GravMessung.colFah
                 For Each objGms In objFah.colGeräte
                     For Each objMes In objGms.colMessungen
-                        ' erg(2) is the common factor for every weight. It is read again for the
+                        ' erg(ERG_MFFAKTOR) is the common factor for every weight. It is read again for the
                         ' mF column of the result table.
-                        erg(2) = txtmfvdA.Text
+                        erg(ERG_MFFAKTOR) = txtmfvdA.Text
                         ' A mean error of zero or less is replaced by 1 before the weight is
                         ' formed, so the division below never divides by zero.
                         If objMes.mf <= 0 Then objMes.mf = 1
-                        objMes.gewicht = Convert.ToDouble(objMes.mf.Replace(".", ",")) * erg(2)
+                        objMes.gewicht = Convert.ToDouble(objMes.mf.Replace(".", ",")) * erg(ERG_MFFAKTOR)
                         objMes.gewicht = 1 / (objMes.gewicht * objMes.gewicht)
                         ' drift and verb start from zero for every evaluation, so values left from
                         ' an earlier run do not show in the first adjustment's table.
@@ -955,19 +955,19 @@ Partial Public Class frmMain
                 Next
             Next
 
-            ' erg(1) set here is overwritten before the first and again before the second
+            ' erg(ERG_ARTAUSGL) set here is overwritten before the first and again before the second
             ' Ausgleichung call. These assignments therefore do not decide the adjustment type of
             ' either call.
             If optAusgleichungFest.Checked = True Then
-                erg(1) = CStr(1)               ' Zwangsausgleichung
+                erg(ERG_ARTAUSGL) = CStr(1)               ' Zwangsausgleichung
             End If
             If optAusgleichungFrei.Checked = True Then
 
-                erg(1) = CStr(0)               ' Freie Ausgleichung
+                erg(ERG_ARTAUSGL) = CStr(0)               ' Freie Ausgleichung
             End If
 
             If chkKorrDrift.Checked = False Then
-                erg(5) = CStr(0)          ' Driftkorrektur aus = kein Unbekannter
+                erg(ERG_ARTDRIFT) = CStr(0)          ' Driftkorrektur aus = kein Unbekannter
             End If
 
 
@@ -1014,10 +1014,10 @@ Partial Public Class frmMain
                         If objGms.mPolynom < 1 Then objGms.mPolynom = 1
                         ' One level (Niveau) unknown per device with at least two active
                         ' measurements. It is printed later as Anzahl der Niveauunbekannten.
-                        erg(9) = erg(9) + 1
+                        erg(ERG_UNBNIVEAU) = erg(ERG_UNBNIVEAU) + 1
                         ' A kept device adds its degree to the drift unknown count only while
                         ' drift correction is on. Example: two devices of degree 2 and 3 give 5.
-                        If erg(5) > 0 Then
+                        If erg(ERG_ARTDRIFT) > 0 Then
                             erg(ERG_UNBDRIFT) = erg(ERG_UNBDRIFT) + objGms.mPolynom
                         End If
                     End If
@@ -1064,7 +1064,7 @@ Partial Public Class frmMain
                 Next
                 ' The first (drift) adjustment always runs as a free adjustment with the single
                 ' fixed point chosen above, whatever adjustment type the user selected.
-                erg(1) = CStr(0)                  ' Freie Ausgleichung
+                erg(ERG_ARTAUSGL) = CStr(0)                  ' Freie Ausgleichung
                 Ausgleichung() ' 1. Ausgleichung
                 ' Tabelle: Verbesserung der Beobachtungen--------------------------------------------------------
 
@@ -1263,23 +1263,23 @@ Partial Public Class frmMain
             staLabel1.Text = "Polynomdatei (Punkte) wird erstellt..."
             ' This runs even without chkAusgleichung, on the points' real ap values.
             PolynomdateiErstellenPunkte(GravPunkte)
-            ' For the second adjustment, erg(1) is 0 when Zwangsausgleichung is selected and 1
+            ' For the second adjustment, erg(ERG_ARTAUSGL) is 0 when Zwangsausgleichung is selected and 1
             ' otherwise.
             If optAusgleichungFest.Checked = True Then
-                erg(1) = CStr(0)
+                erg(ERG_ARTAUSGL) = CStr(0)
             Else
                 'Freier Ausgleich
-                erg(1) = CStr(1)
+                erg(ERG_ARTAUSGL) = CStr(1)
             End If
             ' No drift unknowns in the second adjustment. Drift is estimated only in the first
             ' one, and its result is already contained in wert.
-            erg(5) = CStr(0)          ' keine Driftkorrektur
-            erg(3) = CStr(0)
-            erg(8) = CStr(0)
-            ' The scale unknown is switched on in erg(3) and erg(8) only with Maßstabskorrektur.
+            erg(ERG_ARTDRIFT) = CStr(0)          ' keine Driftkorrektur
+            erg(ERG_ARTMASSSTAB) = CStr(0)
+            erg(ERG_UNBMASSSTAB) = CStr(0)
+            ' The scale unknown is switched on in erg(ERG_ARTMASSSTAB) and erg(ERG_UNBMASSSTAB) only with Maßstabskorrektur.
             If chkKorrMassstab.Checked = True Then
-                erg(3) = CStr(1)
-                erg(8) = CStr(1)
+                erg(ERG_ARTMASSSTAB) = CStr(1)
+                erg(ERG_UNBMASSSTAB) = CStr(1)
             End If
             ' The second adjustment and all result tables depend on chkAusgleichung as well.
             If chkAusgleichung.Checked Then
@@ -1400,7 +1400,7 @@ Partial Public Class frmMain
                                 ' adjustment: mf times the same factor used for the weight. A
                                 ' value of 100 or more is shown as "> 99" to keep the column nine
                                 ' characters wide.
-                                dZwischenwert = Convert.ToDouble(objMes.mf.Replace(".", ",")) * erg(2)
+                                dZwischenwert = Convert.ToDouble(objMes.mf.Replace(".", ",")) * erg(ERG_MFFAKTOR)
                                 If dZwischenwert < 100 Then
                                     tStr = tStr & Format(dZwischenwert, "0.000").PadLeft(9)
                                 Else
@@ -1598,8 +1598,8 @@ Partial Public Class frmMain
                            Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
-                ' erg(8) is "1" only when Maßstabskorrektur is checked.
-                If erg(8) = 0 Then
+                ' erg(ERG_UNBMASSSTAB) is "1" only when Maßstabskorrektur is checked.
+                If erg(ERG_UNBMASSSTAB) = 0 Then
                     DruckZeile(arrProtokoll,
                                Uhrzeit,
                                "Keine Maßstabsunbekannte",
@@ -1611,10 +1611,10 @@ Partial Public Class frmMain
                                TRENNZEILE)
                 Else
                     tStr = "Maßstab ist Arbeitsgebietsbezogen = "
-                    ' erg(6) holds the deviation of the scale, and 1 is added for printing:
-                    ' 0.000012 prints as 1.000012. erg(7) prints as sM.
-                    tStr = tStr & Format(1 + erg(6), "0.000000").PadLeft(ERG_UNBSCHWERE)
-                    tStr = tStr & ", sM= " & Format(0 + erg(7), "0.000000")
+                    ' erg(ERG_MASSSTAB) holds the deviation of the scale, and 1 is added for printing:
+                    ' 0.000012 prints as 1.000012. erg(ERG_MFMASSSTAB) prints as sM.
+                    tStr = tStr & Format(1 + erg(ERG_MASSSTAB), "0.000000").PadLeft(ERG_UNBSCHWERE)
+                    tStr = tStr & ", sM= " & Format(0 + erg(ERG_MFMASSSTAB), "0.000000")
                     DruckZeile(arrProtokoll,
                                Uhrzeit,
                                tStr,
@@ -2012,14 +2012,14 @@ Partial Public Class frmMain
                         tStr = "             "
                     End If
                     tStr = tStr & "Iteration " & iFehler.ToString.PadLeft(2) & "       : "
-                    If CDbl(iter(iFehler, 1)) < 1000 Then
-                        tStr = tStr & iter(iFehler, 1).PadLeft(9)
+                    If CDbl(iter(iFehler, ITER_MAXWERT)) < 1000 Then
+                        tStr = tStr & iter(iFehler, ITER_MAXWERT).PadLeft(9)
                     Else
                         tStr = tStr & "*********"
                     End If
-                    tStr = tStr & " mGal bei Messfahrt: " & iter(iFehler, 2)
-                    tStr = tStr & ", Messung Nr.: " & iter(iFehler, 3)
-                    tStr = tStr & ", PKZ: " & iter(iFehler, 4)
+                    tStr = tStr & " mGal bei Messfahrt: " & iter(iFehler, ITER_BEIFAH)
+                    tStr = tStr & ", Messung Nr.: " & iter(iFehler, ITER_BEIGMS)
+                    tStr = tStr & ", PKZ: " & iter(iFehler, ITER_BEIMES)
                     DruckZeile(arrProtokoll,
                                Uhrzeit,
                                tStr,
@@ -2040,7 +2040,7 @@ Partial Public Class frmMain
                            Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
-                tStr = "Anzahl der Maßstabsunbekannten  :" & erg(8).PadLeft(5)
+                tStr = "Anzahl der Maßstabsunbekannten  :" & erg(ERG_UNBMASSSTAB).PadLeft(5)
                 DruckZeile(arrProtokoll,
                            Uhrzeit,
                            tStr,
@@ -2050,7 +2050,7 @@ Partial Public Class frmMain
                            Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
-                tStr = "Anzahl der Niveauunbekannten    :" & erg(9).PadLeft(5)
+                tStr = "Anzahl der Niveauunbekannten    :" & erg(ERG_UNBNIVEAU).PadLeft(5)
                 DruckZeile(arrProtokoll,
                            Uhrzeit,
                            tStr,
@@ -2133,7 +2133,7 @@ Partial Public Class frmMain
                            Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
-                tStr = "Summe PVV aus Fehlergleichungen :" & Format(Val(erg(16) * 1000), "0,000").PadLeft(9).Replace(".", ",")
+                tStr = "Summe PVV aus Fehlergleichungen :" & Format(Val(erg(ERG_SUMMEPVVFEHL) * 1000), "0,000").PadLeft(9).Replace(".", ",")
                 DruckZeile(arrProtokoll,
                            Uhrzeit,
                            tStr,

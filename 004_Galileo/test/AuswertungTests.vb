@@ -84,7 +84,7 @@ Public Class AuswertungTests
             Record.Exception(Sub() Auswerten(u))
             Dim ausgleichung = GetType(Global.Galileo.frmMain).GetMethod("Ausgleichung", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             Assert.Equal(3701, CInt(ausgleichung.Invoke(u.Haupt, Nothing)))
-            Assert.DoesNotContain("Maßstansberechnung", u.Haupt.erg(20))
+            Assert.DoesNotContain("Maßstansberechnung", u.Haupt.erg(Global.Galileo.frmMain.ERG_TXTFEHLER))
         End Using
     End Sub
 
