@@ -165,10 +165,9 @@ Partial Public Class frmMain
     Private Sub AppendProtokollMessdaten(ByRef datei As ArrayList, ByRef nSeite As Integer, ByRef nZeile As Integer, ByRef mZeile As Integer)
 
         Dim ausdatum As String
-        Dim aktuelleZeit As Date = Date.Now
         ' Every section takes its own timestamp, so the sections of one report can show times a
         ' second or more apart.
-        ausdatum = Format(aktuelleZeit, "dd.MM.yyyy HH:mm:ss")
+        ausdatum = Format(Date.Now, "dd.MM.yyyy HH:mm:ss")
 
         ' Messfahrten ------------------
         Dim nMessung As Integer = 0, nAblesung As Integer = 0
@@ -221,8 +220,7 @@ Partial Public Class frmMain
     Private Sub AppendProtokollPunktdaten(ByRef datei As ArrayList, ByRef nSeite As Integer, ByRef nZeile As Integer, ByRef mZeile As Integer)
 
         Dim ausdatum As String
-        Dim aktuelleZeit As Date = Date.Now
-        ausdatum = Format(aktuelleZeit, "dd.MM.yyyy HH:mm:ss")
+        ausdatum = Format(Date.Now, "dd.MM.yyyy HH:mm:ss")
 
         ' Punktdaten ------------------
 
@@ -307,8 +305,7 @@ Partial Public Class frmMain
 
     Private Sub AppendProtokollGravimeterdaten(ByRef datei As ArrayList, ByRef nSeite As Integer, ByRef nZeile As Integer, ByRef mZeile As Integer)
         Dim ausdatum As String
-        Dim aktuelleZeit As Date = Date.Now
-        ausdatum = Format(aktuelleZeit, "dd.MM.yyyy HH:mm:ss")
+        ausdatum = Format(Date.Now, "dd.MM.yyyy HH:mm:ss")
 
         ' This instance is replaced on the first pass. With an empty collection, no instrument
         ' block is written and only the closing rule line follows.

@@ -491,11 +491,9 @@ Partial Public Class frmMain
     Private Sub cmdDateienEinlesen_Click(sender As Object, e As EventArgs) Handles cmdDateienEinlesen.Click
 
         Dim strFehler As String = ""
-        Dim datafiles As ArrayList
         strFehler = DateienEinlesen()
 
 
-        datafiles = New ArrayList
         ' The message appears only when loading filled colFehler. The button is then switched back
         ' to its load state.
         If colFehler.Count > 0 Then

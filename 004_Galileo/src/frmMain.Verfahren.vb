@@ -108,7 +108,6 @@ Partial Public Class frmMain
 							' later in the file wins. VerfahrenSave writes Fest before Frei, so in
 							' saved files the Frei line decides.
 							If strZeile.Length > 29 Then
-								strZeile.Substring(0, 29)
 								If strZeile.Substring(0, 29) = "Auswertung Ausgleichung Fest=" Then
 									strWert = strZeile.Substring(29, strZeile.Length - 29)
 									If strWert = "1" Or strWert = "True" Then
