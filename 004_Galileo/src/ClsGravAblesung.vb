@@ -205,7 +205,7 @@ Public Class ClsGravAblesung
         Dim straryHT() As String
         ' Zaehlwerk is a String, so + with the Double quotient is numeric addition, not
         ' concatenation: "2500" and "123" give 2500.123. The setters store only numeric text or 0.
-        Dim zaehltwerkPlusScheibe As Double = Me.Zaehlwerk + (Me.Zaehlscheibe / 1000)
+        Dim zaehlwerkPlusScheibe As Double = Me.Zaehlwerk + (Me.Zaehlscheibe / 1000)
         Dim gezeitenZeit As String = "00:00:00"
 
         ' This path takes the scale factor from objHt.mg and the reference height from objHt.dh.
@@ -216,7 +216,7 @@ Public Class ClsGravAblesung
             For i = 0 To objHt.ht.Count - 1
                 straryHT = objHt.ht(i).split(chSplitter, StringSplitOptions.RemoveEmptyEntries)
 
-                If zaehltwerkPlusScheibe < CDbl(straryHT(COL_NR)) Then
+                If zaehlwerkPlusScheibe < CDbl(straryHT(COL_NR)) Then
                     Exit For
                 End If
                 Dim dmin_Vorher As Double = Val(straryHT(COL_NR))
@@ -225,10 +225,10 @@ Public Class ClsGravAblesung
             Next
 
             straryHT = objHt.ht(0).split(chSplitter, StringSplitOptions.RemoveEmptyEntries)
-            Dim dmin_Erster_HT_Zeile As Double = zaehltwerkPlusScheibe - CDbl(straryHT(COL_NR))
+            Dim dmin_Erster_HT_Zeile As Double = zaehlwerkPlusScheibe - CDbl(straryHT(COL_NR))
 
             straryHT = objHt.ht(objHt.ht.Count - 1).split(chSplitter, StringSplitOptions.RemoveEmptyEntries)
-            Dim dmin_Letzter_HT_Zeile As Double = zaehltwerkPlusScheibe - CDbl(straryHT(COL_NR))
+            Dim dmin_Letzter_HT_Zeile As Double = zaehlwerkPlusScheibe - CDbl(straryHT(COL_NR))
 
             straryHT = Me.UhrzeitHMS.Split(CChar(":"))
 
@@ -245,11 +245,11 @@ Public Class ClsGravAblesung
             End If
             ' Only the raw reading is scaled. korrGez, korrDruck and korrHoehe are added
             ' afterwards unscaled, and korrFeedb keeps the scaled reading without them.
-            iFehler = Me.KorrekturMassstabsfaktor(colFehler, zaehltwerkPlusScheibe, Val(Me.Zaehlwerk), Val(Me.Zaehlscheibe), Val(objHt.mg))
+            iFehler = Me.KorrekturMassstabsfaktor(colFehler, zaehlwerkPlusScheibe, Val(Me.Zaehlwerk), Val(Me.Zaehlscheibe), Val(objHt.mg))
 
             If iFehler = 0 Then
-                Me.korrFeedb = zaehltwerkPlusScheibe
-                zaehltwerkPlusScheibe = zaehltwerkPlusScheibe ' neuer Startwert für die nächsten Korrekturen
+                Me.korrFeedb = zaehlwerkPlusScheibe
+                zaehlwerkPlusScheibe = zaehlwerkPlusScheibe ' neuer Startwert für die nächsten Korrekturen
             Else
                 Return iFehler
             End If
@@ -260,7 +260,7 @@ Public Class ClsGravAblesung
                                             gezeitenZeit,
                                             gFaktor)
                 If iFehler = 0 Then
-                    zaehltwerkPlusScheibe = zaehltwerkPlusScheibe + Me.korrGez
+                    zaehlwerkPlusScheibe = zaehlwerkPlusScheibe + Me.korrGez
                     ' Integration des Gezeiteneinflusses mit Gerät
                 Else
                     Return iFehler
@@ -272,7 +272,7 @@ Public Class ClsGravAblesung
                 ' uses the measurement height objMes.hoehe.
                 iFehler = KorrekturDruck(colFehler, Me.korrDruck, Val(objPkt.hoehe), Val(objMes.luftdruck), luftdruckfaktor)
                 If iFehler = 0 Then
-                    zaehltwerkPlusScheibe = zaehltwerkPlusScheibe + Me.korrDruck
+                    zaehlwerkPlusScheibe = zaehlwerkPlusScheibe + Me.korrDruck
                 Else
                     Return iFehler
                 End If
@@ -281,13 +281,13 @@ Public Class ClsGravAblesung
             If chkHoehe Then
                 iFehler = KorrekturHoehe(colFehler, Me.korrHoehe, Val(objMes.hoehe), Val(objHt.dh), gradiente)
                 If iFehler = 0 Then
-                    zaehltwerkPlusScheibe = zaehltwerkPlusScheibe + Me.korrHoehe
+                    zaehlwerkPlusScheibe = zaehlwerkPlusScheibe + Me.korrHoehe
                 Else
                     Return iFehler
                 End If
             End If
-            Me.korrWert = zaehltwerkPlusScheibe
-            korr = zaehltwerkPlusScheibe
+            Me.korrWert = zaehlwerkPlusScheibe
+            korr = zaehlwerkPlusScheibe
         End If
 
         If FrmOptionen.optOhneGeraetedatei.Checked Then
@@ -303,11 +303,11 @@ Public Class ClsGravAblesung
                 gezeitenZeit = Format(ih, "00") & ":" & straryHT(1) & ":" & "00"
             End If
 
-            iFehler = Me.KorrekturMassstabsfaktor(colFehler, zaehltwerkPlusScheibe, Val(Me.Zaehlwerk), Val(Me.Zaehlscheibe), Val(objGms.gravimetermassstab))
+            iFehler = Me.KorrekturMassstabsfaktor(colFehler, zaehlwerkPlusScheibe, Val(Me.Zaehlwerk), Val(Me.Zaehlscheibe), Val(objGms.gravimetermassstab))
 
             If iFehler = 0 Then
-                Me.korrFeedb = zaehltwerkPlusScheibe
-                zaehltwerkPlusScheibe = zaehltwerkPlusScheibe ' neuer Startwert für die nächsten Korrekturen
+                Me.korrFeedb = zaehlwerkPlusScheibe
+                zaehlwerkPlusScheibe = zaehlwerkPlusScheibe ' neuer Startwert für die nächsten Korrekturen
             Else
                 Return iFehler
             End If
@@ -319,7 +319,7 @@ Public Class ClsGravAblesung
                                             gFaktor)
 
                 If iFehler = 0 Then
-                    zaehltwerkPlusScheibe = zaehltwerkPlusScheibe + Me.korrGez  ' Integration des Gezeiteneinflusses ohne Gerät
+                    zaehlwerkPlusScheibe = zaehlwerkPlusScheibe + Me.korrGez  ' Integration des Gezeiteneinflusses ohne Gerät
                 Else
                     Return iFehler
                 End If
@@ -328,7 +328,7 @@ Public Class ClsGravAblesung
             If chkDruck Then
                 iFehler = KorrekturDruck(colFehler, Me.korrDruck, Val(objPkt.hoehe), Val(objMes.luftdruck), luftdruckfaktor)
                 If iFehler = 0 Then
-                    zaehltwerkPlusScheibe = zaehltwerkPlusScheibe + Me.korrDruck
+                    zaehlwerkPlusScheibe = zaehlwerkPlusScheibe + Me.korrDruck
                 Else
                     Return iFehler
                 End If
@@ -337,13 +337,13 @@ Public Class ClsGravAblesung
             If chkHoehe Then
                 iFehler = KorrekturHoehe(colFehler, Me.korrHoehe, Val(objMes.hoehe), Val(objGms.hoehenbezug), gradiente)
                 If iFehler = 0 Then
-                    zaehltwerkPlusScheibe = zaehltwerkPlusScheibe + Me.korrHoehe
+                    zaehlwerkPlusScheibe = zaehlwerkPlusScheibe + Me.korrHoehe
                 Else
                     Return iFehler
                 End If
             End If
-            Me.korrWert = zaehltwerkPlusScheibe
-            korr = zaehltwerkPlusScheibe
+            Me.korrWert = zaehlwerkPlusScheibe
+            korr = zaehlwerkPlusScheibe
 
         End If
 
@@ -567,10 +567,10 @@ Korr_Feedb_Ende:
                 ' "D:\ET": both the file name and its folder are dropped, and the trailing
                 ' backslash is cut below.
                 pfadEXE = System.IO.Path.GetDirectoryName(pfadEXE)
-                Dim straePfadEXE() As String = pfadEXE.Split("\"c, "/"c)
+                Dim straryPfadEXE() As String = pfadEXE.Split("\"c, "/"c)
                 Dim strPfadEXE As String = ""
-                For i As Integer = 0 To straePfadEXE.Count - 2
-                    strPfadEXE = strPfadEXE & straePfadEXE(i) & "\"
+                For i As Integer = 0 To straryPfadEXE.Count - 2
+                    strPfadEXE = strPfadEXE & straryPfadEXE(i) & "\"
                 Next
                 pfadEXE = strPfadEXE.Substring(0, strPfadEXE.Length - 1)
             End If
@@ -664,12 +664,12 @@ Korr_Feedb_Ende:
         ' Encoding.Default is the ANSI code page. Numbers get leading blanks, and any decimal
         ' comma of the current culture is replaced by a point: 50.12345 becomes "  50.1235".
         Using neueIndat As New System.IO.StreamWriter(pfadIndatNeu, False, System.Text.Encoding.Default)
-            Dim x As String = Replace(Format(geoB, "  0.0000"), ",", ".")
-            neueIndat.WriteLine("Ellipsoidal latitude  in degree:         " & x)
-            x = Replace(Format(geoL, "  0.0000"), ",", ".")
-            neueIndat.WriteLine("Ellipsoidal longitude in degree:          " & x)
-            x = Replace(Format(hoehe, "   0.000"), ",", ".")
-            neueIndat.WriteLine("Ellipsoidal height in meter:            " & x)
+            Dim strWert As String = Replace(Format(geoB, "  0.0000"), ",", ".")
+            neueIndat.WriteLine("Ellipsoidal latitude  in degree:         " & strWert)
+            strWert = Replace(Format(geoL, "  0.0000"), ",", ".")
+            neueIndat.WriteLine("Ellipsoidal longitude in degree:          " & strWert)
+            strWert = Replace(Format(hoehe, "   0.000"), ",", ".")
+            neueIndat.WriteLine("Ellipsoidal height in meter:            " & strWert)
             neueIndat.WriteLine("Gravity in m/s**2:                           0.000")
             neueIndat.WriteLine("Azimuth in degree clockwise from north:      0.000")
             neueIndat.WriteLine("Earth tide component (-1...9):                   0")
@@ -728,8 +728,8 @@ Korr_Feedb_Ende:
         ' Only a Win32Exception is caught. WaitForExit has no timeout, so the calling thread
         ' blocks until ETGTAB ends.
         Try
-            Dim fenstername As String = pfad & "\etgtab.exe"
-            objProzess.StartInfo.FileName = fenstername
+            Dim exeDatei As String = pfad & "\etgtab.exe"
+            objProzess.StartInfo.FileName = exeDatei
             objProzess.StartInfo.UseShellExecute = False
             'Startverzeichnis + (wird bei ETGTAB benötigt)
             objProzess.StartInfo.WorkingDirectory = pfad
@@ -763,9 +763,9 @@ Korr_Feedb_Ende:
         Dim strZeile As String
         Dim lngZaehlerZeilen As Integer = 0
         ' uhrzeit must be HH:MM:SS; CInt throws on other text.
-        Dim ing_start_hour As Integer = CInt(uhrzeit.Substring(0, 2))
-        Dim ing_start_minuten As Integer = CInt(uhrzeit.Substring(3, 2))
-        Dim ing_start_seconds As Integer = CInt(uhrzeit.Substring(6, 2))
+        Dim int_start_hour As Integer = CInt(uhrzeit.Substring(0, 2))
+        Dim int_start_minuten As Integer = CInt(uhrzeit.Substring(3, 2))
+        Dim int_start_seconds As Integer = CInt(uhrzeit.Substring(6, 2))
 
         Dim pot_vorher As String = ""
         Dim pot_nachher As String = ""
@@ -786,9 +786,9 @@ Korr_Feedb_Ende:
                 ' pot_vorher keeps the row before it.
                 If lngZaehlerZeilen > 42 Then
                     If strZeile.Length > 24 Then
-                        If CDbl(strZeile.Substring(9, 2)) > ing_start_hour Or
-                            (CDbl(strZeile.Substring(9, 2)) >= ing_start_hour And
-                             CDbl(strZeile.Substring(11, 2)) >= ing_start_minuten) Then
+                        If CDbl(strZeile.Substring(9, 2)) > int_start_hour Or
+                            (CDbl(strZeile.Substring(9, 2)) >= int_start_hour And
+                             CDbl(strZeile.Substring(11, 2)) >= int_start_minuten) Then
                             pot_nachher = strZeile
                             Exit Do
                         End If
@@ -809,11 +809,11 @@ Korr_Feedb_Ende:
             Dim dx As Double = Val(pot_nachher.Substring(9, 2) + Val(pot_nachher.Substring(11, 2) / 60) -
                                    Val(pot_vorher.Substring(9, 2) + Val(pot_vorher.Substring(11, 2) / 60)))
             'schrittzeit 10 min ->
-            Dim bood As Double = ing_start_hour + ing_start_minuten / 60 + ing_start_seconds / 60 / 60 - Val(pot_vorher.Substring(9, 2) + Val(pot_vorher.Substring(11, 2)) / 60)
+            Dim zeitNachVorher As Double = int_start_hour + int_start_minuten / 60 + int_start_seconds / 60 / 60 - Val(pot_vorher.Substring(9, 2) + Val(pot_vorher.Substring(11, 2)) / 60)
             ' Linear interpolation in hours. Example: 14:35:00 between 14:30 (500.0) and 14:40
-            ' (520.0) gives dx = 1/6, bood = 1/12 and korr = 510. Negated, times gFaktor 1.16 and
+            ' (520.0) gives dx = 1/6, zeitNachVorher = 1/12 and korr = 510. Negated, times gFaktor 1.16 and
             ' divided by 10000, that gives -0.05916.
-            korr = pot_gef_vorher + (pot_gef_nachher - pot_gef_vorher) / dx * bood
+            korr = pot_gef_vorher + (pot_gef_nachher - pot_gef_vorher) / dx * zeitNachVorher
             'Korrigieren, Vorzeichenrichtige Ausgabe
             korr = -korr
             'Umrechnung Potential in mGal mittels Faktor
@@ -922,14 +922,14 @@ Korr_Feedb_Ende:
 
             Dim pfadDatei1 As String = ""
             Dim pfadDatei2 As String = ""
-            Dim pfadDateistrane() As String = pfadDatei.Split("\"c, "/"c)
+            Dim straryPfadDatei() As String = pfadDatei.Split("\"c, "/"c)
             'Die ersten Verzeichnisse wählen wir nicht aus, da die Datei in diesem Verzeichnis angelegt wird und liegenbleibt
-            For i As Integer = 2 To pfadDateistrane.Length - 1
-                pfadDatei1 = pfadDatei1 & pfadDateistrane(i) & "\"
+            For i As Integer = 2 To straryPfadDatei.Length - 1
+                pfadDatei1 = pfadDatei1 & straryPfadDatei(i) & "\"
             Next
             'Der vollständige Pfad wird angelegt
-            For i As Integer = 0 To pfadDateistrane.Length - 1
-                pfadDatei2 = pfadDatei2 & pfadDateistrane(i) & "\"
+            For i As Integer = 0 To straryPfadDatei.Length - 1
+                pfadDatei2 = pfadDatei2 & straryPfadDatei(i) & "\"
             Next
 
             'projectdir = projects\Auswertung\
@@ -950,12 +950,12 @@ Korr_Feedb_Ende:
             'project-datei = Auswertung
             Using neueIndatProject As New System.IO.StreamWriter(pfadEXE & "\et34-ana-v80-gnusim\project")
 
-                neueIndatProject.WriteLine(pfadDateistrane(1))
+                neueIndatProject.WriteLine(straryPfadDatei(1))
 
             End Using
 
             If pfadDatei1 <> "" Then pfadDatei1 = "-" & pfadDatei1.Replace("\", "-").Substring(0, pfadDatei1.Length - 1)
-            pfadIni = pfadDatei & "\" & pfadDateistrane(1) & pfadDatei1 & ".INI"
+            pfadIni = pfadDatei & "\" & straryPfadDatei(1) & pfadDatei1 & ".INI"
         Else
             'projectdir = 'projects\Auswertung\
             '             'PRED\600\etm\
@@ -1019,8 +1019,8 @@ Korr_Feedb_Ende:
         '
         Dim objProzess As New Process
         Try
-            Dim fenstername As String = pfadEXE & "\et34-ana-v80-gnusim\x64_et34-ana-v80-gnusim.exe"
-            objProzess.StartInfo.FileName = fenstername
+            Dim exeDatei As String = pfadEXE & "\et34-ana-v80-gnusim\x64_et34-ana-v80-gnusim.exe"
+            objProzess.StartInfo.FileName = exeDatei
             objProzess.StartInfo.UseShellExecute = False
             ' Standard input is redirected so the prompts can be answered; output is read line by
             ' line until the stream ends, before WaitForExit.
@@ -1056,9 +1056,9 @@ Korr_Feedb_Ende:
 
         ' Umrechnung Potential in Gezeitenkorrektur
         Dim lngZaehlerZeilen As Integer = 0
-        Dim ing_start_hour As Integer = CInt(uhrzeit.Substring(0, 2))
-        Dim ing_start_minuten As Integer = CInt(uhrzeit.Substring(3, 2))
-        Dim ing_start_seconds As Integer = CInt(uhrzeit.Substring(6, 2))
+        Dim int_start_hour As Integer = CInt(uhrzeit.Substring(0, 2))
+        Dim int_start_minuten As Integer = CInt(uhrzeit.Substring(3, 2))
+        Dim int_start_seconds As Integer = CInt(uhrzeit.Substring(6, 2))
 
         Dim pot_vorher As String = ""
         Dim pot_nachher As String = ""
@@ -1086,33 +1086,33 @@ Korr_Feedb_Ende:
                         'In der ET34Ana-Version 8.0 ist die Uhrzeit hier anders dargestellt
                         'nicht lesbare Stunden bzw. Minuten werden als 0 gewertet
                         If Not Double.TryParse(strZeile.Substring(9, 2), Nothing) And Double.TryParse(strZeile.Substring(11, 2), Nothing) Then
-                            If 0 > ing_start_hour Or
-                                (0 >= ing_start_hour And
-                                 Double.Parse(strZeile.Substring(11, 2)) >= ing_start_minuten) Then
+                            If 0 > int_start_hour Or
+                                (0 >= int_start_hour And
+                                 Double.Parse(strZeile.Substring(11, 2)) >= int_start_minuten) Then
                                 pot_nachher = strZeile
                                 Exit Do
                             End If
                             pot_vorher = strZeile
                         ElseIf Double.TryParse(strZeile.Substring(9, 2), Nothing) And Not Double.TryParse(strZeile.Substring(11, 2), Nothing) Then
-                            If Double.Parse(strZeile.Substring(9, 2)) > ing_start_hour Or
-                                (Double.Parse(strZeile.Substring(9, 2)) >= ing_start_hour And
-                                 0 >= ing_start_minuten) Then
+                            If Double.Parse(strZeile.Substring(9, 2)) > int_start_hour Or
+                                (Double.Parse(strZeile.Substring(9, 2)) >= int_start_hour And
+                                 0 >= int_start_minuten) Then
                                 pot_nachher = strZeile
                                 Exit Do
                             End If
                             pot_vorher = strZeile
                         ElseIf Not Double.TryParse(strZeile.Substring(9, 2), Nothing) And Not Double.TryParse(strZeile.Substring(11, 2), Nothing) Then
-                            If 0 > ing_start_hour Or
-                                (0 >= ing_start_hour And
-                                 0 >= ing_start_minuten) Then
+                            If 0 > int_start_hour Or
+                                (0 >= int_start_hour And
+                                 0 >= int_start_minuten) Then
                                 pot_nachher = strZeile
                                 Exit Do
                             End If
                             pot_vorher = strZeile
                         Else
-                            If Double.Parse(strZeile.Substring(9, 2)) > ing_start_hour Or
-                                (Double.Parse(strZeile.Substring(9, 2)) >= ing_start_hour And
-                                 Double.Parse(strZeile.Substring(11, 2)) >= ing_start_minuten) Then
+                            If Double.Parse(strZeile.Substring(9, 2)) > int_start_hour Or
+                                (Double.Parse(strZeile.Substring(9, 2)) >= int_start_hour And
+                                 Double.Parse(strZeile.Substring(11, 2)) >= int_start_minuten) Then
                                 pot_nachher = strZeile
                                 Exit Do
                             End If
@@ -1131,8 +1131,8 @@ Korr_Feedb_Ende:
             Dim dx As Double = Val(pot_nachher.Substring(9, 2) + Val(pot_nachher.Substring(11, 2) / 60) -
                                    Val(pot_vorher.Substring(9, 2) + Val(pot_vorher.Substring(11, 2) / 60)))
             'schrittzeit 10 min ->
-            Dim bood As Double = ing_start_hour + ing_start_minuten / 60 + ing_start_seconds / 60 / 60 - Val(pot_vorher.Substring(9, 2) + Val(pot_vorher.Substring(11, 2)) / 60)
-            korr = pot_gef_vorher + (pot_gef_nachher - pot_gef_vorher) / dx * bood
+            Dim zeitNachVorher As Double = int_start_hour + int_start_minuten / 60 + int_start_seconds / 60 / 60 - Val(pot_vorher.Substring(9, 2) + Val(pot_vorher.Substring(11, 2)) / 60)
+            korr = pot_gef_vorher + (pot_gef_nachher - pot_gef_vorher) / dx * zeitNachVorher
             'Korrigieren, Vorzeichenrichtige Ausgabe
             korr = -korr
             'Umrechnung Potential in mGal mittels Faktor
