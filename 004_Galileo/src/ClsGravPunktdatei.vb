@@ -56,7 +56,7 @@ Public Class ClsGravPunktdatei
             Kommatext = 0
             Exit Function
         End If
-        Dim hstring As String
+        Dim feld As String
         ' A field loses its enclosing quotes only if it starts with a quote. Example:
         ' P1,"x,y",Z9 gives P1, x,y and Z9 and returns 1.
         For i = 0 To zeile.Length - 1
@@ -64,12 +64,12 @@ Public Class ClsGravPunktdatei
                 inAnfuehrungszeichen = Not inAnfuehrungszeichen
             End If
             If zeile.Substring(i, 1) = "," AndAlso inAnfuehrungszeichen = False Then
-                hstring = zeile.Substring(Letzt_Komma, i - Letzt_Komma)
-                If hstring.Length > 1 Then
-                    If hstring.Substring(0, 1) = ControlChars.Quote Then hstring = hstring.Substring(1, hstring.Length - 2)
+                feld = zeile.Substring(Letzt_Komma, i - Letzt_Komma)
+                If feld.Length > 1 Then
+                    If feld.Substring(0, 1) = ControlChars.Quote Then feld = feld.Substring(1, feld.Length - 2)
                 End If
                 anzkomma = anzkomma + 1
-                felder.Add(hstring)
+                felder.Add(feld)
 
                 Letzt_Komma = i + 1
             End If
@@ -77,12 +77,12 @@ Public Class ClsGravPunktdatei
         ' After the loop i equals zeile.Length, so this takes the rest after the last separator.
         ' The last field is unquoted like the others and kept unless it is empty; it is not
         ' counted in the return value.
-        hstring = zeile.Substring(Letzt_Komma, i - Letzt_Komma)
-        If hstring.Length > 1 Then
-            If hstring.Substring(0, 1) = ControlChars.Quote Then hstring = hstring.Substring(1, hstring.Length - 2)
+        feld = zeile.Substring(Letzt_Komma, i - Letzt_Komma)
+        If feld.Length > 1 Then
+            If feld.Substring(0, 1) = ControlChars.Quote Then feld = feld.Substring(1, feld.Length - 2)
         End If
-        If hstring.Length > 0 Then
-            felder.Add(hstring)
+        If feld.Length > 0 Then
+            felder.Add(feld)
         End If
         ' The return value is the number of unquoted commas minus one; the fields themselves are
         ' in felder.
@@ -328,8 +328,8 @@ Public Class ClsGravPunktdatei
 
                         ' A point whose pkz is already held (exact match) is skipped without a
                         ' message, and the held point stays unchanged.
-                        For Each aaa As clsGravPunkt In colGravPunkte
-                            If aaa.pkz = objGP.pkz Then
+                        For Each vorhandenerPunkt As clsGravPunkt In colGravPunkte
+                            If vorhandenerPunkt.pkz = objGP.pkz Then
                                 schonvorhanden = True
                             End If
                         Next

@@ -91,7 +91,7 @@ Public Class clsGravFahrt
                         Dim objABL As ClsGravAblesung
                         Dim wert As Double
                         Dim zeit As Double
-                        Dim Index As Integer
+                        Dim iFehler As Integer
                         Dim sec As Integer
                         Dim min As Integer
                         Dim std As Integer
@@ -120,9 +120,9 @@ Public Class clsGravFahrt
                         For Each objABL In objMes.colAblesungen
                             ' The first nonzero result from any reading stops the whole run and is
                             ' returned. Measurements handled before it keep their new values.
-                            Index = objABL.Korrektur(colFehler, objABL.korrWert, gradiente, luftdruckfaktor, gFaktor, chkFeed, chkGez, gezeitenkorrart, chkDruck, chkHoehe, objFah, objG, objMes, objP, objHT)
-                            If Index <> 0 Then
-                                Return Index
+                            iFehler = objABL.Korrektur(colFehler, objABL.korrWert, gradiente, luftdruckfaktor, gFaktor, chkFeed, chkGez, gezeitenkorrart, chkDruck, chkHoehe, objFah, objG, objMes, objP, objHT)
+                            If iFehler <> 0 Then
+                                Return iFehler
                             End If
                             wert += objABL.korrWert
                             zeit += objABL.UhrzeitDez
@@ -158,7 +158,7 @@ Public Class clsGravFahrt
     ''' pair. Returns 1 with a message in colFehler when no comparison is possible, otherwise 0.
     ''' </summary>
     Public Function Gravimeterdrift(ByRef colFehler As Collection, ByRef g As Graphics, breite As Integer, hoehe As Integer, objFah As clsGravFahrt, grav1 As String, grav2 As String, GravMessung As clsGravdatei, GravPunkte As ClsGravPunktdatei, GravHT As clsGravHTdatei, maxv As Double, pkz As Boolean) As Integer
-        Dim randzeit As Double = 6
+        Dim zeitspanne As Double = 6
 
         'deklaration
         Dim mZeitMin As Double
@@ -178,14 +178,14 @@ Public Class clsGravFahrt
         Dim diff_alt As Double
         Dim PNr_alt As String = ""
         Dim i As Integer
-        Dim t As String
-        Dim alt As String
+        Dim text As String
+        Dim meldung As String
 
         'code
         If objFah.colGeräte.Count < 2 Then
-            alt = "Ein Driftvergleich ist nicht möglich weil die Messfahrt mit nur einem Gravimeter gemessen worden ist"
-            MessageBox.Show(alt)
-            colFehler.Add(alt)
+            meldung = "Ein Driftvergleich ist nicht möglich weil die Messfahrt mit nur einem Gravimeter gemessen worden ist"
+            MessageBox.Show(meldung)
+            colFehler.Add(meldung)
             Return 1
         End If
 
@@ -207,9 +207,9 @@ Public Class clsGravFahrt
 
         ' Measurements are paired by position, so both gravimeters need the same count.
         If objGrav1.colMessungen.Count <> objGrav2.colMessungen.Count Then
-            alt = "Ein Driftvergleich ist nicht möglich weil die Anzahl der Messungen je Gravimeter nicht übereinstimmt"
-            MessageBox.Show(alt)
-            colFehler.Add(alt)
+            meldung = "Ein Driftvergleich ist nicht möglich weil die Anzahl der Messungen je Gravimeter nicht übereinstimmt"
+            MessageBox.Show(meldung)
+            colFehler.Add(meldung)
             Return 1
         End If
 
@@ -225,7 +225,7 @@ Public Class clsGravFahrt
         ' a 10-hour axis.
         MinZeit = Int(MinZeit - 1)
         maxzeit = Int(maxzeit + 2)
-        randzeit = maxzeit - MinZeit
+        zeitspanne = maxzeit - MinZeit
 
         'Initialisierung
         g.Clear(Color.White)
@@ -246,16 +246,16 @@ Public Class clsGravFahrt
         ' 0 on the middle line (maxv 1: 0.450 to -0.450).
         For i = 1 To 19
             g.DrawLine(pen, 0, i * hoeh \ 20, breit, i * hoeh \ 20)
-            t = Format(maxv / 2 - maxv / 20 * i, "0.000 mGal")
-            g.DrawString(t, font, New SolidBrush(Color.Black), 4, i * hoeh \ 20)
+            text = Format(maxv / 2 - maxv / 20 * i, "0.000 mGal")
+            g.DrawString(text, font, New SolidBrush(Color.Black), 4, i * hoeh \ 20)
         Next
 
         ' One line per hour, starting at y 35 below the title. The \ operator gives whole-pixel
         ' positions.
-        For i = 1 To randzeit
-            g.DrawLine(pen, i * breit \ randzeit, 35, i * breit \ randzeit, hoeh)
-            t = Format(MinZeit + i, "00") & ":00"
-            g.DrawString(t, font, New SolidBrush(Color.Black), i * breit \ randzeit, hoeh - hoeh \ 20)
+        For i = 1 To zeitspanne
+            g.DrawLine(pen, i * breit \ zeitspanne, 35, i * breit \ zeitspanne, hoeh)
+            text = Format(MinZeit + i, "00") & ":00"
+            g.DrawString(text, font, New SolidBrush(Color.Black), i * breit \ zeitspanne, hoeh - hoeh \ 20)
         Next
 
         'messwerte zeichnen
@@ -276,7 +276,7 @@ Public Class clsGravFahrt
             objMess = objGrav2.colMessungen(i)
             objMess.GetWertZeit(mWert2, mZeit2)
             ' x is the mean of both gravimeters' times.
-            xa = ((mZeit1 + mZeit2) / 2 - MinZeit) / randzeit * breit
+            xa = ((mZeit1 + mZeit2) / 2 - MinZeit) / zeitspanne * breit
             ' maxv spans the full height. With hoeh 600 and maxv 1, a change of +0.1 mGal gives y
             ' 240, 60 pixels above the middle.
             ya = hoeh / 2 - hoeh * (mWert1 - mWert2 - diff_alt) / maxv
@@ -336,7 +336,7 @@ Public Class clsGravFahrt
     Public Function Messfahrtdrift(ByRef colFehler As Collection, ByRef g As Graphics, breite As Integer, hoehe As Integer, objFah As clsGravFahrt, grav As String, GravMessung As clsGravdatei, GravPunkte As ClsGravPunktdatei, GravHT As clsGravHTdatei, maxv As Double, rand As Double, pkz As Boolean) As Integer
         'überschrift/Titel
 
-        Dim randzeit As Double = 6
+        Dim zeitspanne As Double = 6
         'deklaration
         Dim mZeitMin As Double
         Dim mZeitMax As Double
@@ -382,7 +382,7 @@ Public Class clsGravFahrt
 
         MinZeit = Int(MinZeit - 1)
         maxzeit = Int(maxzeit + 2)
-        randzeit = maxzeit - MinZeit
+        zeitspanne = maxzeit - MinZeit
 
         'Initialisierung
         g.Clear(Color.White)
@@ -410,10 +410,10 @@ Public Class clsGravFahrt
         Next
 
         'vertikale achsenteilung
-        For i = 1 To randzeit
-            g.DrawLine(pen, i * breit \ randzeit, 35, i * breit \ randzeit, hoeh)
+        For i = 1 To zeitspanne
+            g.DrawLine(pen, i * breit \ zeitspanne, 35, i * breit \ zeitspanne, hoeh)
             text = Format(MinZeit + i, "00") & ":00"
-            g.DrawString(text, font, New SolidBrush(Color.Black), i * breit \ randzeit, 35)
+            g.DrawString(text, font, New SolidBrush(Color.Black), i * breit \ zeitspanne, 35)
         Next
 
         'messwerte zeichnen
@@ -431,7 +431,7 @@ Public Class clsGravFahrt
                     j = j + 1
                     objMess.GetWertZeit(mWert_org, mZeit)
                     If j = 1 Then mWert = mWert_org
-                    xa = (mZeit - MinZeit) / randzeit * breit
+                    xa = (mZeit - MinZeit) / zeitspanne * breit
                     pkrand = hoeh / 100 * rand
                     ' Point i gets band i-1 of pkcoll.Count-1 bands. A single distinct point stays
                     ' on the top band.
@@ -453,7 +453,7 @@ Public Class clsGravFahrt
                     j = j + 1
                     objMess.GetWertZeit(mWert_org, mZeit)
                     If j = 1 Then mWert = mWert_org
-                    xa = (mZeit - MinZeit) / randzeit * breit
+                    xa = (mZeit - MinZeit) / zeitspanne * breit
                     pkrand = hoeh / 100 * rand
                     pkrand = pkrand + schrittweite / Math.Max(pkcoll.Count - 1, 1) * (i - 1)
                     pkrand = pkrand - hoeh / maxv * (mWert_org - mWert)

@@ -15,47 +15,47 @@ Public Class clsGravMessung
     Public zeit, wert, gewicht, drift, verb, redundanz, normVerb, grobFehler, einfluss, wertAusg As Double
 
     Public Sub GetMinMaxZeit(ByRef min As Double, ByRef max As Double)
-        Dim a As ClsGravAblesung
+        Dim abl As ClsGravAblesung
 
         ' Min starts at 24 and max at 0, so times are decimal hours within one day; with no
         ' readings min stays 24 above max 0.
         min = 24
         max = 0
-        For Each a In colAblesungen
-            If a.UhrzeitDez < min Then
-                min = a.UhrzeitDez
+        For Each abl In colAblesungen
+            If abl.UhrzeitDez < min Then
+                min = abl.UhrzeitDez
             End If
-            If a.UhrzeitDez > max Then
-                max = a.UhrzeitDez
+            If abl.UhrzeitDez > max Then
+                max = abl.UhrzeitDez
             End If
         Next
 
     End Sub
 
     Public Sub GetWertZeit(ByRef wert As Double, ByRef zeit As Double)
-        Dim a As ClsGravAblesung
-        Dim w, z As Double
+        Dim abl As ClsGravAblesung
+        Dim summeWert, summeZeit As Double
 
-        w = 0
-        z = 0
+        summeWert = 0
+        summeZeit = 0
         ' Val reads only a leading number with a point as decimal sign, so "1,5" counts as 1.
-        For Each a In colAblesungen
-            w += Val(a.korrWert)
-            z += a.UhrzeitDez
+        For Each abl In colAblesungen
+            summeWert += Val(abl.korrWert)
+            summeZeit += abl.UhrzeitDez
         Next
 
         ' With no readings, wert and zeit keep the values passed in. Two readings 1.2 and 1.4 at
         ' 10.0 and 10.5 give wert 1.3 and zeit 10.25.
         If colAblesungen.Count > 0 Then
-            wert = w / colAblesungen.Count
-            zeit = z / colAblesungen.Count
+            wert = summeWert / colAblesungen.Count
+            zeit = summeZeit / colAblesungen.Count
         End If
 
     End Sub
 
     Public Function KommaToDoppelPunkt(txt As String) As String
         Dim i As Integer
-        Dim a As String = ""
+        Dim ergebnis As String = ""
 
         If txt Is Nothing Then Return txt
 
@@ -63,30 +63,30 @@ Public Class clsGravMessung
             ' With binary comparison the characters between "+" and "0" are ",", "-", "." and "/",
             ' so "12.30.15" becomes "12:30:15".
             If txt.Substring(i, 1) > "+" And txt.Substring(i, 1) < "0" Then
-                a &= ":"
+                ergebnis &= ":"
             Else
-                a &= txt.Substring(i, 1)
+                ergebnis &= txt.Substring(i, 1)
             End If
         Next
 
-        Return a
+        Return ergebnis
     End Function
 
     Public Function KommaToPunkt(txt As String) As String
         Dim i As Integer
-        Dim a As String = ""
+        Dim ergebnis As String = ""
 
         If txt Is Nothing Then Return txt
 
         For i = 0 To txt.Length - 1
             If Not (txt.Substring(i, 1) = ",") Then
-                a &= txt.Substring(i, 1)
+                ergebnis &= txt.Substring(i, 1)
             Else
-                a &= "."
+                ergebnis &= "."
             End If
         Next
 
-        Return a
+        Return ergebnis
     End Function
 
     Public Sub Init(na As String, n As Integer)
@@ -132,12 +132,12 @@ Public Class clsGravMessung
     End Sub
 
     Public Sub AddAbl()
-        Dim a As New ClsGravAblesung
+        Dim abl As New ClsGravAblesung
 
         ' The new reading copies bezeichnung and zaehlwerk as they are now; later changes reach it
         ' only through SaveAbl.
-        a.Init(Me.bezeichnung, Me.zaehlwerk)
-        colAblesungen.Add(a)
+        abl.Init(Me.bezeichnung, Me.zaehlwerk)
+        colAblesungen.Add(abl)
 
     End Sub
 
@@ -157,7 +157,7 @@ Public Class clsGravMessung
 
     Public Sub ShowAbl(grd As DataGridView)
         Dim i As Integer
-        Dim ab As Object
+        Dim abl As Object
 
         grd.ColumnCount = 5
 
@@ -166,18 +166,18 @@ Public Class clsGravMessung
             grd.RowCount = colAblesungen.Count
 
             i = 0
-            For Each ab In colAblesungen
+            For Each abl In colAblesungen
                 i += 1
                 ' Collection is 1-based, so item i goes to grid row i - 1.
-                ab = colAblesungen(i)
+                abl = colAblesungen(i)
 
                 grd.Rows(i - 1).Cells(COL_NR).Value = i
-                grd.Rows(i - 1).Cells(COL_ZEITHMS).Value = ab.uhrzeitHMS
-                grd.Rows(i - 1).Cells(COL_SCHEIBE).Value = ab.zaehlscheibe
-                grd.Rows(i - 1).Cells(COL_FEEDBACK).Value = ab.feedback
+                grd.Rows(i - 1).Cells(COL_ZEITHMS).Value = abl.uhrzeitHMS
+                grd.Rows(i - 1).Cells(COL_SCHEIBE).Value = abl.zaehlscheibe
+                grd.Rows(i - 1).Cells(COL_FEEDBACK).Value = abl.feedback
                 ' Formatted with three decimals, and a decimal comma from the culture becomes a
                 ' point, e.g. 0.5 shows as "0.500".
-                grd.Rows(i - 1).Cells(COL_REDUZIERT).Value = KommaToPunkt(Format(ab.korrWert, "0.000"))
+                grd.Rows(i - 1).Cells(COL_REDUZIERT).Value = KommaToPunkt(Format(abl.korrWert, "0.000"))
             Next
         Else
             grd.Visible = False

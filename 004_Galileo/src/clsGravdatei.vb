@@ -17,15 +17,15 @@ Public Class clsGravdatei
     ''' there is none. Example: 1,"x,y",z gives felder(0)="1", felder(1)="x,y" and returns 1.
     ''' </summary>
     Public Function Kommatext(zeile As String, ByRef felder As Array) As Integer
-        Dim n, b, fn As Integer
+        Dim n, letztKomma, fn As Integer
         Dim f As String
-        Dim kf As Boolean = False
+        Dim inAnfuehrungszeichen As Boolean = False
         fn = -1
         ' Starts at 1, so a quote or comma at index 0 is never looked at.
         For n = 1 To zeile.Length - 1
-            If zeile.Substring(n, 1) = Chr(34) Then kf = Not kf
-            If zeile.Substring(n, 1) = "," AndAlso kf = False Then
-                f = zeile.Substring(b, n - b)
+            If zeile.Substring(n, 1) = Chr(34) Then inAnfuehrungszeichen = Not inAnfuehrungszeichen
+            If zeile.Substring(n, 1) = "," AndAlso inAnfuehrungszeichen = False Then
+                f = zeile.Substring(letztKomma, n - letztKomma)
                 If f.Length > 1 Then
                     ' Cuts off the first and the last character, assuming the closing quote is the
                     ' last one.
@@ -33,7 +33,7 @@ Public Class clsGravdatei
                 End If
                 fn = fn + 1
                 felder(fn) = f
-                b = n + 1
+                letztKomma = n + 1
             End If
         Next
         Return fn
