@@ -27,7 +27,7 @@ Public Class clsGravHTdatei
         Dim text As String = ""
         Dim teilstring() As String
         Dim z As Integer
-        Dim meinarray As New ArrayList
+        Dim bloecke As New ArrayList
 
         If Not System.IO.File.Exists(datei) Then
             fehler.Add("Datei '" & datei & "' nicht gefunden", , , )
@@ -50,41 +50,41 @@ Public Class clsGravHTdatei
                 If zeile.Substring(2, 1).ToUpper() = ":" Then                'Textzeile
                     text = text & " " & zeile
                 Else
-                    meinarray.Add(text)
+                    bloecke.Add(text)
                     text = zeile
                 End If
             Loop Until zeile Is Nothing
-            meinarray.Add(text)                  'letzter Eintrag
+            bloecke.Add(text)                  'letzter Eintrag
         End Using
 
 
         ' Index 0 holds only text before the first block line, usually empty, so it is skipped.
-        For i As Integer = 1 To meinarray.Count - 1
-            Dim eineHTdatei As New clsGravHT
+        For i As Integer = 1 To bloecke.Count - 1
+            Dim htBlock As New clsGravHT
             Dim meinHTarray As New ArrayList
-            eineHTdatei.ht = meinHTarray
+            htBlock.ht = meinHTarray
 
-            teilstring = meinarray(i).Split(delimiter, StringSplitOptions.RemoveEmptyEntries)
+            teilstring = bloecke(i).Split(delimiter, StringSplitOptions.RemoveEmptyEntries)
             ' Key is type+number+start, e.g. "1", "5", "01.01.2000" gives "1501.01.2000"; a
             ' repeated key makes Add throw.
-            colGravHT.Add(eineHTdatei, teilstring(0) + teilstring(1) + teilstring(2))
+            colGravHT.Add(htBlock, teilstring(0) + teilstring(1) + teilstring(2))
 
-            eineHTdatei.typ = teilstring(0)
-            eineHTdatei.nummer = teilstring(1)
-            eineHTdatei.von = teilstring(2)
-            eineHTdatei.bis = teilstring(3)
+            htBlock.typ = teilstring(0)
+            htBlock.nummer = teilstring(1)
+            htBlock.von = teilstring(2)
+            htBlock.bis = teilstring(3)
             For j As Integer = 4 To teilstring.Count - 1
                 ' HT: takes the next three tokens, soll ist faktor, as one row; a later K:/H:, MF:
                 ' or MG: overrides an earlier one.
-                If teilstring(j).ToUpper = "HT:" Then eineHTdatei.ht.Add(teilstring(j + 1) & " " & teilstring(j + 2) & " " & teilstring(j + 3))
+                If teilstring(j).ToUpper = "HT:" Then htBlock.ht.Add(teilstring(j + 1) & " " & teilstring(j + 2) & " " & teilstring(j + 3))
                 If teilstring(j).ToUpper = "K:" Or teilstring(j).ToUpper = "H:" Then
-                    eineHTdatei.dh = teilstring(j + 1)
+                    htBlock.dh = teilstring(j + 1)
                 End If
                 If teilstring(j).ToUpper = "MF:" Then
-                    eineHTdatei.mf = teilstring(j + 1)
+                    htBlock.mf = teilstring(j + 1)
                 End If
                 If teilstring(j).ToUpper = "MG:" Then
-                    eineHTdatei.mg = teilstring(j + 1)
+                    htBlock.mg = teilstring(j + 1)
                 End If
             Next
         Next
@@ -103,12 +103,12 @@ Public Class clsGravHTdatei
         ' On a match objSearch becomes the stored block; the first block in file order whose
         ' period includes datum, both ends inclusive, wins.
         Dim datum As Date = CDate(objSearch.datum)
-        For Each eintragx As clsGravHT In colGravHT
-            If objSearch.typ = eintragx.typ AndAlso objSearch.nummer = eintragx.nummer Then
-                Dim valab As Date = CDate(eintragx.von)
-                Dim bisan As Date = CDate(eintragx.bis)
-                If valab <= datum And bisan >= datum Then
-                    objSearch = eintragx
+        For Each eintrag As clsGravHT In colGravHT
+            If objSearch.typ = eintrag.typ AndAlso objSearch.nummer = eintrag.nummer Then
+                Dim gueltigVon As Date = CDate(eintrag.von)
+                Dim gueltigBis As Date = CDate(eintrag.bis)
+                If gueltigVon <= datum And gueltigBis >= datum Then
+                    objSearch = eintrag
                     Return 0
                 End If
             End If

@@ -68,17 +68,17 @@ Public Class ClsIni
     Optional ByRef IniFile As String = "") As String
         ' GetPrivateProfileString copies at most 299 characters plus the terminator, so longer
         ' values come back cut off.
-        Dim Temp As New StringBuilder(300)
+        Dim Wert As New StringBuilder(300)
 
         '--- Wenn kein "Dateipfad" (IniFile) Übergeben wird, wird
         '--- der Dateipfad dieser Instanz verwendet
         If IniFile.Length = 0 Then IniFile = Dateipfad
 
         '--- Aufruf der API-Funktion
-        GetPrivateProfileString(Section, key, DefaultValue, Temp, Temp.Capacity, IniFile)
+        GetPrivateProfileString(Section, key, DefaultValue, Wert, Wert.Capacity, IniFile)
 
         ' A missing section or key yields DefaultValue.
-        Return Temp.ToString
+        Return Wert.ToString
     End Function
 
     ''' <summary>

@@ -155,14 +155,14 @@ Public Class ClsVersionen
 		If NeuesteVersion Is Nothing AndAlso Not LeseInfos(FehlerTxt) Then Return False
 
 		If NeuesteVersion > My.Application.Info.Version Then
-			Dim reStr = "Es ist eine neuere Programmversion verfügbar: " & NeuesteVersion.ToString & vbNewLine
+			Dim meldung = "Es ist eine neuere Programmversion verfügbar: " & NeuesteVersion.ToString & vbNewLine
 
 			' The value "none" means no download page: only an OK button and no browser start.
-			If Not Webseite = "none" Then reStr &= "Möchten Sie jetzt die Webseite besuchen um das Programm zu aktualisieren?"
+			If Not Webseite = "none" Then meldung &= "Möchten Sie jetzt die Webseite besuchen um das Programm zu aktualisieren?"
 
-			reStr &= If(Kommentar.Length > 0, vbNewLine & vbNewLine & Kommentar, Nothing)
+			meldung &= If(Kommentar.Length > 0, vbNewLine & vbNewLine & Kommentar, Nothing)
 
-			If MessageBox.Show(reStr, Application.ProductName & " " & My.Application.Info.Version.ToString, If(Webseite = "none", MessageBoxButtons.OK, MessageBoxButtons.OKCancel), MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.OK AndAlso Not Webseite = "none" Then
+			If MessageBox.Show(meldung, Application.ProductName & " " & My.Application.Info.Version.ToString, If(Webseite = "none", MessageBoxButtons.OK, MessageBoxButtons.OKCancel), MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.OK AndAlso Not Webseite = "none" Then
 				Dim zielUri As Uri = Nothing
 				' Only absolute http or https addresses are passed to Process.Start.
 				If Uri.TryCreate(Webseite, UriKind.Absolute, zielUri) AndAlso (zielUri.Scheme = Uri.UriSchemeHttp OrElse zielUri.Scheme = Uri.UriSchemeHttps) Then
@@ -174,16 +174,16 @@ Public Class ClsVersionen
 	End Function
 
 	Sub AufNeueVersionPrüfenMenu()
-		Dim reStr As String = ""
+		Dim fehlerTxt As String = ""
 
-		If UpdateCheck(reStr) Then
+		If UpdateCheck(fehlerTxt) Then
 			' UpdateCheck shows a message only for a newer version, so this covers the up-to-date
 			' case.
 			If NeuesteVersion <= My.Application.Info.Version Then
 				MessageBox.Show("Sie benutzen bereits die neueste Version!", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
 			End If
 		Else
-			MessageBox.Show("Die Prüfung konnte nicht durchgeführt werden." & vbNewLine & vbNewLine & reStr, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+			MessageBox.Show("Die Prüfung konnte nicht durchgeführt werden." & vbNewLine & vbNewLine & fehlerTxt, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
 		End If
 	End Sub
 End Class
