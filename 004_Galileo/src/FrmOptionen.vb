@@ -376,16 +376,16 @@ Public Class FrmOptionen
         ' three keys back to fixed values.
         Dim pfad As String = EternaDateiVerzeichnisWaehlen()
 
-        Dim NBQProcess As Process = New Process()
+        Dim editorProzess As Process = New Process()
         Try
-            NBQProcess.StartInfo.FileName = txtExeTextdateien.Text
+            editorProzess.StartInfo.FileName = txtExeTextdateien.Text
             ' Quoted so that a path containing spaces reaches the editor as one argument. The editor
             ' is another program: it gets the path with this system's separators.
-            NBQProcess.StartInfo.Arguments = """" & pfad.Replace("\"c, IO.Path.DirectorySeparatorChar) & """"
-            Call NBQProcess.Start()
+            editorProzess.StartInfo.Arguments = """" & pfad.Replace("\"c, IO.Path.DirectorySeparatorChar) & """"
+            Call editorProzess.Start()
             ' Must block until the editor exits. Reading earlier would miss the user's edits, and
             ' writing back afterwards would discard them.
-            Call NBQProcess.WaitForExit()
+            Call editorProzess.WaitForExit()
 
             Dim dateiinhalt As List(Of String)
             dateiinhalt = IO.File.ReadAllLines(pfad).ToList
@@ -455,26 +455,26 @@ Public Class FrmOptionen
 
 
         Dim completePfad As String = ""
-        Dim ExteDataTxtBox As String = txtExeETERNADateien.Text
+        Dim eternaDateienOrdner As String = txtExeETERNADateien.Text
 
         ' Same derivation as the folder browse button: for "D:\x\y" the result is
         ' "D:\x\y\x-y.INI", for "D:\x" it is "D:\x\x.INI".
-        If ExteDataTxtBox <> "" And ChkfreiWaehlbarEternaDatei.Checked = True Then
+        If eternaDateienOrdner <> "" And ChkfreiWaehlbarEternaDatei.Checked = True Then
             Dim Unterordner As String = ""
             ' A relative folder lies in ETERNA's working folder, where the tide correction looks.
-            If Not IO.File.Exists(ExteDataTxtBox) Then
-                Directory.CreateDirectory(Path.Combine(pfad & "\et34-ana-v80-gnusim", ExteDataTxtBox))
+            If Not IO.File.Exists(eternaDateienOrdner) Then
+                Directory.CreateDirectory(Path.Combine(pfad & "\et34-ana-v80-gnusim", eternaDateienOrdner))
             End If
 
             Dim Verzeichnis() As String
-            Verzeichnis = ExteDataTxtBox.Split("\"c, "/"c)
+            Verzeichnis = eternaDateienOrdner.Split("\"c, "/"c)
 
             For index = 1 To Verzeichnis.Length - 1
                 Unterordner = Unterordner & Verzeichnis(index) & "\"
             Next
             Unterordner = Unterordner.Replace("\", "-")
             Unterordner = Unterordner.Substring(0, Math.Max(0, Unterordner.Length - 1)) & ".INI"
-            completePfad = Path.Combine(pfad & "\et34-ana-v80-gnusim", ExteDataTxtBox) & "\" & Unterordner
+            completePfad = Path.Combine(pfad & "\et34-ana-v80-gnusim", eternaDateienOrdner) & "\" & Unterordner
         Else
             ' StreamWriter cannot create a file in a missing folder, so the default tree is
             ' created first.
@@ -524,12 +524,12 @@ Public Class FrmOptionen
                 ' Format uses the current culture, so under a comma culture 0.0 becomes "
                 ' 0,0000". Replace turns that into "  0.0000" because the control file expects dot
                 ' decimals. The station coordinates are written as zero here.
-                Dim test As String = Replace(Format(0.0, "  0.0000"), ",", ".")
-                writer.WriteLine("STATLATITU=  " & test & "    # : stations latitude  in degree")
-                test = Replace(Format(0.0, "  0.0000"), ",", ".")
-                writer.WriteLine("STATLONITU=  " & test & "    # : stations longitude in degree")
-                test = Replace(Format(0.0, "   0.000"), ",", ".")
-                writer.WriteLine("STATELEVAT=   " & test & "    # : stations elevation in meter")
+                Dim strWert As String = Replace(Format(0.0, "  0.0000"), ",", ".")
+                writer.WriteLine("STATLATITU=  " & strWert & "    # : stations latitude  in degree")
+                strWert = Replace(Format(0.0, "  0.0000"), ",", ".")
+                writer.WriteLine("STATLONITU=  " & strWert & "    # : stations longitude in degree")
+                strWert = Replace(Format(0.0, "   0.000"), ",", ".")
+                writer.WriteLine("STATELEVAT=   " & strWert & "    # : stations elevation in meter")
                 writer.WriteLine("STATGRAVIT=       0.       # : stations gravity in m/s**2")
                 writer.WriteLine("#")
                 ' The initial epoch is a fixed value, not derived from the current date.

@@ -14,24 +14,24 @@ Public Class clsBKGAusgabe
         ' Appends, so earlier results stay and the header goes only into an empty file.
         Using writer As New StreamWriter(path, True)
 
-            Dim fiBasisdateien = New FileInfo(path)
-            If fiBasisdateien.Length = 0 Then
+            Dim fiAusgabe = New FileInfo(path)
+            If fiAusgabe.Length = 0 Then
                 writer.WriteLine(";;Position;;")
                 writer.WriteLine("Punktnummer;Datum;Ost [m];Nord [m];ellip. Höhe [m];Schwere [mGal];Anzahl der Messungen")
             End If
 
             Dim firstline As Boolean = True
-            Dim zaehen As Integer = 0
+            Dim anzMessungen As Integer = 0
 
             For Each punkt As clsGravPunkt In pkt.colGravPunkte
                 firstline = True
-                zaehen = 0
+                anzMessungen = 0
                 ausgabe = ""
                 For Each fahrt As clsGravFahrt In messdatei.colFah
                     For Each gerät As clsGravGerät In fahrt.colGeräte
                         For Each messung As clsGravMessung In gerät.colMessungen
                             If punkt.pkz = messung.indexP Then
-                                zaehen += 1
+                                anzMessungen += 1
                                 For Each ablesung As ClsGravAblesung In messung.colAblesungen
                                     ' Only the first reading of a matching measurement fills the
                                     ' columns, so the date comes from the first trip that has one.
@@ -61,7 +61,7 @@ Public Class clsBKGAusgabe
                 Next
                 ' Only points with point data from a matching reading get a row.
                 If ausgabe <> "" Then
-                    ausgabe &= zaehen.ToString
+                    ausgabe &= anzMessungen.ToString
                     writer.WriteLine(ausgabe)
                 End If
             Next

@@ -2,7 +2,7 @@ Imports System.Globalization
 
 Public Class frmAnschlusspunkt
     Private zwischenSpeicher() As clsGravPunkt
-    Private gravPunkt As ClsGravPunktdatei
+    Private gravPunktdatei As ClsGravPunktdatei
     Private _inhaltChanged As Boolean = False
     Public ReadOnly Property Inhaltchanged As Boolean
         Get
@@ -13,26 +13,26 @@ Public Class frmAnschlusspunkt
     ''' Fills the grid from the given point file; row i shows the i-th point of colGravPunkte, and
     ''' edits write back to the same point by that position.
     ''' </summary>
-    Public Sub New(ByVal clsGravPunte As ClsGravPunktdatei)
+    Public Sub New(ByVal punktdatei As ClsGravPunktdatei)
         InitializeComponent()
         ' The array gets Count + 1 slots, so the last one stays Nothing.
-        ReDim Preserve zwischenSpeicher(clsGravPunte.colGravPunkte.Count)
+        ReDim Preserve zwischenSpeicher(punktdatei.colGravPunkte.Count)
         Dim i As Integer = 0
         ' Each slot holds a copy of its point, so Abbrechen can restore what the edits changed.
-        For Each grpunkt As clsGravPunkt In clsGravPunte.colGravPunkte
+        For Each grpunkt As clsGravPunkt In punktdatei.colGravPunkte
             zwischenSpeicher(i) = New clsGravPunkt
             FelderKopieren(grpunkt, zwischenSpeicher(i))
             i += 1
         Next
-        gravPunkt = clsGravPunte
+        gravPunktdatei = punktdatei
         Dim checkBoxApSpalte As New DataGridViewCheckBoxColumn
-        Dim texBoxPKZ As New DataGridViewTextBoxColumn
+        Dim textBoxPkzSpalte As New DataGridViewTextBoxColumn
         checkBoxApSpalte.Name = "ApColumn"
         checkBoxApSpalte.HeaderText = "AP"
-        texBoxPKZ.Name = "PKZColumn"
-        texBoxPKZ.HeaderText = "PKZ"
+        textBoxPkzSpalte.Name = "PKZColumn"
+        textBoxPkzSpalte.HeaderText = "PKZ"
         ' Columns are added in this order because the cells are read back by index 0 to 12.
-        dgvPunktdaten.Columns.Add(texBoxPKZ)
+        dgvPunktdaten.Columns.Add(textBoxPkzSpalte)
         dgvPunktdaten.Columns.Add(checkBoxApSpalte)
         dgvPunktdaten.Columns.Add("PST", "Punktstatus")
         dgvPunktdaten.Columns.Add("LST", "Lagestatus")
@@ -47,7 +47,7 @@ Public Class frmAnschlusspunkt
         dgvPunktdaten.Columns.Add("Name", "Name")
         ' Thirteen values, one per column; the AP cell gets a Boolean, which Mono's check box shows.
         Dim rowData(12) As Object
-        For Each grpunkt As clsGravPunkt In clsGravPunte.colGravPunkte
+        For Each grpunkt As clsGravPunkt In punktdatei.colGravPunkte
             rowData(0) = grpunkt.pkz
             If grpunkt.ap = "1" Then
                 rowData(1) = True
@@ -95,7 +95,7 @@ Public Class frmAnschlusspunkt
 
     Private Sub btAbbrechen_Click(sender As Object, e As EventArgs) Handles btAbbrechen.Click
         Dim i As Integer = 0
-        For Each grpunkt As clsGravPunkt In gravPunkt.colGravPunkte
+        For Each grpunkt As clsGravPunkt In gravPunktdatei.colGravPunkte
             Dim zwischenpunkt As clsGravPunkt = zwischenSpeicher(i)
             FelderKopieren(zwischenpunkt, grpunkt)
             i += 1
@@ -137,7 +137,7 @@ Public Class frmAnschlusspunkt
     ''' </summary>
     Private Sub dgvPunktdaten_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs)
         Dim i As Integer = 0
-        For Each grpunkt As clsGravPunkt In gravPunkt.colGravPunkte
+        For Each grpunkt As clsGravPunkt In gravPunktdatei.colGravPunkte
             grpunkt.pkz = Convert.ToString(dgvPunktdaten.Rows(i).Cells(0).Value)
             If dgvPunktdaten.Rows(i).Cells(1).Value.ToString() = "True" Then
                 grpunkt.ap = 1

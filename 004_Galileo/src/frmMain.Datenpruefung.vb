@@ -459,7 +459,7 @@ Partial Public Class frmMain
         frmUebersichtskarte.Datei = GravMessung
         frmUebersichtskarte.Name = glbVerfahrensdatei
         frmUebersichtskarte.WmsAdresse = FrmOptionen.txtWMSDienst.Text
-        frmUebersichtskarte.InititialisierungVariante = Variante
+        frmUebersichtskarte.InitialisierungVariante = Variante
         frmUebersichtskarte.artAusgl = artausgl
 
         ' Show is modeless, so the main form stays usable while the map is open.

@@ -12,7 +12,7 @@ Public Class frmMessfahrtdrift
     Private anzahlST As Integer
 
     Private punkte As New Series
-    Private punkte2 As New Series
+    Private punkteVerbesserung As New Series
     Private Const maxPunkte = 100
     ''' <summary>
     ''' Indices run from 0 to maxPunkte, so at most 101 stations fit.
@@ -131,13 +131,13 @@ Public Class frmMessfahrtdrift
             Exit Sub
         End If
 
-        Dim sections() As String = ReadIniSectionKeys("Messfahrten", datei)
+        Dim messfahrten() As String = ReadIniSectionKeys("Messfahrten", datei)
 
         cmbMessfahrt.Items.Clear()
-        cmbMessfahrt.Items.AddRange(sections)
+        cmbMessfahrt.Items.AddRange(messfahrten)
         ' Setting Text raises cmbMessfahrt_TextChanged, so the first run is drawn here, while the
         ' constructor is still running and before Load. A section without keys draws nothing.
-        If sections.Length = 0 Then Exit Sub
+        If messfahrten.Length = 0 Then Exit Sub
         cmbMessfahrt.Text = CStr(cmbMessfahrt.Items(0))
     End Sub
 
@@ -181,7 +181,7 @@ Public Class frmMessfahrtdrift
         Chart1.ChartAreas(0).AxisY.TitleFont = font
         Chart1.ChartAreas(0).AxisX.TitleFont = font
 
-        ' This removes punkte and punkte2 from the chart, so adding the same series objects again
+        ' This removes punkte and punkteVerbesserung from the chart, so adding the same series objects again
         ' further down does not collide.
         Chart1.Series.Clear()
 
@@ -246,17 +246,17 @@ Public Class frmMessfahrtdrift
         minS = minzeit - 1
         maxS = maxzeit + 1
 
-        Dim ser As New Series
-        ser.ChartType = SeriesChartType.Line
+        Dim driftkurve As New Series
+        driftkurve.ChartType = SeriesChartType.Line
 
         'Driftkurve zeichnen
         For t As Double = zeit(0) To zeit(anzahlST - 1) Step 0.01
             ' Dividing by 24 turns an hour offset into days, e.g. an offset of 6 gives 0.25.
             Dim deltaT As Double = (t - zeit(0)) / 24
-            Dim s As Double = -(drift(3) * deltaT * deltaT * deltaT + drift(2) * deltaT * deltaT + drift(1) * deltaT + drift(0))
-            ser.Points.AddXY(t, s)
+            Dim driftwert As Double = -(drift(3) * deltaT * deltaT * deltaT + drift(2) * deltaT * deltaT + drift(1) * deltaT + drift(0))
+            driftkurve.Points.AddXY(t, driftwert)
         Next
-        Chart1.Series.Add(ser)
+        Chart1.Series.Add(driftkurve)
 
         With Chart1.ChartAreas(0)
             .AxisX.IntervalAutoMode = IntervalAutoMode.FixedCount
@@ -267,27 +267,27 @@ Public Class frmMessfahrtdrift
         End With
 
         punkte.Points.Clear()
-        punkte2.Points.Clear()
+        punkteVerbesserung.Points.Clear()
         punkte.ChartType = SeriesChartType.Point
         punkte.SmartLabelStyle.IsMarkerOverlappingAllowed = False
         punkte.SmartLabelStyle.MovingDirection = LabelAlignmentStyles.Bottom
         punkte.BorderColor = Color.White
 
         For i = 0 To anzahlST - 1
-            ' punkte2 sits on the same positions with transparent markers, so it only carries the
+            ' punkteVerbesserung sits on the same positions with transparent markers, so it only carries the
             ' v labels next to the point-number labels of punkte.
             punkte.Points.AddXY(zeit(i), verb(i) - schwere(i))
-            punkte2.Points.AddXY(zeit(i), verb(i) - schwere(i))
+            punkteVerbesserung.Points.AddXY(zeit(i), verb(i) - schwere(i))
             punkte.Points(i).Color = Color.Red
             punkte.Points(i).MarkerSize = 10
             punkte.Points(i).MarkerStyle = MarkerStyle.Circle
-            punkte2.Points(i).Color = Color.Transparent
+            punkteVerbesserung.Points(i).Color = Color.Transparent
         Next
 
         punkte.Font = font
-        punkte2.Font = font
+        punkteVerbesserung.Font = font
         Chart1.Series.Add(punkte)
-        Chart1.Series.Add(punkte2)
+        Chart1.Series.Add(punkteVerbesserung)
         For Each sr As Series In Chart1.Series
             sr.IsVisibleInLegend = False
         Next
@@ -321,15 +321,15 @@ Public Class frmMessfahrtdrift
     Private Sub BeschriftungVerbesserungen()
         For i As Integer = 0 To anzahlST - 1
             If verbesserungAktiv Then
-                punkte2.Points(i).Label = ""
+                punkteVerbesserung.Points(i).Label = ""
             Else
-                punkte2.Points(i).Label = "v = " & verb(i).ToString
+                punkteVerbesserung.Points(i).Label = "v = " & verb(i).ToString
                 If verb(i) >= 0 Then
-                    punkte2.Points(i).CustomProperties = "LabelStyle=Bottom"
-                    punkte2.Points(i).LabelForeColor = Color.Blue
+                    punkteVerbesserung.Points(i).CustomProperties = "LabelStyle=Bottom"
+                    punkteVerbesserung.Points(i).LabelForeColor = Color.Blue
                 Else
-                    punkte2.Points(i).LabelForeColor = Color.Red
-                    punkte2.Points(i).CustomProperties = "LabelStyle=Top"
+                    punkteVerbesserung.Points(i).LabelForeColor = Color.Red
+                    punkteVerbesserung.Points(i).CustomProperties = "LabelStyle=Top"
                 End If
             End If
         Next

@@ -31,7 +31,7 @@ Public Class frmUebersichtskarte
         End Set
     End Property
 
-    Public WriteOnly Property InititialisierungVariante() As String
+    Public WriteOnly Property InitialisierungVariante() As String
         Set(value As String)
             _variante = value
         End Set
@@ -55,12 +55,12 @@ Public Class frmUebersichtskarte
         ' An empty address means there is no map service. The user decides whether to go on
         ' without one or to close.
         If _wmsAdresse = "" Then
-            Dim loopVar As DialogResult
-            loopVar = MessageBox.Show("Möchten Sie ohne WMS-Dienst fortfahren?", "Hinweis", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-            If loopVar = DialogResult.Yes Then
+            Dim antwort As DialogResult
+            antwort = MessageBox.Show("Möchten Sie ohne WMS-Dienst fortfahren?", "Hinweis", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+            If antwort = DialogResult.Yes Then
                 'Selbst zugefügt
                 InitializeUebersichtskarte(_variante)
-            ElseIf loopVar = DialogResult.No Then
+            ElseIf antwort = DialogResult.No Then
                 Me.Close()
             End If
         Else
@@ -68,13 +68,13 @@ Public Class frmUebersichtskarte
             If CheckWmsAvailability(sender, e) = True Then
                 InitializeUebersichtskarte(_variante)
             Else
-                Dim loopVar As DialogResult
-                loopVar = MessageBox.Show("Möchten Sie ohne WMS-Dienst fortfahren?", "Hinweis", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-                If loopVar = DialogResult.Yes Then
+                Dim antwort As DialogResult
+                antwort = MessageBox.Show("Möchten Sie ohne WMS-Dienst fortfahren?", "Hinweis", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                If antwort = DialogResult.Yes Then
                     'Selbst zugefügt
                     _wmsAdresse = ""
                     InitializeUebersichtskarte(_variante)
-                ElseIf loopVar = DialogResult.No Then
+                ElseIf antwort = DialogResult.No Then
                     Me.Close()
                 End If
             End If
@@ -137,31 +137,31 @@ Public Class frmUebersichtskarte
             ' below reports it.
             gravDateiÜ.fahrten = New List(Of clsGravFahrtUebergabe)
             For Each fahrt As clsGravFahrt In _gravDatei.colFah
-                Dim fahrtBis As clsGravFahrtUebergabe = New clsGravFahrtUebergabe
-                fahrtBis.bezeichnung = fahrt.bezeichnung
-                fahrtBis.datum = fahrt.datum
+                Dim fahrtÜ As clsGravFahrtUebergabe = New clsGravFahrtUebergabe
+                fahrtÜ.bezeichnung = fahrt.bezeichnung
+                fahrtÜ.datum = fahrt.datum
 
-                gravDateiÜ.fahrten.Add(fahrtBis)
+                gravDateiÜ.fahrten.Add(fahrtÜ)
 
-                fahrtBis.geraete = New List(Of clsGravGerartUebergabe)
+                fahrtÜ.geraete = New List(Of clsGravGerartUebergabe)
                 For Each gerät As clsGravGerät In fahrt.colGeräte
-                    Dim gerätBis As New clsGravGerartUebergabe
-                    gerätBis.bezeichnung = gerät.bezeichnung
-                    fahrtBis.geraete.Add(gerätBis)
+                    Dim gerätÜ As New clsGravGerartUebergabe
+                    gerätÜ.bezeichnung = gerät.bezeichnung
+                    fahrtÜ.geraete.Add(gerätÜ)
 
-                    gerätBis.messungen = New List(Of clsGravMessungUebergabe)
+                    gerätÜ.messungen = New List(Of clsGravMessungUebergabe)
                     For Each messung As clsGravMessung In gerät.colMessungen
-                        Dim messungBis As New clsGravMessungUebergabe
-                        messungBis.indexP = messung.indexP
-                        messungBis.status = messung.status
-                        gerätBis.messungen.Add(messungBis)
+                        Dim messungÜ As New clsGravMessungUebergabe
+                        messungÜ.indexP = messung.indexP
+                        messungÜ.status = messung.status
+                        gerätÜ.messungen.Add(messungÜ)
 
-                        messungBis.ablessungen = New List(Of clsGravAblessungUebergabe)
+                        messungÜ.ablessungen = New List(Of clsGravAblessungUebergabe)
                         For Each ablesung As ClsGravAblesung In messung.colAblesungen
-                            Dim ablessungBis As New clsGravAblessungUebergabe
-                            ablessungBis.indexP = ablesung.indexP
-                            ablessungBis.uhrzeitHMS = ablesung.UhrzeitHMS
-                            messungBis.ablessungen.Add(ablessungBis)
+                            Dim ablesungÜ As New clsGravAblessungUebergabe
+                            ablesungÜ.indexP = ablesung.indexP
+                            ablesungÜ.uhrzeitHMS = ablesung.UhrzeitHMS
+                            messungÜ.ablessungen.Add(ablesungÜ)
                         Next
                     Next
                 Next
@@ -187,11 +187,11 @@ Public Class frmUebersichtskarte
 
             dateiübergabe.artAusgl = Me._artAusgl
 
-            Dim ser1 As XmlSerializer = New XmlSerializer(GetType(clsUebergabe))
+            Dim serialisierer As XmlSerializer = New XmlSerializer(GetType(clsUebergabe))
             ' Fixed file name, so each export overwrites the previous one.
             Dim dateiname As String = System.IO.Path.GetTempPath & "daten.xml"
-            Using myTextWriter1 As StreamWriter = New StreamWriter(dateiname)
-                ser1.Serialize(myTextWriter1, dateiübergabe)
+            Using writer As StreamWriter = New StreamWriter(dateiname)
+                serialisierer.Serialize(writer, dateiübergabe)
             End Using
 
             Dim cmdline = dateiname
@@ -201,12 +201,12 @@ Public Class frmUebersichtskarte
 
             ' The viewer inherits the current directory, so it runs in the application folder.
             ChDir(IO.Path.GetDirectoryName(Application.ExecutablePath))
-            Dim p As String = IO.Path.GetDirectoryName(Application.ExecutablePath)
+            Dim pfadGalileoUeb As String = IO.Path.GetDirectoryName(Application.ExecutablePath)
 
-            p = IO.Path.Combine(p, "GalileoUeb", "GalileoUeb.exe")
-            If File.Exists(p) Then
+            pfadGalileoUeb = IO.Path.Combine(pfadGalileoUeb, "GalileoUeb", "GalileoUeb.exe")
+            If File.Exists(pfadGalileoUeb) Then
                 ' Does not wait for the viewer, which keeps running after this form closes.
-                Call Process.Start(p, filename)
+                Call Process.Start(pfadGalileoUeb, filename)
             Else
                 MessageBox.Show("Datei GalileoUeb.EXE im Verzeichnis der Anwendung nicht gefunden")
             End If
