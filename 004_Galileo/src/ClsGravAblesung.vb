@@ -728,8 +728,7 @@ Korr_Feedb_Ende:
         ' Only a Win32Exception is caught. WaitForExit has no timeout, so the calling thread
         ' blocks until ETGTAB ends.
         Try
-            Dim exeDatei As String = pfad & "\etgtab.exe"
-            objProzess.StartInfo.FileName = exeDatei
+            objProzess.StartInfo.FileName = pfad & "\etgtab.exe"
             objProzess.StartInfo.UseShellExecute = False
             'Startverzeichnis + (wird bei ETGTAB benötigt)
             objProzess.StartInfo.WorkingDirectory = pfad
@@ -742,10 +741,9 @@ Korr_Feedb_Ende:
             objProzess.WaitForExit()
             objProzess.Close()
         Catch eWin32 As System.ComponentModel.Win32Exception
-            Dim fenFehler As System.ComponentModel.Win32Exception = eWin32
             'Schreibschutz aufheben
             System.IO.File.SetAttributes(pfadIndatNeu, System.IO.FileAttributes.Normal)
-            colFehler.Add(fenFehler.Message)
+            colFehler.Add(eWin32.Message)
             Return 1
         End Try
 
@@ -842,7 +840,6 @@ Korr_Feedb_Ende:
     ''' </summary>
     Private Sub DeleteCompatibility(ByVal exePath As String)
         Dim layersKey As String = "Software\Microsoft\Windows NT\CurrentVersion\AppCompatFlags\Layers"
-        Dim argsKey As String = "Software\Microsoft\Windows NT\CurrentVersion\AppCompatFlags\Layers"
         Using registryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(layersKey, True)
             If registryKey IsNot Nothing AndAlso registryKey.GetValue(exePath) IsNot Nothing Then
                 registryKey.DeleteValue(exePath)
@@ -1019,8 +1016,7 @@ Korr_Feedb_Ende:
         '
         Dim objProzess As New Process
         Try
-            Dim exeDatei As String = pfadEXE & "\et34-ana-v80-gnusim\x64_et34-ana-v80-gnusim.exe"
-            objProzess.StartInfo.FileName = exeDatei
+            objProzess.StartInfo.FileName = pfadEXE & "\et34-ana-v80-gnusim\x64_et34-ana-v80-gnusim.exe"
             objProzess.StartInfo.UseShellExecute = False
             ' Standard input is redirected so the prompts can be answered; output is read line by
             ' line until the stream ends, before WaitForExit.
@@ -1049,8 +1045,7 @@ Korr_Feedb_Ende:
             objProzess.WaitForExit()
             objProzess.Close()
         Catch eWin32 As System.ComponentModel.Win32Exception
-            Dim fenFehler As System.ComponentModel.Win32Exception = eWin32
-            colFehler.Add(fenFehler.Message)
+            colFehler.Add(eWin32.Message)
             Return 1
         End Try
 

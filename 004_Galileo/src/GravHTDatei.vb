@@ -61,8 +61,7 @@ Public Class clsGravHTdatei
         ' Index 0 holds only text before the first block line, usually empty, so it is skipped.
         For i As Integer = 1 To bloecke.Count - 1
             Dim htBlock As New clsGravHT
-            Dim meinHTarray As New ArrayList
-            htBlock.ht = meinHTarray
+            htBlock.ht = New ArrayList
 
             teilstring = bloecke(i).Split(delimiter, StringSplitOptions.RemoveEmptyEntries)
             ' Key is type+number+start, e.g. "1", "5", "01.01.2000" gives "1501.01.2000"; a

@@ -250,8 +250,7 @@ Public Class clsGravdatei
                                 fah.zeitoffset = CInt(felder(4))
                                 fah.beobachter = CStr(felder(5))
                                 fah.gAnzahl = CInt(felder(6))
-                                Dim clGerÄte As New Collection
-                                fah.colGeräte = clGerÄte
+                                fah.colGeräte = New Collection
                                 colFah.Add(fah, fah.bezeichnung)
                             End If
                         End If
@@ -271,8 +270,7 @@ Public Class clsGravdatei
                                     Geraet.typ = CStr(felder(1))
                                     Geraet.bezeichnung = CStr(felder(2))
                                     Geraet.polynom = CStr(felder(3))
-                                    Dim clMessungen As New Collection
-                                    Geraet.colMessungen = clMessungen
+                                    Geraet.colMessungen = New Collection
                                     ' The device name is the key, so two devices with the same
                                     ' name in one trip make Add throw.
                                     fah.colGeräte.Add(Geraet, Geraet.bezeichnung)
@@ -288,8 +286,7 @@ Public Class clsGravdatei
                                     Geraet.polynom = CStr(felder(3))
                                     Geraet.gravimetermassstab = CStr(felder(4))
                                     Geraet.hoehenbezug = CStr(felder(5))
-                                    Dim clMessungen As New Collection
-                                    Geraet.colMessungen = clMessungen
+                                    Geraet.colMessungen = New Collection
                                     fah.colGeräte.Add(Geraet, Geraet.bezeichnung)
                                 End If
                             End If
@@ -319,8 +316,7 @@ Public Class clsGravdatei
                                 mess.mf = CStr(felder(12))
                                 mess.zaehlwerk = CStr(felder(13))
 
-                                Dim clAbl As New Collection
-                                mess.colAblesungen = clAbl
+                                mess.colAblesungen = New Collection
                                 Geraet.colMessungen.Add(mess)
                             End If
                         End If

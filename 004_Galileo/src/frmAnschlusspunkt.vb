@@ -96,8 +96,7 @@ Public Class frmAnschlusspunkt
     Private Sub btAbbrechen_Click(sender As Object, e As EventArgs) Handles btAbbrechen.Click
         Dim i As Integer = 0
         For Each grpunkt As clsGravPunkt In gravPunktdatei.colGravPunkte
-            Dim zwischenpunkt As clsGravPunkt = zwischenSpeicher(i)
-            FelderKopieren(zwischenpunkt, grpunkt)
+            FelderKopieren(zwischenSpeicher(i), grpunkt)
             i += 1
         Next
         _inhaltChanged = False

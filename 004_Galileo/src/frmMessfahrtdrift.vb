@@ -153,8 +153,7 @@ Public Class frmMessfahrtdrift
                 inSection = String.Compare(line.Trim(), $"[{section}]", StringComparison.OrdinalIgnoreCase) = 0
             ElseIf inSection AndAlso line.Contains("=") Then
                 ' Annahme: keys und values getrennt durch "="
-                Dim key As String = line.Split("="c)(0).Trim()
-                keys.Add(key)
+                keys.Add(line.Split("="c)(0).Trim())
             End If
         Next
 
@@ -199,8 +198,7 @@ Public Class frmMessfahrtdrift
         Dim lst As New List(Of String)
         lst.Clear()
 
-        Dim tmp() As String = Globales.IniMF.Read("Messfahrten", cmbMessfahrt.Text, "", datei).Split(","c)
-        daten.AddRange(tmp)
+        daten.AddRange(Globales.IniMF.Read("Messfahrten", cmbMessfahrt.Text, "", datei).Split(","c))
         ' A text typed into the combo that is no key gives one empty field: nothing to draw until
         ' the text names a run with its 5 header fields and at least one station.
         If daten.Count < 9 Then Exit Sub

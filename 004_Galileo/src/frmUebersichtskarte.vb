@@ -194,10 +194,9 @@ Public Class frmUebersichtskarte
                 serialisierer.Serialize(writer, dateiübergabe)
             End Using
 
-            Dim cmdline = dateiname
             Dim filename As String
             ' Quoted so a temp path with spaces stays one argument.
-            filename = String.Format("""{0}""", cmdline)
+            filename = String.Format("""{0}""", dateiname)
 
             ' The viewer inherits the current directory, so it runs in the application folder.
             ChDir(IO.Path.GetDirectoryName(Application.ExecutablePath))
