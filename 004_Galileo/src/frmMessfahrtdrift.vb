@@ -83,13 +83,13 @@ Public Class frmMessfahrtdrift
     End Sub
 
     Private Sub chartMenuDatei_Click(sender As Object, e As EventArgs)
-        Dim d As New SaveFileDialog
-        d.InitialDirectory = "C:\"
-        d.Filter = "BMP-Dateien (*.bmp)|*.bmp"
-        d.FilterIndex = 1
+        Dim dlgDatei As New SaveFileDialog
+        dlgDatei.InitialDirectory = "C:\"
+        dlgDatei.Filter = "BMP-Dateien (*.bmp)|*.bmp"
+        dlgDatei.FilterIndex = 1
         Dim datei As String = ""
-        If d.ShowDialog = Windows.Forms.DialogResult.OK Then
-            datei = d.FileName
+        If dlgDatei.ShowDialog = Windows.Forms.DialogResult.OK Then
+            datei = dlgDatei.FileName
         End If
         ' The bitmap is rendered even when the dialog is cancelled, but it is written only if a
         ' file was chosen. SaveFileDialog accepts a new file name, and asks before an existing file
