@@ -197,8 +197,6 @@ Public Class ClsGravAblesung
                               ByVal objHt As clsGravHT) _
         As Integer
 
-        Dim x As Integer
-        Dim iStd As Integer
         Dim chSplitter() As Char = {CChar(" ")}
         Dim iFehler As Integer = 0
         Dim i As Integer
