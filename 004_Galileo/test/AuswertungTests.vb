@@ -1,8 +1,9 @@
 Imports System.Text.RegularExpressions
 
 ''' <summary>
-''' Jobs G2, G4, G6 and G7 through Galileo's main form, and the adjustment's branches (fixed and
-''' free datum, scale, a singular system) through frmMain's own Ausgleichung.
+''' Evaluation, procedure files, data content, data test and point list through Galileo's main
+''' form, and the adjustment's branches (fixed and free datum, scale, a singular system) through
+''' frmMain's own Ausgleichung.
 ''' </summary>
 Public Class AuswertungTests
     ''' <summary>The gravities from which the example survey was computed (README).</summary>
@@ -38,7 +39,7 @@ Public Class AuswertungTests
     End Sub
 
     <Fact>
-    Public Sub G4_ZwangsausgleichungMitDriftGibtWahreSchwerewerte()
+    Public Sub ZwangsausgleichungMitDriftGibtWahreSchwerewerte()
         Using u As New Umgebung
             Dim bericht = Auswerten(u, Sub(h)
                                            h.chkNachweisdatei.Checked = True
@@ -58,7 +59,7 @@ Public Class AuswertungTests
     End Sub
 
     <Fact>
-    Public Sub G4_FreieAusgleichungHaeltKlaffungenImMittelNull()
+    Public Sub FreieAusgleichungHaeltKlaffungenImMittelNull()
         Using u As New Umgebung
             Dim bericht = Auswerten(u, Sub(h) h.optAusgleichungFrei.Checked = True)
             Dim g = Schwerewerte(bericht)
@@ -89,7 +90,7 @@ Public Class AuswertungTests
     End Sub
 
     <Fact>
-    Public Sub G4_MassstabsunbekannteWirdGeschaetzt()
+    Public Sub MassstabsunbekannteWirdGeschaetzt()
         Using u As New Umgebung
             Dim bericht = Auswerten(u, Sub(h)
                                            h.optAusgleichungFrei.Checked = True
@@ -106,7 +107,7 @@ Public Class AuswertungTests
     End Sub
 
     <Fact>
-    Public Sub G2_VerfahrenSpeichernNeuUndOeffnen()
+    Public Sub VerfahrenSpeichernNeuUndOeffnen()
         Using u As New Umgebung
             Dim verfahren = u.Datei("netz1.ini")
             u.Einlesen()
@@ -140,7 +141,7 @@ Public Class AuswertungTests
     End Sub
 
     <Fact>
-    Public Sub G6_DateninhaltUndDatentestMeldetFehlendenPunkt()
+    Public Sub DateninhaltUndDatentestMeldetFehlendenPunkt()
         Using u As New Umgebung
             u.Einlesen()
             u.Haupt.Datentest.PerformClick()
@@ -166,7 +167,7 @@ Public Class AuswertungTests
     End Sub
 
     <Fact>
-    Public Sub G7_PunktlisteUndAlleFehlerDerPunktdatei()
+    Public Sub PunktlisteUndAlleFehlerDerPunktdatei()
         Using u As New Umgebung
             u.Einlesen()
             u.Optionen.txtAfisdatei.Text = u.Datei("afis.txt")
@@ -193,7 +194,7 @@ Public Class AuswertungTests
     End Sub
 
     <Fact>
-    Public Sub G3_G9_MessdateiLesenUndSpeichern()
+    Public Sub MessdateiLesenUndSpeichern()
         Using u As New Umgebung
             ' A stray short line, a name holding a comma, a reading in the four-field form with its
             ' own counter, and a run name read again after its suffixed form.
@@ -229,7 +230,7 @@ Public Class AuswertungTests
     End Sub
 
     <Fact>
-    Public Sub G3_G8_PunktdateiMitAnfuehrungszeichenUndKurzemLetztemFeld()
+    Public Sub PunktdateiMitAnfuehrungszeichenUndKurzemLetztemFeld()
         Using u As New Umgebung
             ' Point 2 named with a comma, point 3 with its code quoted, point 4 ending in a one-digit height.
             Dim ps = File.ReadAllLines(u.Datei("beispiel.ps"))
@@ -277,7 +278,7 @@ Public Class AuswertungTests
     End Sub
 
     <Fact>
-    Public Sub G4_GeraeteblockOhneGueltigkeitsdatenGiltImmer()
+    Public Sub GeraeteblockOhneGueltigkeitsdatenGiltImmer()
         Using u As New Umgebung
             ' A validity period written as "- -": from the earliest date, with no end.
             File.WriteAllText(u.Datei("beispiel.gs"), File.ReadAllText(u.Datei("beispiel.gs")).Replace("01.01.2000 31.12.2099", "- -"))
@@ -291,7 +292,7 @@ Public Class AuswertungTests
     End Sub
 
     <Fact>
-    Public Sub G4_MessungOhneAblesungenUndDriftbildEinesPunktes()
+    Public Sub MessungOhneAblesungenUndDriftbildEinesPunktes()
         Using u As New Umgebung
             ' Run 2 ends with a measurement that has no readings.
             File.AppendAllText(u.Datei("beispiel.ms"), "[M],9,""Messung Nr.9"",1,1234500001,,49.8,12.5,1000.6,0.200,12.4,PKW,0.002,3456" & vbLf)

@@ -1,8 +1,8 @@
-''' <summary>Jobs G8 and G10 through Galileo's own forms.</summary>
+''' <summary>The Anschlusspunkte dialog and the text viewer through Galileo's own forms.</summary>
 Public Class DialogeTests
 
     <Fact>
-    Public Sub G8_AnschlusspunkteSpeichernSchreibtPunktdateiAbbrechenNicht()
+    Public Sub AnschlusspunkteSpeichernSchreibtPunktdateiAbbrechenNicht()
         Using u As New Umgebung
             u.Einlesen()
             u.Dialoge.Bei("frmAnschlusspunkt") =
@@ -58,7 +58,7 @@ Public Class DialogeTests
     ''' the measurement file takes the text viewer branch as well.
     ''' </summary>
     <Fact>
-    Public Sub G10_DateienOhneGalileoEDImTextbetrachter()
+    Public Sub DateienOhneGalileoEDImTextbetrachter()
         Using u As New Umgebung
             u.Einlesen()
             u.Haupt.ToolStripButton4.PerformClick()

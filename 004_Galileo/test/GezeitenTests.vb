@@ -2,7 +2,7 @@ Imports System.Runtime.InteropServices
 Imports System.Text.RegularExpressions
 
 ''' <summary>
-''' Job G5: the evaluation's tide correction by each of the three methods of the options. Galileo
+''' The evaluation's tide correction by each of the three methods of the options. Galileo
 ''' runs as if started from a copy of the program folder (the tide programs are looked for beside
 ''' Galileo.exe, i.e. in Application.ExecutablePath's folder): Mono's mono_runtime_set_main_args
 ''' sets the argument 0 that ExecutablePath returns. The copy lacks the ETERNA control file, and
@@ -62,7 +62,7 @@ Public Class GezeitenTests
     End Sub
 
     <Fact>
-    Public Sub G5_GezeitenDllJeAblesezeit()
+    Public Sub GezeitenDllJeAblesezeit()
         Using u = Starte("Gezeitenberechnung=DLL")
             Dim gez = Gezeiten(u)
             Assert.Empty(u.Dialoge.Texte)
@@ -83,7 +83,7 @@ Public Class GezeitenTests
     End Sub
 
     <Fact>
-    Public Sub G5_GezeitenEtgtabMitKopieInsTemp()
+    Public Sub GezeitenEtgtabMitKopieInsTemp()
         ' The program's own copy folder, removed so that this run copies the files anew.
         Dim ablage = Path.Combine(Path.GetTempPath(), "ETGTAB")
         If Directory.Exists(ablage) Then Directory.Delete(ablage, True)
@@ -95,7 +95,7 @@ Public Class GezeitenTests
     End Sub
 
     <Fact>
-    Public Sub G5_GezeitenEternaNachStandardeinstellungen()
+    Public Sub GezeitenEternaNachStandardeinstellungen()
         Using u = Starte("")
             EternaStandardeinstellungen(u)
             Dim gez = Gezeiten(u)
@@ -106,7 +106,7 @@ Public Class GezeitenTests
     End Sub
 
     <Fact>
-    Public Sub G5_GezeitenEtgtabOhneEingabedateiImProgrammordner()
+    Public Sub GezeitenEtgtabOhneEingabedateiImProgrammordner()
         ' etgtab.inp is the caller's own output: neither the program folder nor the copy needs it beforehand.
         Dim ablage = Path.Combine(Path.GetTempPath(), "ETGTAB")
         If Directory.Exists(ablage) Then Directory.Delete(ablage, True)
@@ -123,7 +123,7 @@ Public Class GezeitenTests
     End Sub
 
     <Fact>
-    Public Sub G5_GezeitenEternaMitRelativemProjektordner()
+    Public Sub GezeitenEternaMitRelativemProjektordner()
         Using u = Starte("")
             EternaStandardeinstellungen(u)
             ' A project folder of one's own, named relative to ETERNA's working folder, holding its control file.

@@ -1,8 +1,8 @@
-''' <summary>Jobs G1, G2, G3, G4, G9, G11 and G12 through Galileo's own forms.</summary>
+''' <summary>Start, procedure fields, reading the files, evaluation settings, switching readings off, options and info through Galileo's own forms.</summary>
 Public Class StartTests
 
     <Fact>
-    Public Sub G1_StartLiestOptionenUndZuletztGeoeffneteVerfahren()
+    Public Sub StartLiestOptionenUndZuletztGeoeffneteVerfahren()
         Using u As New Umgebung("Freiluftgradiente=-0,3001" & vbLf & "Geraetedatei=OHNE" & vbLf & "[RecentFiles]" & vbLf & "0=/daten/netz1.ini" & vbLf)
             Assert.Equal("-0,3001", u.Optionen.txtFreiluftgradiente.Text)
             Assert.True(u.Optionen.optOhneGeraetedatei.Checked)
@@ -14,7 +14,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub G2_LeereFelderImVerfahrenUndMfEingabe()
+    Public Sub LeereFelderImVerfahrenUndMfEingabe()
         Using u As New Umgebung
             ' Two procedure files; in the second the Nachweis file and the work name are empty.
             Dim a = u.Datei("a.ini"), b = u.Datei("b.ini")
@@ -41,7 +41,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub G3_DatenEinlesenFaerbtKnopfGruen()
+    Public Sub DatenEinlesenFaerbtKnopfGruen()
         Using u As New Umgebung
             u.Einlesen()
             Assert.Empty(u.Dialoge.Texte)
@@ -57,7 +57,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub G3_FehlerhafteDateiWirdGemeldetUndKnopfBleibtRot()
+    Public Sub FehlerhafteDateiWirdGemeldetUndKnopfBleibtRot()
         Using u As New Umgebung
             File.WriteAllLines(u.Datei("kaputt.ms"), File.ReadAllLines(u.Datei("beispiel.ms")).Skip(1))
             u.Einlesen("kaputt.ms")
@@ -77,7 +77,7 @@ Public Class StartTests
     ''' evaluation.
     ''' </summary>
     <Fact>
-    Public Sub G4_DriftgradKlaffungenUndGrafikdateien()
+    Public Sub DriftgradKlaffungenUndGrafikdateien()
         Using u As New Umgebung
             File.AppendAllText(u.Datei("beispiel.ps"), "1234500005,0,100,000,50.96000,7.05000,100,60.000,100,,-0.3086,0.0,Punkt 5" & vbLf)
             Dim ms = File.ReadAllLines(u.Datei("beispiel.ms")).ToList()
@@ -109,7 +109,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub G9_AblesungAbschaltenSchreibtMessdatei()
+    Public Sub AblesungAbschaltenSchreibtMessdatei()
         Using u As New Umgebung
             u.Einlesen()
             u.Dialoge.Bei("frmAblesungen") =
@@ -128,7 +128,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub G11_OptionenSpeichernUndAllesAufStandard()
+    Public Sub OptionenSpeichernUndAllesAufStandard()
         Using u As New Umgebung
             u.Dialoge.Bei("FrmOptionen") =
                 Sub(f)
@@ -170,7 +170,7 @@ Public Class StartTests
     ''' that folder. A relative "ablage/karte" is split by the name derivation just like "C:\karte".
     ''' </summary>
     <Fact>
-    Public Sub G11_EternaOrdnerEineEbeneUnterDemLaufwerk()
+    Public Sub EternaOrdnerEineEbeneUnterDemLaufwerk()
         Using u As New Umgebung
             Dim vorher = Environment.CurrentDirectory
             Environment.CurrentDirectory = u.Ordner
@@ -208,7 +208,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub G12_InfoUndVersionspruefungOhneNetz()
+    Public Sub InfoUndVersionspruefungOhneNetz()
         Using u As New Umgebung
             Dim gezeigt = False
             u.Dialoge.Bei("FrmInfo") = Sub(f)
