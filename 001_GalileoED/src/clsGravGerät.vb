@@ -16,7 +16,7 @@ Public Class clsGravGerät
         indexF = na
         bezeichnung = na
         typ = "LCR"
-        polynom = CStr(1)
+        polynom = "1"
 
     End Sub
 

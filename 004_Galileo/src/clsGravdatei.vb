@@ -349,7 +349,7 @@ Public Class clsGravdatei
                                     abl.Feedback = CStr(felder(3))
                                     ' Four-field lines carry no active flag, so the reading counts
                                     ' as active.
-                                    abl.Aktiv = CStr(1)
+                                    abl.Aktiv = "1"
                                     mess.colAblesungen.Add(abl, abl.bezeichnung)
                                 ElseIf felder.Length = 5 Then
                                     ' Zwei umgekehrte Strukturen möglich
@@ -380,7 +380,7 @@ Public Class clsGravdatei
                                         abl.Zaehlwerk = CStr(felder(2))
                                         abl.Zaehlscheibe = CStr(felder(3))
                                         abl.Feedback = CStr(felder(4))
-                                        abl.Aktiv = CStr(1)
+                                        abl.Aktiv = "1"
                                         mess.colAblesungen.Add(abl, abl.bezeichnung)
                                     End If
                                 ElseIf felder.Length = 6 Then

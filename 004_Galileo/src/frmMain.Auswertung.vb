@@ -927,14 +927,14 @@ Partial Public Class frmMain
             ' method erg(ERG_ARTDRIFT) is only tested for being greater than 0. Unchecking drift sets it to
             ' 0.
             erg(ERG_TXTFEHLER) = "OK"            ' Fehlertext normal:ok
-            erg(ERG_ARTMASSSTAB) = CStr(0)
-            erg(ERG_UNBMASSSTAB) = CStr(0)
-            erg(ERG_ARTDRIFT) = CStr(2)
+            erg(ERG_ARTMASSSTAB) = "0"
+            erg(ERG_UNBMASSSTAB) = "0"
+            erg(ERG_ARTDRIFT) = "2"
             ' ERG_UNBDRIFT is an index into erg and, further down, also a PadLeft width and a
             ' Substring length. Changing the constant shifts report columns and the length of the
             ' Nachweis timestamp.
-            erg(ERG_UNBDRIFT) = CStr(0)          ' Anzahl der Drift-Parameter
-            erg(ERG_UNBNIVEAU) = CStr(0)
+            erg(ERG_UNBDRIFT) = "0"          ' Anzahl der Drift-Parameter
+            erg(ERG_UNBNIVEAU) = "0"
 
             For Each objFah In GravMessung.colFah
                 For Each objGms In objFah.colGeräte
@@ -959,15 +959,15 @@ Partial Public Class frmMain
             ' Ausgleichung call. These assignments therefore do not decide the adjustment type of
             ' either call.
             If optAusgleichungFest.Checked = True Then
-                erg(ERG_ARTAUSGL) = CStr(1)               ' Zwangsausgleichung
+                erg(ERG_ARTAUSGL) = "1"               ' Zwangsausgleichung
             End If
             If optAusgleichungFrei.Checked = True Then
 
-                erg(ERG_ARTAUSGL) = CStr(0)               ' Freie Ausgleichung
+                erg(ERG_ARTAUSGL) = "0"               ' Freie Ausgleichung
             End If
 
             If chkKorrDrift.Checked = False Then
-                erg(ERG_ARTDRIFT) = CStr(0)          ' Driftkorrektur aus = kein Unbekannter
+                erg(ERG_ARTDRIFT) = "0"          ' Driftkorrektur aus = kein Unbekannter
             End If
 
 
@@ -1064,7 +1064,7 @@ Partial Public Class frmMain
                 Next
                 ' The first (drift) adjustment always runs as a free adjustment with the single
                 ' fixed point chosen above, whatever adjustment type the user selected.
-                erg(ERG_ARTAUSGL) = CStr(0)                  ' Freie Ausgleichung
+                erg(ERG_ARTAUSGL) = "0"                  ' Freie Ausgleichung
                 Ausgleichung() ' 1. Ausgleichung
                 ' Tabelle: Verbesserung der Beobachtungen--------------------------------------------------------
 
@@ -1266,20 +1266,20 @@ Partial Public Class frmMain
             ' For the second adjustment, erg(ERG_ARTAUSGL) is 0 when Zwangsausgleichung is selected and 1
             ' otherwise.
             If optAusgleichungFest.Checked = True Then
-                erg(ERG_ARTAUSGL) = CStr(0)
+                erg(ERG_ARTAUSGL) = "0"
             Else
                 'Freier Ausgleich
-                erg(ERG_ARTAUSGL) = CStr(1)
+                erg(ERG_ARTAUSGL) = "1"
             End If
             ' No drift unknowns in the second adjustment. Drift is estimated only in the first
             ' one, and its result is already contained in wert.
-            erg(ERG_ARTDRIFT) = CStr(0)          ' keine Driftkorrektur
-            erg(ERG_ARTMASSSTAB) = CStr(0)
-            erg(ERG_UNBMASSSTAB) = CStr(0)
+            erg(ERG_ARTDRIFT) = "0"          ' keine Driftkorrektur
+            erg(ERG_ARTMASSSTAB) = "0"
+            erg(ERG_UNBMASSSTAB) = "0"
             ' The scale unknown is switched on in erg(ERG_ARTMASSSTAB) and erg(ERG_UNBMASSSTAB) only with Maßstabskorrektur.
             If chkKorrMassstab.Checked = True Then
-                erg(ERG_ARTMASSSTAB) = CStr(1)
-                erg(ERG_UNBMASSSTAB) = CStr(1)
+                erg(ERG_ARTMASSSTAB) = "1"
+                erg(ERG_UNBMASSSTAB) = "1"
             End If
             ' The second adjustment and all result tables depend on chkAusgleichung as well.
             If chkAusgleichung.Checked Then
