@@ -142,12 +142,12 @@ Partial Public Class frmMain
                         strWerteZeile = strWerteZeile & Format(baarda, "0").PadLeft(3, " ") 'art 1 Nivau 2zu bestimmender Kalibrierfaktor
                         strWerteZeile = strWerteZeile & Format(z, "0").PadLeft(3, " ")
                         strWerteZeile = strWerteZeile & Format(mPol, "0").PadLeft(3, " ")  ' laufindex des driftpolynomes
-                        strWerteZeile = strWerteZeile & Format(schwereP, "0.0000").PadLeft(ERG_RESTRIKTIONEN, " ")  'gerundeter Punktschwerewert
+                        strWerteZeile = strWerteZeile & Format(schwereP, "0.0000").PadLeft(13, " ")  'gerundeter Punktschwerewert
                         strWerteZeile = strWerteZeile & Format(dt, "0.0000").PadLeft(8, " ") ' laufzeit in Tagen
-                        strWerteZeile = strWerteZeile & Format(wert, "0.0000").PadLeft(ERG_UNBSCHWERE, " ")  ' schweredifferenz
+                        strWerteZeile = strWerteZeile & Format(wert, "0.0000").PadLeft(11, " ")  ' schweredifferenz
                         strWerteZeile = strWerteZeile & Format(gewicht, "0.00").PadLeft(6, " ")                   'gewicht
-                        strWerteZeile = strWerteZeile & F.datum.PadLeft(ERG_MESSUNGEN, " ") 'datum
-                        strWerteZeile = strWerteZeile & NM.zeitHMS.PadLeft(ERG_UNBDRIFT, " ")
+                        strWerteZeile = strWerteZeile & F.datum.PadLeft(12, " ") 'datum
+                        strWerteZeile = strWerteZeile & NM.zeitHMS.PadLeft(10, " ")
                         WerteArray.Add(strWerteZeile)
                         If [Error] <> 0 Then Ausgleichung = 3600 + [Error] : Exit Function ' EndFunktion disaster
                     Next NM
@@ -181,7 +181,7 @@ Partial Public Class frmMain
                     For irk = 0 To WerteArray.Count - 1
                         strZeile = WerteArray(irk)
                         Kommatext(strZeile, Felder)
-                        If Felder(1) = CStr(unbIndex) Then Fehler = "Schwerewertberechnung fehlgeschlagen bei Messung " & Felder(ERG_UNBDRIFT) & "  " & Felder(ERG_UNBSCHWERE)
+                        If Felder(1) = CStr(unbIndex) Then Fehler = "Schwerewertberechnung fehlgeschlagen bei Messung " & Felder(10) & "  " & Felder(11)
                     Next
                 End If
                 If kf > n And kf <= (n + m1) Then
@@ -189,7 +189,7 @@ Partial Public Class frmMain
                     For irk = 0 To WerteArray.Count - 1
                         strZeile = WerteArray(irk)
                         Kommatext(strZeile, Felder)
-                        If Felder(2) = CStr(unbIndex) Then Fehler = "Niveauberechnung fehlgeschlagen bei Messung " & Felder(ERG_UNBDRIFT) & "  " & Felder(ERG_UNBSCHWERE)
+                        If Felder(2) = CStr(unbIndex) Then Fehler = "Niveauberechnung fehlgeschlagen bei Messung " & Felder(10) & "  " & Felder(11)
                     Next
                 End If
                 If m2 > 0 And kf = (n + m1 + m2) Then Fehler = "Maßstansberechnung fehlgeschlagen."
@@ -201,7 +201,7 @@ Partial Public Class frmMain
                         strZeile = WerteArray(irk)
                         Kommatext(strZeile, Felder)
                         If Felder(4) = CStr(unbIndex) Then
-                            Fehler = "Driftberechnung fehlgeschlagen bei Messungfahrt " & Felder(ERG_UNBDRIFT)
+                            Fehler = "Driftberechnung fehlgeschlagen bei Messungfahrt " & Felder(10)
                             Exit For
                         End If
                     Next
@@ -250,13 +250,13 @@ Partial Public Class frmMain
                     z = z + mPol
                 Next NG
             Next F
-        Loop Until nn = ERG_UNBDRIFT Or q < 0.005
+        Loop Until nn = 10 Or q < 0.005
 
         ' * Abbruchkriterium * Anzahl n Iteration und gemessene maximale Verbesserungen
         ' 1. Abbruchkriterium Anzahl der Untersuchungsdurchläufe beendet oder
         ' 2. weil keine starken Verbesserungen mehr auftreten
 
-        If nn = ERG_UNBDRIFT Then
+        If nn = 10 Then
             Ausgleichung = 3590  'Warnung : Die (benötigte Anzahl) Iteration(s) zur Bestimmung des Ausgleiches wurden noch nicht erreicht. Erhöhen Sie das Iterationslimit.
         Else
             '* Ausgleichung der Beobachtungen

@@ -764,18 +764,17 @@ Partial Public Class frmMain
                         For Each objAbl In objMes.colAblesungen
 
                             tStr = objFah.datum
-                            ' The ERG_ constants double as column widths in this table.
-                            tStr = tStr & objAbl.UhrzeitHMS.PadLeft(ERG_UNBDRIFT)
+                            tStr = tStr & objAbl.UhrzeitHMS.PadLeft(10)
                             tStr = tStr & objAbl.Zaehlwerk.PadLeft(6)
                             tStr = tStr & objAbl.Zaehlscheibe.PadLeft(6)
 
                             ' A five-blank string padded to 8 gives eight blanks as a spacer
                             ' column.
                             tStr = tStr & "     ".PadLeft(8)
-                            tStr = tStr & Format(objAbl.korrFeedb, "0.0000").PadLeft(ERG_MESSUNGEN)
-                            tStr = tStr & Format(objAbl.korrGez, "0.0000").PadLeft(ERG_UNBSCHWERE)
-                            tStr = tStr & Format(objAbl.korrDruck, "0.0000").PadLeft(ERG_UNBSCHWERE)
-                            tStr = tStr & Format(objAbl.korrHoehe, "0.0000").PadLeft(ERG_UNBSCHWERE)
+                            tStr = tStr & Format(objAbl.korrFeedb, "0.0000").PadLeft(12)
+                            tStr = tStr & Format(objAbl.korrGez, "0.0000").PadLeft(11)
+                            tStr = tStr & Format(objAbl.korrDruck, "0.0000").PadLeft(11)
+                            tStr = tStr & Format(objAbl.korrHoehe, "0.0000").PadLeft(11)
                             tStr = tStr & Format(objAbl.korrWert, "0.0000").PadLeft(35)
 
                             DruckZeile(arrProtokoll,
@@ -930,9 +929,6 @@ Partial Public Class frmMain
             erg(ERG_ARTMASSSTAB) = "0"
             erg(ERG_UNBMASSSTAB) = "0"
             erg(ERG_ARTDRIFT) = "2"
-            ' ERG_UNBDRIFT is an index into erg and, further down, also a PadLeft width and a
-            ' Substring length. Changing the constant shifts report columns and the length of the
-            ' Nachweis timestamp.
             erg(ERG_UNBDRIFT) = "0"          ' Anzahl der Drift-Parameter
             erg(ERG_UNBNIVEAU) = "0"
 
@@ -1150,12 +1146,12 @@ Partial Public Class frmMain
                             ' This lists every measurement whose status is not "0", including
                             ' those without an active reading.
                             If objMes.status <> "0" Then
-                                tStr = objMes.indexP.PadLeft(ERG_UNBDRIFT)
+                                tStr = objMes.indexP.PadLeft(10)
                                 tStr = tStr & "  " & objMes.zeitHMS
-                                tStr = tStr & Format(objMes.wert, "0.0000").PadLeft(ERG_UNBSCHWERE)
+                                tStr = tStr & Format(objMes.wert, "0.0000").PadLeft(11)
                                 tStr = tStr & Format(objMes.verb, "0.0000").PadLeft(9)
                                 tStr = tStr & Format(objMes.drift, "0.0000").PadLeft(9)
-                                tStr = tStr & Format(objMes.wert + objMes.drift, "0.0000").PadLeft(ERG_MESSUNGEN)
+                                tStr = tStr & Format(objMes.wert + objMes.drift, "0.0000").PadLeft(12)
                                 DruckZeile(arrProtokoll,
                                            Uhrzeit,
                                            tStr,
@@ -1331,7 +1327,7 @@ Partial Public Class frmMain
                                    Seitennummer,
                                    UNTERTRENNZEILE,
                                    TRENNZEILE)
-                        tStr = "Niveau: " & Format(objGms.niveau, "0.0000").PadLeft(ERG_UNBSCHWERE) & " mGal"
+                        tStr = "Niveau: " & Format(objGms.niveau, "0.0000").PadLeft(11) & " mGal"
                         tStr = tStr & ", mF: " & Format(objGms.mfNiveau, "0.0000").PadLeft(6) & " mGal"
                         DruckZeile(arrProtokoll,
                                    Uhrzeit,
@@ -1385,16 +1381,16 @@ Partial Public Class frmMain
                             ' status, this table also requires an active reading.
                             If objMes.status <> "0" And PruefenObMindestensEineAblesungEinerMessungAktivIst(objMes) Then
 
-                                tStr = objMes.indexP.PadLeft(ERG_UNBDRIFT)
-                                tStr = tStr & objMes.zeitHMS.PadLeft(ERG_UNBDRIFT)
-                                tStr = tStr & Format(objMes.wert, "0.0000").PadLeft(ERG_UNBSCHWERE)
+                                tStr = objMes.indexP.PadLeft(10)
+                                tStr = tStr & objMes.zeitHMS.PadLeft(10)
+                                tStr = tStr & Format(objMes.wert, "0.0000").PadLeft(11)
 
                                 ' Oversized values print as asterisks of the column width, so a
                                 ' single outlier does not shift the columns after it.
                                 If Math.Abs(objMes.wertAusg) > 9999 Then
                                     tStr = tStr & "  *********"
                                 Else
-                                    tStr = tStr & Format(objMes.wertAusg, "0.0000").PadLeft(ERG_UNBSCHWERE)
+                                    tStr = tStr & Format(objMes.wertAusg, "0.0000").PadLeft(11)
                                 End If
                                 ' dZwischenwert is reused here for the mean error before
                                 ' adjustment: mf times the same factor used for the weight. A
@@ -1409,7 +1405,7 @@ Partial Public Class frmMain
                                 If Math.Abs(objMes.verb) > 999 Then
                                     tStr = tStr & "     ******"
                                 Else
-                                    tStr = tStr & Format(objMes.verb, "0.0000").PadLeft(ERG_UNBSCHWERE)
+                                    tStr = tStr & Format(objMes.verb, "0.0000").PadLeft(11)
                                 End If
 
                                 'redundanzzahl
@@ -1426,7 +1422,7 @@ Partial Public Class frmMain
                                     If Math.Abs(objMes.einfluss) > 1 Then
                                         tStr = tStr & "     ******"
                                     Else
-                                        tStr = tStr & Format(objMes.einfluss, "0.0000").PadLeft(ERG_UNBSCHWERE)
+                                        tStr = tStr & Format(objMes.einfluss, "0.0000").PadLeft(11)
                                     End If
 
                                 Else
@@ -1439,7 +1435,7 @@ Partial Public Class frmMain
                                     If Math.Abs(objMes.grobFehler) > 99999 Then
                                         tStr = tStr & "  *********"
                                     Else
-                                        tStr = tStr & Format(objMes.grobFehler, "0.0000").PadLeft(ERG_UNBSCHWERE)
+                                        tStr = tStr & Format(objMes.grobFehler, "0.0000").PadLeft(11)
                                     End If
                                 Else
                                     tStr = tStr & "           "
@@ -1482,7 +1478,7 @@ Partial Public Class frmMain
                            "Abkürzungen:",
                            Zeilen,
                            NBlatt,
-                           ERG_MESSUNGEN,
+                           12,
                            Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
@@ -1613,7 +1609,7 @@ Partial Public Class frmMain
                     tStr = "Maßstab ist Arbeitsgebietsbezogen = "
                     ' erg(ERG_MASSSTAB) holds the deviation of the scale, and 1 is added for printing:
                     ' 0.000012 prints as 1.000012. erg(ERG_MFMASSSTAB) prints as sM.
-                    tStr = tStr & Format(1 + erg(ERG_MASSSTAB), "0.000000").PadLeft(ERG_UNBSCHWERE)
+                    tStr = tStr & Format(1 + erg(ERG_MASSSTAB), "0.000000").PadLeft(11)
                     tStr = tStr & ", sM= " & Format(0 + erg(ERG_MFMASSSTAB), "0.000000")
                     DruckZeile(arrProtokoll,
                                Uhrzeit,
@@ -1699,14 +1695,14 @@ Partial Public Class frmMain
                     Else
                         tStr = "AP "
                     End If
-                    tStr = tStr & objPkt.pkz.PadLeft(ERG_UNBDRIFT)
+                    tStr = tStr & objPkt.pkz.PadLeft(10)
                     ' Result column: the adjusted value for new points (ap "0") and for every
                     ' point in a free adjustment. In a constrained adjustment the connection
                     ' points show their given schwere.
                     If optAusgleichungFrei.Checked = True Or objPkt.ap = "0" Then
-                        tStr = tStr & Format(objPkt.ergebnis, "0.0000").PadLeft(ERG_RESTRIKTIONEN)
+                        tStr = tStr & Format(objPkt.ergebnis, "0.0000").PadLeft(13)
                     Else
-                        tStr = tStr & Format(objPkt.schwere, "0.0000").PadLeft(ERG_RESTRIKTIONEN)
+                        tStr = tStr & Format(objPkt.schwere, "0.0000").PadLeft(13)
                     End If
                     If objPkt.ap = "0" Then
                         'Verbesserung...
@@ -1783,7 +1779,7 @@ Partial Public Class frmMain
                     End If
 
                     tStr = tStr & objPkt.sst.PadLeft(5)
-                    tStr = tStr & Format(Val(objPkt.hoehe), "0.000").PadLeft(ERG_UNBDRIFT)
+                    tStr = tStr & Format(Val(objPkt.hoehe), "0.000").PadLeft(10)
                     tStr = tStr & objPkt.hst.PadLeft(5)
 
                     tStr = tStr & txtOrdnung.Text.PadLeft(4)
@@ -1794,7 +1790,7 @@ Partial Public Class frmMain
                     ' "dd.MM.yyyy". Under another date format it cuts out a different part.
                     tStr = tStr & "      " & Date.FromOADate(objPkt.dMessung).ToString.Substring(3, 7)
                     tStr = tStr & Format(objPkt.hMessung, "0.000").PadLeft(8)
-                    tStr = tStr & Format(objPkt.dh, "0.000").PadLeft(ERG_UNBSCHWERE)
+                    tStr = tStr & Format(objPkt.dh, "0.000").PadLeft(11)
 
                     DruckZeile(arrProtokoll,
                                Uhrzeit,
@@ -1977,7 +1973,7 @@ Partial Public Class frmMain
                            "",
                            Zeilen,
                            NBlatt,
-                           ERG_TXTFEHLER,
+                           20,
                            Seitennummer,
                            UNTERTRENNZEILE,
                            TRENNZEILE)
@@ -2236,9 +2232,9 @@ Partial Public Class frmMain
                     If objPkt.ap = "0" Then
                         tStr = objPkt.ap
                         tStr = tStr & "," & objPkt.pkz
-                        tStr = tStr & "," & Format(objPkt.ergebnis, "0.000").PadLeft(ERG_UNBDRIFT)
+                        tStr = tStr & "," & Format(objPkt.ergebnis, "0.000").PadLeft(10)
                         tStr = tStr & "," & txtSST.Text
-                        tStr = tStr & "," & Format(objPkt.hoehe, "0.000").PadLeft(ERG_UNBDRIFT)
+                        tStr = tStr & "," & Format(objPkt.hoehe, "0.000").PadLeft(10)
                         tStr = tStr & "," & objPkt.hst
                         tStr = tStr & "," & txtOrdnung.Text
                         tStr = tStr & "," & txtStufe.Text
@@ -2246,17 +2242,16 @@ Partial Public Class frmMain
                         tStr = tStr & "," & Format(objPkt.dh, "0.00").PadLeft(6)
                         tStr = tStr & "," & txtArbeitsnummer.Text
                         tStr = tStr & "," & Date.FromOADate(objPkt.dMessung).ToString.Substring(3, 7)
-                        ' The current date and time are cut to ERG_UNBDRIFT characters, so that
-                        ' constant also sets this field's length.
-                        tStr = tStr & "," & Now.ToString.Substring(0, ERG_UNBDRIFT)
+                        ' The current date and time are cut to 10 characters.
+                        tStr = tStr & "," & Now.ToString.Substring(0, 10)
                         arrNachweis.Add(tStr)
                     End If
                     If objPkt.ap = "1" Then
                         tStr = objPkt.ap
                         tStr = tStr & "," & objPkt.pkz
-                        tStr = tStr & "," & Format(objPkt.schwere, "0.000").PadLeft(ERG_UNBDRIFT)
+                        tStr = tStr & "," & Format(objPkt.schwere, "0.000").PadLeft(10)
                         tStr = tStr & "," & objPkt.sst
-                        tStr = tStr & "," & Format(objPkt.hoehe, "0.000").PadLeft(ERG_UNBDRIFT)
+                        tStr = tStr & "," & Format(objPkt.hoehe, "0.000").PadLeft(10)
                         tStr = tStr & "," & objPkt.hst
                         tStr = tStr & ","
                         tStr = tStr & ","
@@ -2264,7 +2259,7 @@ Partial Public Class frmMain
                         tStr = tStr & "," & Format(objPkt.dh, "0.00").PadLeft(6)
                         tStr = tStr & "," & txtArbeitsnummer.Text
                         tStr = tStr & "," & Date.FromOADate(objPkt.dMessung).ToString.Substring(3, 7)
-                        tStr = tStr & "," & Now.ToString.Substring(0, ERG_UNBDRIFT)
+                        tStr = tStr & "," & Now.ToString.Substring(0, 10)
                         arrNachweis.Add(tStr)
                     End If
                 Next

@@ -28,9 +28,9 @@ Partial Public Class frmMain
         If colFehler.Count > 0 Then
             For i = 1 To colFehler.Count
                 strError = strError & colFehler.Item(i) & vbNewLine
-                ' At most ERG_UNBDRIFT (10) messages are listed per file. The count on the summary
+                ' At most 10 messages are listed per file. The count on the summary
                 ' line is still the full number.
-                If i = ERG_UNBDRIFT Then Exit For
+                If i = 10 Then Exit For
             Next i
             strError = strError & vbNewLine & colFehler.Count & " Fehler beim Lesen der Messdatendatei."
         End If
@@ -51,7 +51,7 @@ Partial Public Class frmMain
         If colFehler.Count > bisher Then
             For i = bisher + 1 To colFehler.Count
                 strError = strError & colFehler.Item(i) & vbNewLine
-                If i = bisher + ERG_UNBDRIFT Then Exit For
+                If i = bisher + 10 Then Exit For
             Next i
             strError = strError & vbNewLine & (colFehler.Count - bisher) & " Fehler beim Lesen der Punktdatendatei."
         End If
@@ -64,7 +64,7 @@ Partial Public Class frmMain
             If colFehler.Count > bisher Then
                 For i = bisher + 1 To colFehler.Count
                     strError = strError & colFehler.Item(i) & vbNewLine
-                    If i = bisher + ERG_UNBDRIFT Then Exit For
+                    If i = bisher + 10 Then Exit For
                 Next i
                 strError = strError & vbNewLine & (colFehler.Count - bisher) & " Fehler beim Lesen der Gerätedatendatei."
             End If
@@ -251,32 +251,31 @@ Partial Public Class frmMain
                     DruckZeile(datei, ausdatum, _
                                "========================================================================================================================", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
                 End If
-                ' A zero gravity value prints as a blank field of 15 spaces, the same width as
-                ' ERG_REDKONT, so the later columns stay aligned.
+                ' A zero gravity value prints as a blank field of 15 spaces, the same width as a
+                ' value, so the later columns stay aligned.
                 If objPkt.schwere = 0 Then
                     Schwere = "               "
                 Else
-                    Schwere = Format(Val(objPkt.schwere), "0.0000").PadLeft(ERG_REDKONT)
+                    Schwere = Format(Val(objPkt.schwere), "0.0000").PadLeft(15)
                 End If
-                ' A zero gradient prints as a blank field of 10 spaces, the same width as
-                ' ERG_UNBDRIFT.
+                ' A zero gradient prints as a blank field of 10 spaces, the same width as a value.
                 If objPkt.gradiente = 0 Then
                     Gradiente = "          "
                 Else
-                    Gradiente = Format(Val(objPkt.gradiente), "0.0000").PadLeft(ERG_UNBDRIFT)
+                    Gradiente = Format(Val(objPkt.gradiente), "0.0000").PadLeft(10)
                 End If
                 DruckZeile(datei, ausdatum, _
-                           objPkt.pkz.PadLeft(ERG_UNBDRIFT) & "  " & _
-                           Format(Val(objPkt.breite), "0.00000000").PadLeft(ERG_MESSUNGEN) & "  " & _
-                           Format(Val(objPkt.laenge), "0.00000000").PadLeft(ERG_MESSUNGEN) & "  " & _
-                           Format(Val(objPkt.hoehe), "0.000").PadLeft(ERG_UNBDRIFT) & "  " & _
-                           Schwere.PadLeft(ERG_REDKONT) & "  " & _
-                           Gradiente.PadLeft(ERG_UNBDRIFT) & "       " & _
+                           objPkt.pkz.PadLeft(10) & "  " & _
+                           Format(Val(objPkt.breite), "0.00000000").PadLeft(12) & "  " & _
+                           Format(Val(objPkt.laenge), "0.00000000").PadLeft(12) & "  " & _
+                           Format(Val(objPkt.hoehe), "0.000").PadLeft(10) & "  " & _
+                           Schwere.PadLeft(15) & "  " & _
+                           Gradiente.PadLeft(10) & "       " & _
                            objPkt.pst.PadLeft(1) & "   " & _
                            objPkt.lst.PadLeft(3) & "   " & _
                            objPkt.hst.PadLeft(3) & "   " & _
                            objPkt.sst.PadLeft(3) & "   " & _
-                           Format(Val(objPkt.dh), "0.000").PadLeft(ERG_MESSUNGEN), _
+                           Format(Val(objPkt.dh), "0.000").PadLeft(12), _
                            nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
                 zeilezaehler += 1
             Next objPkt

@@ -167,8 +167,8 @@ Partial Public Class frmMain
         Else
             For i = 1 To GravPunkte.colGravPunkte.Count
                 With GravPunkte.colGravPunkte(i)
-                    ' A point code must be exactly ERG_UNBDRIFT, that is 10, characters long.
-                    If .pkz.Length <> ERG_UNBDRIFT Then
+                    ' A point code must be exactly 10 characters long.
+                    If .pkz.Length <> 10 Then
                         hDatentest = 1532
                         Fehlerpunkt = "Punkt: " & CStr(.pkz) & " hat kein passendes Punktkennzeichen"
                         DruckZeile(datei, strZeit, Fehlerpunkt, Zeilenzaehler, Zeilen, 1, Seitenzaehler, stLinie, stDoppellinie)
@@ -269,14 +269,14 @@ Partial Public Class frmMain
                             ' independent of the culture's decimal separator. Each coefficient
                             ' takes 20 columns, so 0.5 becomes "0.5000000000" with 8 leading
                             ' spaces.
-                            d = CDbl(messdatei.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(1)).ToString("0.0000000000").PadLeft(ERG_TXTFEHLER).Replace(",", ".")
+                            d = CDbl(messdatei.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(1)).ToString("0.0000000000").PadLeft(20).Replace(",", ".")
                             strZeile += d & ","
 
-                            d = CDbl(messdatei.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(2)).ToString("0.0000000000").PadLeft(ERG_TXTFEHLER).Replace(",", ".")
+                            d = CDbl(messdatei.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(2)).ToString("0.0000000000").PadLeft(20).Replace(",", ".")
                             strZeile += d & ","
-                            d = CDbl(messdatei.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(3)).ToString("0.0000000000").PadLeft(ERG_TXTFEHLER).Replace(",", ".")
+                            d = CDbl(messdatei.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(3)).ToString("0.0000000000").PadLeft(20).Replace(",", ".")
                             strZeile += d & ","
-                            d = CDbl(messdatei.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(4)).ToString("0.0000000000").PadLeft(ERG_TXTFEHLER).Replace(",", ".")
+                            d = CDbl(messdatei.colFah(FahrtNr).colGeräte(GeräteNr).npolynom(4)).ToString("0.0000000000").PadLeft(20).Replace(",", ".")
                             strZeile += d & ","
 
                             'Messungen der Fahrt abspeichern
@@ -340,9 +340,9 @@ Partial Public Class frmMain
                     ' Points with ap = "0" write the computed ergebnis, all others their schwere
                     ' value, each in 12 columns.
                     If Punkt.ap = "0" Then
-                        strZeile = Punkt.ergebnis.ToString("0.00000").PadLeft(ERG_MESSUNGEN).Replace(",", ".")
+                        strZeile = Punkt.ergebnis.ToString("0.00000").PadLeft(12).Replace(",", ".")
                     Else
-                        strZeile = Punkt.schwere.ToString("0.00000").PadLeft(ERG_MESSUNGEN).Replace(",", ".")
+                        strZeile = Punkt.schwere.ToString("0.00000").PadLeft(12).Replace(",", ".")
                     End If
 
                     strZeile = Punkt.pkz & "=" & strZeile
@@ -377,7 +377,7 @@ Partial Public Class frmMain
                 For PunktNr = 1 To punktdatei.colGravPunkte.Count
                     Punkt = punktdatei.colGravPunkte(PunktNr)
                     ' A decimal point, as in the other sections, whatever the culture.
-                    txtobj.Add(Punkt.pkz & "=" & Punkt.klaffung.ToString("0.00000").PadLeft(ERG_MESSUNGEN).Replace(",", "."))
+                    txtobj.Add(Punkt.pkz & "=" & Punkt.klaffung.ToString("0.00000").PadLeft(12).Replace(",", "."))
                 Next
                 System.IO.File.AppendAllLines(Polynomdatei, txtobj)
             Finally

@@ -27,10 +27,9 @@ Partial Public Class frmMain
     ''' </summary>
     Public erg(20) As String                      ' dient der Ablage der Ergebnisse (maximal 11 Unbekannte und Kovarianzen max. 2. Grades)
     ''' <summary>
-    ''' Bounds are ERG_UNBSCHWERE - 1, so the table is 11 by 11 with indices 0 to 10; changing the
-    ''' constant resizes it.
+    ''' The table is 11 by 11, with indices 0 to 10.
     ''' </summary>
-    Public iter(ERG_UNBSCHWERE - 1, ERG_UNBSCHWERE - 1) As String		' dient der Bearbeitung mehrerer Regressionsanalysen in Serie
+    Public iter(10, 10) As String		' dient der Bearbeitung mehrerer Regressionsanalysen in Serie
 
     Public Sub New()
         InitializeComponent()
