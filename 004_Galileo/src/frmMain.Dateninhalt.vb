@@ -175,15 +175,15 @@ Partial Public Class frmMain
         For Each objFah In Me.GravMessung.colFah
 
             ' Titel der Datei
-            DruckKopf(datei, ausdatum, nZeile, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, " ", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "Messfahrt Titel:", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "  " & objFah.bezeichnung, nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "Datum:", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "  " & objFah.datum, nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "Zeitkorrektur:", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "  " & Format(objFah.zeitbezug, "0") & " Stunden " & Format(objFah.zeitoffset, "0.00") & " Stunden Versatz", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "------------------------------------------------------------------------------------------------------------------------", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+            DruckKopf(datei, ausdatum, nZeile, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, " ", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, "Messfahrt Titel:", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, "  " & objFah.bezeichnung, nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, "Datum:", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, "  " & objFah.datum, nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, "Zeitkorrektur:", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, "  " & Format(objFah.zeitbezug, "0") & " Stunden " & Format(objFah.zeitoffset, "0.00") & " Stunden Versatz", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, UNTERTRENNZEILE, nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
 
             For Each objGms In objFah.colGeräte
 
@@ -197,17 +197,17 @@ Partial Public Class frmMain
                         "Gravimeter                  : " & objGms.typ & ", " & objGms.bezeichnung & vbCrLf & _
                         "Meteorologie (Temp, Druck)  : " & Format(Val(objMes.lufttemperatur), "0.0").PadLeft(4) & " °Celsius, " & Format(Val(objMes.luftdruck), "0.0").PadLeft(6) & " hPa" & vbCrLf & _
                         "Gravimeter über Vermarkung  : " & Format(Val(objMes.hoehe), "0.000").PadLeft(6) & " m", _
-                        nZeile, mZeile, 5, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+                        nZeile, mZeile, 5, nSeite, UNTERTRENNZEILE, TRENNZEILE)
                     For Each objAbl In objMes.colAblesungen
                         nAblesung = nAblesung + 1
                         DruckZeile(datei, ausdatum, nAblesung.ToString.PadLeft(2) & ".Ablesung                 : " & _
                                    objAbl.UhrzeitHMS.PadLeft(8) & _
                                    Format(Val(objAbl.Zaehlwerk), "0").PadLeft(6) & _
                                    Format(Val(objAbl.Zaehlscheibe), "0").PadLeft(6) & _
-                                   Format(Val(objAbl.Feedback), "0.000").PadLeft(6), nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+                                   Format(Val(objAbl.Feedback), "0.000").PadLeft(6), nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
                     Next
 
-                    DruckZeile(datei, ausdatum, "------------------------------------------------------------------------------------------------------------------------", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+                    DruckZeile(datei, ausdatum, UNTERTRENNZEILE, nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
                     ' Reading numbers start again at 1 for each measurement.
                     nAblesung = 0
                 Next objMes
@@ -231,7 +231,7 @@ Partial Public Class frmMain
         ' With no points left after pruning, this whole section, including the header and the
         ' abbreviation legend, is left out.
         If GravPunkte.colGravPunkte.Count > 0 Then
-            DruckKopf(datei, ausdatum, nZeile, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+            DruckKopf(datei, ausdatum, nZeile, nSeite, UNTERTRENNZEILE, TRENNZEILE)
 
             For Each objPkt In GravPunkte.colGravPunkte
 
@@ -239,17 +239,17 @@ Partial Public Class frmMain
                 ' before points 1, 51, 101 and so on. CDbl throws on non-numeric text. With 0 the
                 ' Mod gives NaN, and no header is printed at all.
                 If (zeilezaehler Mod CDbl(FrmOptionen.txtZeilenBlatt.Text)) = 0 Then
-                    DruckZeile(datei, ausdatum, " ", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+                    DruckZeile(datei, ausdatum, " ", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
 
                     ' Überschrift der Liste
                     DruckZeile(datei, ausdatum, _
-                               "                Geogr.        Geogr.                                   Schwere-                               Höhendiff.", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+                               "                Geogr.        Geogr.                                   Schwere-                               Höhendiff.", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
                     DruckZeile(datei, ausdatum, _
-                               "       PKZ      Breite        Länge          Höhe       Schwerewert    gradient                               Festlegung", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+                               "       PKZ      Breite        Länge          Höhe       Schwerewert    gradient                               Festlegung", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
                     DruckZeile(datei, ausdatum, _
-                               "                [Grad]        [Grad]         [m]           [mGal]      [mGal/m]     PST   LST   HST   SST     - Boden[m]", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+                               "                [Grad]        [Grad]         [m]           [mGal]      [mGal/m]     PST   LST   HST   SST     - Boden[m]", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
                     DruckZeile(datei, ausdatum, _
-                               "========================================================================================================================", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+                               TRENNZEILE, nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
                 End If
                 ' A zero gravity value prints as a blank field of 15 spaces, the same width as a
                 ' value, so the later columns stay aligned.
@@ -276,27 +276,27 @@ Partial Public Class frmMain
                            objPkt.hst.PadLeft(3) & "   " & _
                            objPkt.sst.PadLeft(3) & "   " & _
                            Format(Val(objPkt.dh), "0.000").PadLeft(12), _
-                           nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+                           nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
                 zeilezaehler += 1
             Next objPkt
             DruckZeile(datei, ausdatum, _
-                       "========================================================================================================================", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+                       TRENNZEILE, nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
 
             DruckZeile(datei, ausdatum, _
-                       "Abkürzungen:", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+                       "Abkürzungen:", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
             DruckZeile(datei, ausdatum, _
-                       "PKZ = Punktkennzeichen", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+                       "PKZ = Punktkennzeichen", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
 
             DruckZeile(datei, ausdatum, _
-                       "PST = Punktstatus", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+                       "PST = Punktstatus", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
             DruckZeile(datei, ausdatum, _
-                       "LST = Lagestatus", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+                       "LST = Lagestatus", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
             DruckZeile(datei, ausdatum, _
-                       "HST = Höhenstatus", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+                       "HST = Höhenstatus", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
             DruckZeile(datei, ausdatum, _
-                       "SST = Schwerestatus", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+                       "SST = Schwerestatus", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
 
-            DruckZeile(datei, ausdatum, "------------------------------------------------------------------------------------------------------------------------", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+            DruckZeile(datei, ausdatum, UNTERTRENNZEILE, nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
 
         End If
 
@@ -320,46 +320,46 @@ Partial Public Class frmMain
 
 
             ' Titel der Datei
-            DruckKopf(datei, ausdatum, nZeile, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+            DruckKopf(datei, ausdatum, nZeile, nSeite, UNTERTRENNZEILE, TRENNZEILE)
 
-            DruckZeile(datei, ausdatum, "Gravimetertyp:", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "  " & GravObj.typ, nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "Gravimeterbezeichnung:", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "  " & GravObj.nummer, nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "Gültigkeitszeitraum:", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "  " & GravObj.von & " bis " & GravObj.bis, nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "Maßstabsfaktor(en) em:Feedbacksyst", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, GravObj.mf, nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "", nZeile, mZeile, 0, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "Maßstabsfaktor(en) der Messspindel:", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "", nZeile, mZeile, 0, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "Bezugshöhe über Vermarkung:", nZeile, mZeile, 0, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, GravObj.dh, nZeile, mZeile, 0, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "========================================================================================================================", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+            DruckZeile(datei, ausdatum, "Gravimetertyp:", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, "  " & GravObj.typ, nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, "Gravimeterbezeichnung:", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, "  " & GravObj.nummer, nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, "Gültigkeitszeitraum:", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, "  " & GravObj.von & " bis " & GravObj.bis, nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, "Maßstabsfaktor(en) em:Feedbacksyst", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, GravObj.mf, nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, "", nZeile, mZeile, 0, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, "Maßstabsfaktor(en) der Messspindel:", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, "", nZeile, mZeile, 0, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, "Bezugshöhe über Vermarkung:", nZeile, mZeile, 0, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, GravObj.dh, nZeile, mZeile, 0, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, TRENNZEILE, nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
 
-            DruckZeile(datei, ausdatum, "Eichtabelle (Herstellerangaben)", nZeile, mZeile, 0, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "   Zählwert  Wert (mGal)   Intervalfaktor", nZeile, mZeile, 0, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "========================================================================================================================", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+            DruckZeile(datei, ausdatum, "Eichtabelle (Herstellerangaben)", nZeile, mZeile, 0, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, "   Zählwert  Wert (mGal)   Intervalfaktor", nZeile, mZeile, 0, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, TRENNZEILE, nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
 
             ' An instrument with no table lines gets a "Nicht angegeben" line, so the block keeps
             ' its shape.
             If GravObj.ht.Count > 0 Then
                 ' ht is indexed from 0, unlike colGravHT.
                 For htzaehler = 0 To GravObj.ht.Count - 1
-                    DruckZeile(datei, ausdatum, GravObj.ht.Item(htzaehler), nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+                    DruckZeile(datei, ausdatum, GravObj.ht.Item(htzaehler), nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
                 Next
             Else
-                DruckZeile(datei, ausdatum, "Nicht angegeben", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+                DruckZeile(datei, ausdatum, "Nicht angegeben", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
             End If
-            DruckZeile(datei, ausdatum, "========================================================================================================================", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "Koeffizienten des periodische Fehlers (Eichergebnis)", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "                            Phase cos    Phase sin", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "    Periode    Amplitude     Hannover    Darmstadt", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
-            DruckZeile(datei, ausdatum, "========================================================================================================================", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+            DruckZeile(datei, ausdatum, TRENNZEILE, nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, "Koeffizienten des periodische Fehlers (Eichergebnis)", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, "                            Phase cos    Phase sin", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, "    Periode    Amplitude     Hannover    Darmstadt", nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
+            DruckZeile(datei, ausdatum, TRENNZEILE, nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
 
         Next
 
-        DruckZeile(datei, ausdatum, "------------------------------------------------------------------------------------------------------------------------", nZeile, mZeile, 1, nSeite, "------------------------------------------------------------------------------------------------------------------------", "========================================================================================================================")
+        DruckZeile(datei, ausdatum, UNTERTRENNZEILE, nZeile, mZeile, 1, nSeite, UNTERTRENNZEILE, TRENNZEILE)
 
     End Sub
 
