@@ -970,7 +970,7 @@ Partial Public Class frmMain
             'Selektierung der Fahrten und geräte die mindestens 2 auswertbare Messungen haben
             'Ziel: kein Fehler in der Ausgleichung
 
-            Dim komplett As Boolean = 0
+            Dim komplett As Boolean = False
             Dim anzNichtgezaehlt As Integer = 0
 
             For Each objFah In GravMessung.colFah
@@ -1040,7 +1040,7 @@ Partial Public Class frmMain
 
 
             'Polynomdatei erstellen---------------------------------------------------------
-            Dim festpunktGewaehlt As Boolean = 0
+            Dim festpunktGewaehlt As Boolean = False
             ' Without chkAusgleichung neither adjustment runs and no adjustment table appears. The
             ' report then ends after the correction table, and the Nachweis and GIS files use the
             ' point values as they stand.
@@ -1053,9 +1053,9 @@ Partial Public Class frmMain
                     ' and the second adjustment, because both run on the real ap values.
                     objPkt.tag = objPkt.ap
                     objPkt.ap = "0"
-                    If festpunktGewaehlt = 0 Then
+                    If festpunktGewaehlt = False Then
                         objPkt.ap = "1"               ' Festpunkt
-                        festpunktGewaehlt = 1
+                        festpunktGewaehlt = True
                     End If
                 Next
                 ' The first (drift) adjustment always runs as a free adjustment with the single
