@@ -146,10 +146,9 @@ Partial Public Class ucKarte
         'Add WMS layers to mapview
         Dim layerWMS As WmsLayer = New WmsLayer(New Uri(dienstAdresse), {_wmsLayerID(0)})
 
-        GetEPSG(_wmsDienst, _wmsLayerID(0))
         AddEpsgToListbox(GetEPSG(_wmsDienst, _wmsLayerID(0)), lbEPSG)
         ' The first usable CRS of the first layer becomes the target reference, and all points
-        ' and runs are projected into it. Each GetEPSG call loads the capabilities document again.
+        ' and runs are projected into it.
         Me.spatialRefZiel = New SpatialReference(Integer.Parse(lbEPSG.Items.Item(0).ToString))
         startMap = New Esri.ArcGISRuntime.Mapping.Map(spatialRefZiel)
 
